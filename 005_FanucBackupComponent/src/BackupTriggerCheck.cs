@@ -1,0 +1,9 @@
+namespace FanucBackupComponent
+{
+    public class BackupTriggerCheck
+    {
+        public BackupTriggerCheck()
+        {
+        }
+    }
+}

@@ -1,0 +1,76 @@
+using System.Runtime.CompilerServices;
+using System.Runtime.ExceptionServices;
+using System.Runtime.InteropServices;
+using Lorvelio.CMDATAPI.Enumerations;
+
+namespace Lorvelio.CMDATAPI.DataAPI
+{
+	public class CProgram : CBase
+	{
+		private COptionalParameter m_objOptionaParameter;
+
+		private CSpec m_objSpec;
+
+		/// <summary>
+		/// Creates the CSpec and COptionalParameter helpers that this object owns and disposes in
+		/// Class_Terminate.
+		/// </summary>
+		public CProgram() : base("017", "CProgram")
+		{
+			bool flag = false;
+			checked
+			{
+				try
+				{
+					this.m_objSpec = new CSpec();
+					this.m_objOptionaParameter = new COptionalParameter();
+					flag = true;
+				}
+				finally
+				{
+					if (!flag)
+					{
+						base.Dispose(true);
+					}
+				}
+			}
+		}
+
+		/// <summary>
+		/// Each helper is checked for null, because construction can fail before both exist.
+		/// </summary>
+		private void Class_Terminate()
+		{
+			if (this.m_objSpec != null)
+			{
+				this.m_objSpec.Dispose();
+			}
+			if (this.m_objOptionaParameter != null)
+			{
+				this.m_objOptionaParameter.Dispose();
+			}
+		}
+
+		[HandleProcessCorruptedStateExceptions]
+		protected override void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
+		{
+			// The helpers are released only on explicit disposal. The finally makes sure base
+			// disposal still runs if releasing a helper throws.
+			if (disposing)
+			{
+				try
+				{
+					this.Class_Terminate();
+				}
+				finally
+				{
+					base.Dispose(true);
+				}
+			}
+			else
+			{
+				base.Dispose(false);
+			}
+		}
+	}
+}

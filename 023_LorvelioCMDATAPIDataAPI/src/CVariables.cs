@@ -1,0 +1,137 @@
+using System;
+using System.Reflection;
+using System.Runtime.CompilerServices;
+using System.Threading;
+using Lorvelio.CMDATAPI.Enumerations;
+
+namespace Lorvelio.CMDATAPI.DataAPI
+{
+	public class CVariables : CBase
+	{
+		private double m_dblMinCommonVarirable;
+
+		private double m_dblMaxCommonVarirable;
+
+		/// <summary>
+		/// Common variables are limited to the range -99999.999 to 99999.999.
+		/// </summary>
+		public CVariables() : base("023", "CVariable")
+		{
+			bool flag = false;
+			checked
+			{
+				try
+				{
+					string str = "";
+					string str2 = "" + MethodBase.GetCurrentMethod().ToString();
+					try
+					{
+						str = str + "(" + ")";
+						str += " - ";
+						string text = str2 + str;
+						this.m_dblMinCommonVarirable = -99999.999;
+						this.m_dblMaxCommonVarirable = 99999.999;
+					}
+					catch (Exception ex) when (ex is NotSupportedException || ex is ApplicationException)
+					{
+						throw;
+					}
+					catch (Exception ex2)
+					{
+						this.AllExceptionHandler(str2, str, ex2);
+					}
+					finally
+					{
+						this.LogMessage(str2, str, LoggingLevelEnum.logAll);
+					}
+					// flag is set only when the inner block ends without an exception escaping.
+					// Otherwise the outer finally disposes the object.
+					flag = true;
+				}
+				finally
+				{
+					if (!flag)
+					{
+						base.Dispose(true);
+					}
+				}
+			}
+		}
+
+		/// <summary>
+		/// Returns the shared CBase limit. If an exception is handled without being rethrown, the
+		/// result is 0.
+		/// </summary>
+		public int GetCommonVariableCount()
+		{
+			Monitor.Enter(this.MonitorObject);
+			bool flag = false;
+			string text = "";
+			string text2 = text;
+			string text3 = text;
+			string strSource = "GetCommonVariableCount";
+			int commonVariableCount = 0;
+			checked
+			{
+				try
+				{
+					text2 = text2 + "(" + ") - ";
+					text3 += string.Format("{0}{1}", strSource, text2);
+					commonVariableCount = CBase.m_intMaxCommonVariables;
+					return commonVariableCount;
+				}
+				catch (Exception ex)
+				{
+					flag = true;
+					this.AllExceptionHandler(strSource, text2, ex);
+				}
+				finally
+				{
+					// This logs the local value, which stays 0 if reading the limit failed.
+					int intMaxCommonVariables = commonVariableCount;
+					text3 += string.Format("Return {0} - ", intMaxCommonVariables.ToString());
+					this.LogMessage(strSource, text2, text3, LoggingLevelEnum.logGet, flag);
+					Monitor.Exit(this.MonitorObject);
+				}
+				return 0;
+			}
+		}
+
+		/// <summary>
+		/// Returns the shared optional common-variable limit. text3 is not given the method name
+		/// before the return value is logged.
+		/// </summary>
+		public int GetOptionCommonVariableCount()
+		{
+			Monitor.Enter(this.MonitorObject);
+			bool flag = false;
+			string text = "";
+			string text2 = text;
+			string text3 = text;
+			string strSource = "GetOptionCommonVariableCount";
+			checked
+			{
+				int maxOptionCommonVariables;
+				try
+				{
+					text2 = text2 + "(" + ") - ";
+					maxOptionCommonVariables = CBase.m_intMaxOptionCommonVariables;
+					return maxOptionCommonVariables;
+				}
+				catch (Exception ex)
+				{
+					flag = true;
+					this.AllExceptionHandler(strSource, text2, ex);
+				}
+				finally
+				{
+					int intMaxOptionCommonVariables = CBase.m_intMaxOptionCommonVariables;
+					text3 += string.Format("Return {0} - ", intMaxOptionCommonVariables.ToString());
+					this.LogMessage(strSource, text2, text3, LoggingLevelEnum.logGet, flag);
+					Monitor.Exit(this.MonitorObject);
+				}
+				return 0;
+			}
+		}
+	}
+}

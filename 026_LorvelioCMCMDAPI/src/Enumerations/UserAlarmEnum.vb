@@ -1,0 +1,12 @@
+Namespace Enumerations
+
+    ''' <summary>
+    ''' Starts at 1, so D is 1, C 2 and B 3. Zero is undefined.
+    ''' </summary>
+    Public Enum UserAlarmEnum
+        D = 1
+        C
+        B
+    End Enum
+
+End Namespace

@@ -1,0 +1,77 @@
+using System;
+using System.Net.Http;
+using System.Web.Http;
+using System.Web.Http.SelfHost;
+using System.Net;
+
+namespace fenlaDor
+{
+    public class Program
+    {
+        static void Main()
+        {
+            
+
+            //Get IP
+            string ipaddr = "localhost";
+
+            try
+            {
+                using (System.Net.Sockets.Socket socket = new System.Net.Sockets.Socket(System.Net.Sockets.AddressFamily.InterNetwork, System.Net.Sockets.SocketType.Dgram, System.Net.Sockets.ProtocolType.IP))
+                {
+                    socket.Connect("8.8.8.8", 65530);
+                    System.Net.IPEndPoint endPoint = socket.LocalEndPoint as System.Net.IPEndPoint;
+                    ipaddr = endPoint.Address.ToString();
+                }
+            }
+            catch { };
+
+            string baseAddress = "http://" + ipaddr + ":9000/";
+            Console.WriteLine("Loading MineLin Robotics Dispatcher at " + baseAddress + "\n");
+
+            //Startup Thinc API
+            try
+            {
+
+            Lorvelio.CMDATAPI.DataAPI.CMachine myCMachine = new Lorvelio.CMDATAPI.DataAPI.CMachine();
+            myCMachine.Init();
+
+            }
+            catch(Exception ex) 
+            {
+                Console.WriteLine("Failure to connect to ThincAPI!\n\n");
+                Console.WriteLine("Failure exception:\n" + ex);
+            }
+            
+
+
+            try
+            {
+
+            
+            //Configure Api Controller Endpoint
+            var config = new HttpSelfHostConfiguration("http://localhost:9000");
+
+            config.Routes.MapHttpRoute(
+                "DefaultApi", "api/{controller}/{cmd}",
+                new { cmd = RouteParameter.Optional });
+
+            // Start server.
+            using (HttpSelfHostServer server = new HttpSelfHostServer(config))
+            {
+                server.OpenAsync().Wait();
+                Console.WriteLine("\nClosing this window or pressing enter \n will prevent communication between Robot and CNC");
+                Console.ReadLine();
+            }
+
+            }
+            catch (Exception ex)
+            {
+                Console.WriteLine("Failure starting cyreVel:\n\n" + ex);
+                Console.WriteLine("\n\n Press Enter to close this window.");
+                Console.ReadLine();
+            }
+            
+        }
+    }
+}
