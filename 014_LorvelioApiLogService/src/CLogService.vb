@@ -57,7 +57,7 @@ Public Class CLogService
         ' This is an initial capacity, not a limit; the queue grows past it.
         m_queLogRecords = New Queue(Of CLogRecord)(1000000)
         m_intMaxLoggingRecords = MAX_LOGGING_RECORDS
-        m_strDatabasePath = "D:\Program files\Lorvelio\LoggingService2"
+        m_strDatabasePath = My.Settings.DatabasePath
 
         ' Initialize connection to database
         Call InitConnection()
