@@ -1,4 +1,4 @@
-Imports FirebirdSql.Data.Firebird
+Imports FirebirdSql.Data.FirebirdClient
 Imports macman
 ''' <summary>
 ''' ApiLog log database access class - All public methods are multi-thread safe
@@ -222,6 +222,9 @@ Public Class ApiLog  'singleton class
         Try
             objFirebirdCsb = New FbConnectionStringBuilder
             objFirebirdCsb.DataSource = "localhost"
+            ' The server's user and password come from the Firebird client settings ISC_USER and ISC_PASSWORD.
+            objFirebirdCsb.UserID = Environment.GetEnvironmentVariable("ISC_USER") & ""
+            objFirebirdCsb.Password = Environment.GetEnvironmentVariable("ISC_PASSWORD") & ""
 
             ' Without a path, the database is looked up next to this assembly. The folder is kept
             ' with its trailing backslash.

@@ -1,0 +1,75 @@
+''' <summary>
+''' ApiLog against the Firebird server on this machine (127.0.0.1:3050, SYSDBA password from
+''' /etc/firebird/3.0/SYSDBA.password). Each test creates its own log.fdb from logging.sql.
+''' </summary>
+Public Class ApiLogTests
+
+    Private Shared Function CreateLogDatabase() As String
+        Dim strPassword As String = ""
+        For Each strLine As String In File.ReadAllLines("/etc/firebird/3.0/SYSDBA.password")
+            If strLine.StartsWith("ISC_PASSWORD=") Then strPassword = strLine.Substring(13).Trim(""""c)
+        Next
+        Environment.SetEnvironmentVariable("ISC_USER", "SYSDBA")
+        Environment.SetEnvironmentVariable("ISC_PASSWORD", strPassword)
+
+        Dim strFolder As String = Path.Combine(Path.GetTempPath(), "apilog-" & Guid.NewGuid().ToString("N")) & "/"
+        Directory.CreateDirectory(strFolder)
+        Dim strConnection As String = ConnectionString(strFolder)
+        FbConnection.CreateDatabase(strConnection)
+        Using objConnection As New FbConnection(strConnection)
+            objConnection.Open()
+            Using objCommand As New FbCommand(File.ReadAllText("logging.sql"), objConnection)
+                objCommand.ExecuteNonQuery()
+            End Using
+        End Using
+        ApiLog.flag = False
+        Return strFolder
+    End Function
+
+    Private Shared Function ConnectionString(ByVal strFolder As String) As String
+        Return String.Format("DataSource=localhost;Database={0}log.fdb;User=SYSDBA;Password={1};Pooling=false", strFolder, Environment.GetEnvironmentVariable("ISC_PASSWORD"))
+    End Function
+
+    Private Shared Function Query(ByVal strFolder As String, ByVal strSql As String) As Object
+        Using objConnection As New FbConnection(ConnectionString(strFolder))
+            objConnection.Open()
+            Using objCommand As New FbCommand(strSql, objConnection)
+                Return objCommand.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub LogWritesLevelsUpToTheCurrentOneAndFollowsTheRegistry()
+        Dim strFolder As String = CreateLogDatabase()
+        Dim objLog As ApiLog = ApiLog.GetInstance(strFolder)
+
+        For intLevel As Integer = 1 To 4
+            objLog.log("TestApp", "Method" & intLevel, "CApiLogTest", "(io)", "message", CType(intLevel, ApiLog.loggingRequestType))
+        Next
+        Assert.Equal("1,2", Query(strFolder, "select list(logging_level, ',') from (select logging_level from logging order by seq_id)"))
+        Assert.Equal("TestApp|CApiLogTest|Method2", Query(strFolder, "select appn_name || '|' || class_name || '|' || method_name from logging where logging_level = 2"))
+
+        Dim objRegistry As New macman.registryEngine
+        objRegistry.WriteValue(objRegistry.HKeyLocalMachine, "SOFTWARE\VELNENEX\LoggingService", "logging_level", "4")
+        Dim dtmEnd As DateTime = DateTime.Now.AddSeconds(10)
+        While objLog.currentLogLevel <> 4 AndAlso DateTime.Now < dtmEnd
+            Threading.Thread.Sleep(100)
+        End While
+        objLog.log("TestApp", "Method3", "CApiLogTest", "(io)", "message", ApiLog.loggingRequestType.logGet)
+        Assert.Equal("1,2,3", Query(strFolder, "select list(logging_level, ',') from (select logging_level from logging order by seq_id)"))
+    End Sub
+
+    <Fact>
+    Public Sub NewInstanceKeepsTheNewestRows()
+        Dim strFolder As String = CreateLogDatabase()
+        Query(strFolder, "execute block as declare i integer = 1; begin while (i <= 100010) do begin " &
+              "insert into logging (seq_id, logging_level) values (:i, 2); i = i + 1; end end")
+
+        ApiLog.GetInstance(strFolder)
+
+        Assert.Equal(100001, CInt(Query(strFolder, "select count(*) from logging")))
+        Assert.Equal(10, CInt(Query(strFolder, "select min(seq_id) from logging")))
+    End Sub
+
+End Class
