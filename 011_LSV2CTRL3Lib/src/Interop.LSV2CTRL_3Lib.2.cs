@@ -262,5 +262,23 @@ namespace LSV2CTRL_3Lib {
         [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
         [DispId(-552)]
         public virtual extern void AboutBox();
+
+        public virtual extern string IPAddress { get; set; }
+        public virtual extern string VersionNC { get; }
+        public virtual extern string VersionOCX { get; }
+        public virtual extern string VersionOPT { get; }
+        public virtual extern string VersionPLC { get; }
+        public virtual extern string VersionSIK { get; }
+        public virtual extern string VersionTNC { get; }
+
+        public virtual extern event _DLSV2ctl3Events_ConnectionLostEventHandler ConnectionLost;
+        public virtual extern event _DLSV2ctl3Events_DSPDataReceivedEventHandler DSPDataReceived;
+        public virtual extern event _DLSV2ctl3Events_DSPMsgReceivedEventHandler DSPMsgReceived;
+        public virtual extern event _DLSV2ctl3Events_EventReceivedEventHandler EventReceived;
+        public virtual extern event _DLSV2ctl3Events_MsgErrorReceivedEventHandler MsgErrorReceived;
+        public virtual extern event _DLSV2ctl3Events_NCMsgReceivedEventHandler NCMsgReceived;
+        public virtual extern event _DLSV2ctl3Events_PLCMsgReceivedEventHandler PLCMsgReceived;
+        public virtual extern event _DLSV2ctl3Events_PLCStatusReceivedEventHandler PLCStatusReceived;
+        public virtual extern event _DLSV2ctl3Events_TransferCompletedEventHandler TransferCompleted;
     }
 }

@@ -209,6 +209,13 @@ namespace LSV2CTRL_3Lib
 		[DispId(-552)]
 		[MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
 		void AboutBox();
+		string IPAddress { get; set; }
+		string VersionNC { get; }
+		string VersionOCX { get; }
+		string VersionOPT { get; }
+		string VersionPLC { get; }
+		string VersionSIK { get; }
+		string VersionTNC { get; }
 	}
 	/// <summary>
 	/// Event handler delegates are not exposed to COM; their parameter lists must keep matching the

@@ -539,12 +539,12 @@ namespace LSV2CTRL_3Lib
         }
 
         /// <summary>
-        /// Runs Finalize directly, then suppresses the finalizer so the runtime does not run that
+        /// Runs the finalizer's cleanup directly, then suppresses the finalizer so the runtime does not run that
         /// cleanup a second time.
         /// </summary>
         public void Dispose()
         {
-            Finalize();
+            Cleanup();
             System.GC.SuppressFinalize(this);
         }
 

@@ -17,7 +17,11 @@ namespace OPCWrap
         ServerWasNotConnected = 0,
         IDNotRegistered = -1,
         ErrorRemovingGroup = -2,
-        UnknownError = -1
+        UnknownError = -1,
+        OK = Successful,
+        ServerNotConnected = ServerWasNotConnected,
+        MachineNotRegistered = IDNotRegistered,
+        CannotRemoveGroup = ErrorRemovingGroup
     }
     public enum ConnectResult : int
     {
@@ -25,7 +29,9 @@ namespace OPCWrap
         ServerNotFound = -1,
         UnableToAddGroup = -2,
         UnableToInitializeCallbacks = -3,
-        UnknownError = -2
+        UnknownError = -2,
+        Failed = ServerNotFound,
+        ConnectedOnLastAttempt = Successful
     }
     public enum ReadTagResult : int
     {
@@ -36,7 +42,13 @@ namespace OPCWrap
         UnableToAddItemToGroup = -3,
         UnableToReadInitialValue = -4,
         BufferSizeExceeded = -5,
-        UnknownError = -4
+        UnknownError = -4,
+        OK = Successful,
+        ValueUnchanged = AlsoSuccessful,
+        MachineNotRegistered = IDNotRegistered,
+        MachineNameEmpty = TagNameIsEmpty,
+        CannotAddItemToGroup = UnableToAddItemToGroup,
+        CannotReadInitialValue = UnableToReadInitialValue
     }
     public class OPCFunctions
     {
@@ -79,7 +91,7 @@ namespace OPCWrap
         /// <summary>
         /// Reads a tag as text into value, which is empty unless the driver code falls in -5..1.
         /// </summary>
-        public static ReadTagResult ReadTag(short machineID, string tagName, out string value)
+        public static ReadTagResult ReadTag(short machineID, string tagName, ref string value)
         {
             // The driver writes a null-terminated string into this 512-byte buffer.
             var buffer = new byte[512];
