@@ -42,7 +42,7 @@ namespace Lorvelio.Licensing
 			{
 				if (String.IsNullOrEmpty(strFeatureName) || String.IsNullOrEmpty(strFeatureVersion))
 				{
-					ThrowARGE(intFunctionId, "check out license", "Feature name and version must not be blank");
+					ThrowAE(intFunctionId, "check out license", "Feature name and version must not be blank");
 				}
 				string strMessage = String.Format("check out feature '{0}' version '{1}'", strFeatureName, strFeatureVersion);
 				if (m_lm_job == null)

@@ -63,5 +63,64 @@ namespace Lorvelio.CMDATAPI.DataAPI
 				}
 			}
 		}
+
+		public FeedrateTypeEnum GetFeedrateType()
+		{
+			return this.GetData("GetFeedrateType", "() - ", strMessage =>
+			{
+				sbyte nValue = 0;
+				this.CheckErrorCode(CBase.m_objApi.GetByte(3101, 0, 0, ref nValue, this.m_nSubSystem), strMessage);
+				return this.ToState(nValue, FeedrateTypeEnum.PerMinute, FeedrateTypeEnum.PerRevolution, strMessage);
+			});
+		}
+
+		/// <summary>
+		/// Feedrate in mm (or inch, after SetDataUnit) per minute or per revolution.
+		/// </summary>
+		public double GetActualFeedrate(FeedrateTypeEnum enFeedrateType)
+		{
+			return this.GetFeedrate("GetActualFeedrate", 3102, (short)enFeedrateType);
+		}
+
+		public double GetCommandFeedrate(CommandFeedrateOrderEnum enOrder)
+		{
+			return this.GetFeedrate("GetCommandFeedrate", 3103, (short)enOrder);
+		}
+
+		private double GetFeedrate(string strSource, int intDataId, short nIndex)
+		{
+			return this.GetData(strSource, string.Format("(nIndex {0}) - ", nIndex), strMessage =>
+			{
+				int intValue = 0;
+				this.CheckErrorCode(CBase.m_objApi.GetInt(intDataId, nIndex, 0, ref intValue, this.m_nSubSystem), strMessage);
+				return this.ConvertUnitToInch(this.MicronToMM(intValue));
+			});
+		}
+
+		/// <summary>
+		/// Override in percent.
+		/// </summary>
+		public int GetFeedrateOverride()
+		{
+			return this.GetData("GetFeedrateOverride", "() - ", strMessage =>
+			{
+				int intValue = 0;
+				this.CheckErrorCode(CBase.m_objApi.GetInt(3104, 0, 0, ref intValue, this.m_nSubSystem), strMessage);
+				return intValue;
+			});
+		}
+
+		/// <summary>
+		/// True while the slide hold bit of NC status address 19 is on.
+		/// </summary>
+		public bool GetFeedHold()
+		{
+			return this.GetData("GetFeedHold", "() - ", strMessage =>
+			{
+				sbyte nValue = 0;
+				this.CheckErrorCode(CBase.m_objApi.GetBit(19, 0, (short)NCStatusEnum.SlideHold, ref nValue, this.m_nSubSystem), strMessage);
+				return this.ToState(nValue, false, true, strMessage);
+			});
+		}
 	}
 }

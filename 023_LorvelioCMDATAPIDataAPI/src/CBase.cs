@@ -1499,7 +1499,7 @@ namespace Lorvelio.CMDATAPI.DataAPI
             strMyParameters = strParameters;
             strMyError = strParameters;
 
-            string strFilePath = "C:\\OSP-P\\Shareddll\\MDATAPI.dll";
+            string strFilePath = LocalPath("C:\\OSP-P\\Shareddll\\MDATAPI.dll");
             int intMajor = 0, intMinor = 0;
             int intBuild = 0, intRevision = 0;
             intMajor = 1;

@@ -90,5 +90,94 @@ namespace Lorvelio.CMDATAPI.DataAPI
 				return null;
 			}
 		}
+
+		public OnOffStateEnum GetBitIO(IOTypeEnum enIO, int intAddressIndex, BitsEnum enBit)
+		{
+			return this.GetData("GetBitIO", string.Format("(enIO {0}, intAddressIndex {1}, enBit {2}) - ", enIO, intAddressIndex, enBit), strMessage =>
+			{
+				if (enBit < BitsEnum.Bit_0 || enBit > BitsEnum.Bit_15)
+				{
+					this.ThrowNE(strMessage, "Invalid I/O bit number");
+				}
+				sbyte nValue = 0;
+				this.CheckErrorCode(CBase.m_objApi.GetBit(this.GetIODataId(enIO, 901, strMessage), checked((short)intAddressIndex), (short)enBit, ref nValue, NC_PLC), strMessage);
+				return this.ToState(nValue, OnOffStateEnum.OFF, OnOffStateEnum.ON, strMessage);
+			});
+		}
+
+		/// <summary>
+		/// The 16 bits of the word, 0 to 65535.
+		/// </summary>
+		public int GetWordIO(IOTypeEnum enIO, int intAddressIndex)
+		{
+			return this.GetData("GetWordIO", string.Format("(enIO {0}, intAddressIndex {1}) - ", enIO, intAddressIndex), strMessage =>
+			{
+				short nValue = 0;
+				this.CheckErrorCode(CBase.m_objApi.GetSInt(this.GetIODataId(enIO, 2901, strMessage), checked((short)intAddressIndex), 0, ref nValue, NC_PLC), strMessage);
+				return (int)(ushort)nValue;
+			});
+		}
+
+		/// <summary>
+		/// The 32 bits of the double word, 0 to 4294967295.
+		/// </summary>
+		public long GetLongWordIO(IOTypeEnum enIO, int intAddressIndex)
+		{
+			return this.GetData("GetLongWordIO", string.Format("(enIO {0}, intAddressIndex {1}) - ", enIO, intAddressIndex), strMessage =>
+			{
+				int intValue = 0;
+				this.CheckErrorCode(CBase.m_objApi.GetInt(this.GetIODataId(enIO, 3901, strMessage), checked((short)intAddressIndex), 0, ref intValue, NC_PLC), strMessage);
+				return (long)(uint)intValue;
+			});
+		}
+
+		/// <summary>
+		/// Inputs use intInputDataId and outputs the id after it.
+		/// </summary>
+		private int GetIODataId(IOTypeEnum enIO, int intInputDataId, string strMessage)
+		{
+			if (enIO != IOTypeEnum.Input && enIO != IOTypeEnum.Output)
+			{
+				this.ThrowNE(strMessage, string.Format("Invalid I/O variable type: {0}", (int)enIO));
+			}
+			return enIO == IOTypeEnum.Input ? intInputDataId : intInputDataId + 1;
+		}
+
+		/// <summary>
+		/// The controller turns a label into its address text: I or Q (input or output), then X, W
+		/// or D (bit, word or double word), then the address and, for a bit, "." and the bit number,
+		/// e.g. "IX17.3". An address text of another shape leaves Address at -1.
+		/// </summary>
+		private CIOAddress LabelToIOAddress(string strLabel)
+		{
+			return this.GetData("LabelToIOAddress", string.Format("(strLabel {0}) - ", strLabel), strMessage =>
+			{
+				if (string.IsNullOrEmpty(strLabel))
+				{
+					this.ThrowNE(strMessage, "Invalid label");
+				}
+				string strAddress = "";
+				this.CheckErrorCode(CBase.m_objApi.GetIO(strLabel, ref strAddress), strMessage);
+				CIOAddress objAddress = new CIOAddress();
+				objAddress.Address = -1;
+				objAddress.IOType = strAddress.StartsWith("I") ? IOTypeEnum.Input : strAddress.StartsWith("Q") ? IOTypeEnum.Output : IOTypeEnum.None;
+				objAddress.Size = strAddress.Length < 2 ? IOAddressSizeEnum.None
+					: strAddress[1] == 'X' ? IOAddressSizeEnum.Bit : strAddress[1] == 'W' ? IOAddressSizeEnum.Word
+					: strAddress[1] == 'D' ? IOAddressSizeEnum.DWord : IOAddressSizeEnum.None;
+				if (objAddress.IOType == IOTypeEnum.None || objAddress.Size == IOAddressSizeEnum.None)
+				{
+					this.ThrowNE(strMessage, string.Format("Invalid I/O label: {0}", strAddress));
+				}
+				string[] strParts = strAddress.Substring(2).Split('.');
+				int intAddress, intBit = 0;
+				if (int.TryParse(strParts[0], out intAddress) && strParts.Length == (objAddress.Size == IOAddressSizeEnum.Bit ? 2 : 1)
+					&& (strParts.Length == 1 || int.TryParse(strParts[1], out intBit)))
+				{
+					objAddress.Address = intAddress;
+					objAddress.Bit = (BitsEnum)intBit;
+				}
+				return objAddress;
+			});
+		}
 	}
 }

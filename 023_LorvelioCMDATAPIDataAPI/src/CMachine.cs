@@ -179,5 +179,97 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		private int m_intMaxPowerOnTime;
 
 		private int m_intMinPowerOnTime;
+
+		/// <summary>
+		/// Opens the controller data API subsystems once. Constructing a CMachine or calling Close
+		/// clears the flag, so the next Init opens them again.
+		/// </summary>
+		public void Init()
+		{
+			this.GetData("Init", "() - ", strMessage =>
+			{
+				if (!CBase.m_blnInit)
+				{
+					short nStatus = CBase.m_objApi.Init(NC_RUN);
+					if (nStatus == -5)
+					{
+						this.ThrowSpecE(strMessage, "API Specification is not enabled yet");
+					}
+					if (nStatus != 0)
+					{
+						this.ThrowAE(strMessage, "NC is not running or core API cannot be supported by NC yet");
+					}
+					this.CheckErrorCode(CBase.m_objApi.Init(NC_PLC), strMessage);
+					this.CheckErrorCode(CBase.m_objApi.Init(NC_COM), strMessage);
+					short nCount = 0;
+					this.CheckErrorCode(CBase.m_objApi.GetSInt(2011, 0, 0, ref nCount, NC_RUN), strMessage);
+					CBase.m_intMaxCommonVariables = nCount;
+					CBase.m_blnInit = true;
+				}
+				return CBase.m_blnInit;
+			}, LoggingLevelEnum.logSet);
+		}
+
+		public ExecutionModeEnum GetExecutionMode()
+		{
+			return this.GetData("GetExecutionMode", "() - ", strMessage =>
+			{
+				sbyte nValue = 0;
+				this.CheckErrorCode(CBase.m_objApi.GetByte(1901, 0, 0, ref nValue, this.m_nSubSystem), strMessage);
+				return this.ToState(nValue, ExecutionModeEnum.NotRun, ExecutionModeEnum.Running, strMessage);
+			});
+		}
+
+		/// <summary>
+		/// The controller reports 0 for Auto, 1 for MDI and 2 for Manual.
+		/// </summary>
+		public OperationModeEnum GetOperationMode()
+		{
+			return this.GetData("GetOperationMode", "() - ", strMessage =>
+			{
+				sbyte nValue = 0;
+				this.CheckErrorCode(CBase.m_objApi.GetByte(1902, 0, 0, ref nValue, this.m_nSubSystem), strMessage);
+				if (!Enum.IsDefined(typeof(OperationModeEnum), (int)nValue))
+				{
+					this.ThrowNE(strMessage, string.Format("Invalid operation mode: {0}", nValue));
+				}
+				return (OperationModeEnum)nValue;
+			});
+		}
+
+		/// <summary>
+		/// Reads one bit of NC status address 19; the enum value is the bit number.
+		/// </summary>
+		public OnOffStateEnum GetNCStatus(NCStatusEnum enNCStatus)
+		{
+			return this.GetData("GetNCStatus", string.Format("(enNCStatus {0}) - ", enNCStatus), strMessage =>
+			{
+				sbyte nValue = 0;
+				this.CheckErrorCode(CBase.m_objApi.GetBit(19, 0, (short)enNCStatus, ref nValue, this.m_nSubSystem), strMessage);
+				return this.ToState(nValue, OnOffStateEnum.OFF, OnOffStateEnum.ON, strMessage);
+			});
+		}
+
+		/// <summary>
+		/// Needs the NCCurrentAlarm licence feature.
+		/// </summary>
+		public CCurrentAlarm GetCurrentAlarm()
+		{
+			return this.GetData("GetCurrentAlarm", "() - ", strMessage =>
+			{
+				this.ValidateFeatureSet(FeatureSetEnum.NCCurrentAlarm, strMessage);
+				int intNumber = 0, intObject = 0;
+				sbyte nLevel = 0;
+				string[] strTexts = new string[] { "", "", "", "" };
+				this.CheckErrorCode(CBase.m_objApi.GetInt(2101, 0, 0, ref intNumber, this.m_nSubSystem), strMessage);
+				this.CheckErrorCode(CBase.m_objApi.GetByte(2102, 0, 0, ref nLevel, this.m_nSubSystem), strMessage);
+				this.CheckErrorCode(CBase.m_objApi.GetInt(2103, 0, 0, ref intObject, this.m_nSubSystem), strMessage);
+				for (int i = 0; i < strTexts.Length; i++)
+				{
+					this.CheckErrorCode(CBase.m_objApi.GetByString(2104, (short)i, 0, 0, ref strTexts[i], this.m_nSubSystem), strMessage);
+				}
+				return new CCurrentAlarm(intNumber, (OSPAlarmLevelEnum)nLevel, intObject, strTexts[0], strTexts[1], strTexts[2], strTexts[3]);
+			});
+		}
 	}
 }

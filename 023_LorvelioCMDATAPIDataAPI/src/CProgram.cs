@@ -72,5 +72,53 @@ namespace Lorvelio.CMDATAPI.DataAPI
 				base.Dispose(false);
 			}
 		}
+
+		public string GetActiveProgramName()
+		{
+			return this.GetProgramText("GetActiveProgramName", 5001);
+		}
+
+		public string GetActiveProgramFileName()
+		{
+			return this.GetProgramText("GetActiveProgramFileName", 5004);
+		}
+
+		public string GetDefaultProgramPath()
+		{
+			return this.GetProgramText("GetDefaultProgramPath", 5010);
+		}
+
+		private string GetProgramText(string strSource, int intDataId)
+		{
+			return this.GetData(strSource, "() - ", strMessage =>
+			{
+				string strValue = "";
+				this.CheckErrorCode(CBase.m_objApi.GetByString(intDataId, 0, 0, 0, ref strValue, this.m_nSubSystem), strMessage);
+				return strValue.Trim();
+			});
+		}
+
+		/// <summary>
+		/// The cycle-complete signal is PLC bit 8 of address 5.
+		/// </summary>
+		public bool CycleComplete()
+		{
+			return this.GetData("CycleComplete", "() - ", strMessage =>
+			{
+				sbyte nValue = 0;
+				this.CheckErrorCode(CBase.m_objApi.GetBit(903, 5, 8, ref nValue, NC_PLC), strMessage);
+				return this.ToState(nValue, false, true, strMessage);
+			});
+		}
+
+		public int GetCurrentBlockNumber()
+		{
+			return this.GetData("GetCurrentBlockNumber", "() - ", strMessage =>
+			{
+				int intValue = 0;
+				this.CheckErrorCode(CBase.m_objApi.GetInt(5020, 0, 0, ref intValue, this.m_nSubSystem), strMessage);
+				return intValue;
+			});
+		}
 	}
 }

@@ -133,5 +133,34 @@ namespace Lorvelio.CMDATAPI.DataAPI
 				return 0;
 			}
 		}
+
+		/// <summary>
+		/// Common variable numbers start at 1.
+		/// </summary>
+		public double GetCommonVariableValue(int intIndex)
+		{
+			return this.GetData("GetCommonVariableValue", string.Format("(intIndex {0}) - ", intIndex), strMessage =>
+			{
+				double dblValue = 0;
+				this.CheckErrorCode(CBase.m_objApi.GetFloat(4001, checked((short)(intIndex - 1)), 0, ref dblValue, this.m_nSubSystem), strMessage);
+				return dblValue;
+			});
+		}
+
+		/// <summary>
+		/// Values outside -99999.999 to 99999.999 are refused before the controller is called.
+		/// </summary>
+		public void SetCommonVariableValue(int intIndex, double dblValue)
+		{
+			this.GetData("SetCommonVariableValue", string.Format("(intIndex {0}, dblValue {1}) - ", intIndex, dblValue), strMessage =>
+			{
+				if (dblValue < this.m_dblMinCommonVarirable || dblValue > this.m_dblMaxCommonVarirable)
+				{
+					this.ThrowAE(strMessage, string.Format("Setting value {0} is out of range", dblValue));
+				}
+				this.CheckErrorCode(CBase.m_objApi.SetFloat(4001, checked((short)(intIndex - 1)), 0, dblValue, this.m_nSubSystem), strMessage);
+				return dblValue;
+			}, LoggingLevelEnum.logSet);
+		}
 	}
 }

@@ -133,5 +133,15 @@ namespace Lorvelio.CMDATAPI.DataAPI
         }
 
         #endregion
+
+        public int GetWorkpieceCounter(WorkpieceCounterEnum enCounter)
+        {
+            return GetData("GetWorkpieceCounter", string.Format("(enCounter {0}) - ", enCounter), strMessage =>
+            {
+                int intValue = 0;
+                CheckErrorCode(m_objApi.GetInt(3201, (short)enCounter, 0, ref intValue, m_nSubSystem), strMessage);
+                return intValue;
+            });
+        }
     }
 }

@@ -1,6 +1,6 @@
 namespace Lorvelio.CMDATAPI.DataAPI
 {
-    using Lorvelio.ApiLog;
+    using static Lorvelio.ApiLog;
     using System.Runtime.InteropServices;
 
     internal class CLoggingServiceHandler

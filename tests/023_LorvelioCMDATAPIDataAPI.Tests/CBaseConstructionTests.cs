@@ -1,0 +1,83 @@
+using System;
+using System.IO;
+using Lorvelio.CMDATAPI.DataAPI;
+using Lorvelio.Licensing;
+using Microsoft.Win32;
+using Xunit;
+
+namespace Lorvelio.CMDATAPI.Tests
+{
+    /// <summary>
+    /// Every API class checks its dependency file (below LORVELIO_DRIVE_ROOT), the control type in
+    /// HKCU\SOFTWARE\VELNENEX\Thinc-API and then its licence, which the licence client stand-in refuses.
+    /// </summary>
+    public class CBaseConstructionTests
+    {
+        private const string RefusalMessage = "E01080010002 Failed to check out feature 'Lorvelio.CMDATAPI.All' version '0.0' - No such feature exists or no licence server answers (-5)";
+
+        private static void Seed(bool blnDependencyFile, object objControlType)
+        {
+            string strRoot = Path.Combine(Path.GetTempPath(), "lorvelio-drives-" + Guid.NewGuid().ToString("N"));
+            string strDll = Path.Combine(strRoot, "C/OSP-P/Shareddll/MDATAPI.dll");
+            Directory.CreateDirectory(Path.GetDirectoryName(strDll));
+            if (blnDependencyFile)
+            {
+                // Any file with a version resource of 1.0.2.0 or above will do.
+                File.Copy(typeof(object).Assembly.Location, strDll);
+            }
+            Environment.SetEnvironmentVariable("LORVELIO_DRIVE_ROOT", strRoot);
+
+            using (RegistryKey objKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\\VELNENEX\\Thinc-API"))
+            {
+                objKey.SetValue("OSPCONTROL", objControlType);
+                objKey.SetValue("MICRON", "False");
+            }
+        }
+
+        [Fact]
+        public void ConstructingAnApiClassEndsAtTheLicenceRefusal()
+        {
+            Seed(true, "32");
+
+            ApplicationException ex = Assert.Throws<ApplicationException>(() => new CMachine("Tests"));
+
+            Assert.Equal(RefusalMessage, ex.Message);
+            Assert.Equal(RefusalMessage, Assert.Throws<ApplicationException>(() => new CVariables()).Message);
+        }
+
+        [Fact]
+        public void MissingDependencyFileEndsBeforeTheLicence()
+        {
+            Seed(false, "32");
+
+            Exception ex = Assert.Throws<Exception>(() => new CProgram());
+
+            Assert.StartsWith("E01020175000 Exception occurs in CProgram:New(strClassId 017, strClassName CProgram, strLoggingName ) -  - Exception occurs in CBase::ValidateDependency() - ", ex.Message);
+            Assert.Contains("MDATAPI.dll", ex.Message);
+        }
+
+        [Fact]
+        public void UnknownControlTypeEndsBeforeTheLicence()
+        {
+            Seed(true, "3");
+
+            Exception ex = Assert.Throws<Exception>(() => new CSpindle());
+
+            Assert.Equal("E01020195000 Exception occurs in CSpindle:New(strClassId 019, strClassName CSpindle, strLoggingName ) -  - Cannot detect control type 3", ex.Message);
+        }
+
+        [Fact]
+        public void LicenceManagerRefusesEveryCheckOutAndBlankNames()
+        {
+            using (CLicenseMgr objManager = new CLicenseMgr())
+            {
+                ApplicationException ex = Assert.Throws<ApplicationException>(() => objManager.CheckOut("Lorvelio.MC.UserAlarm", "1.0", "UserAlarm", "/nonexistent/lorvelio.api.lic"));
+                Assert.Equal("E01080010002 Failed to check out feature 'Lorvelio.MC.UserAlarm' version '1.0' - No such feature exists or no licence server answers (-5)", ex.Message);
+
+                ex = Assert.Throws<ApplicationException>(() => objManager.CheckOut("", "1.0", "AllFeatures", ""));
+                Assert.Equal("E01080010002 Failed to check out license - Feature name and version must not be blank", ex.Message);
+                objManager.CloseJob();
+            }
+        }
+    }
+}
