@@ -1,6 +1,7 @@
 // Stand-in for the monitoring host program (the host is not part of this repository): it loads one
 // plug-in assembly and does the host's part, either polling its terminal or showing its settings control.
 using System;
+using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using System.Reflection;
@@ -19,15 +20,25 @@ namespace PluginHost
         [STAThread]
         public static int Main(string[] args)
         {
-            string[] positional = args.Where(a => !a.StartsWith("--")).ToArray();
-            int seconds = OptionValue(args, "--seconds", 5);
-            int closeAfter = OptionValue(args, "--close-after", 0);
-            if (positional.Length != 2 || seconds < 0 || closeAfter < 0)
+            var positional = new List<string>();
+            bool configure = false, enterprise = false;
+            int seconds = 5, closeAfter = 0;
+            for (int i = 0; i < args.Length; i++)
+            {
+                switch (args[i])
+                {
+                    case "--config": configure = true; break;
+                    case "--enterprise": enterprise = true; break;
+                    case "--seconds": seconds = NumberAfter(args, ref i); break;
+                    case "--close-after": closeAfter = NumberAfter(args, ref i); break;
+                    default: positional.Add(args[i]); break;
+                }
+            }
+            if (positional.Count != 2 || seconds < 0 || closeAfter < 0 || positional.Any(a => a.StartsWith("--")))
             {
                 Console.Error.WriteLine(Usage);
                 return 2;
             }
-            bool enterprise = args.Contains("--enterprise");
             string settingsPath = positional[1];
 
             IPluginFactory factory = CreateFactory(Path.GetFullPath(positional[0]));
@@ -38,7 +49,7 @@ namespace PluginHost
             Console.WriteLine("Icon: {0}", info.Icon == null ? "none" : info.Icon.Width + "x" + info.Icon.Height);
 
             DeviceConfig config = File.Exists(settingsPath) ? DeviceConfig.Load(settingsPath) : new DeviceConfig();
-            int exitCode = args.Contains("--config")
+            int exitCode = configure
                 ? Configure(factory.GetConfigControl(), config, settingsPath, enterprise, closeAfter)
                 : Poll(factory.GetTerminal(), config, enterprise, seconds);
             // A terminal may leave its poll thread running; the host ends the process here.
@@ -46,15 +57,10 @@ namespace PluginHost
             return exitCode;
         }
 
-        private static int OptionValue(string[] args, string name, int defaultValue)
+        private static int NumberAfter(string[] args, ref int i)
         {
-            int index = Array.IndexOf(args, name);
             int value;
-            if (index < 0)
-            {
-                return defaultValue;
-            }
-            return index + 1 < args.Length && int.TryParse(args[index + 1], out value) ? value : -1;
+            return ++i < args.Length && int.TryParse(args[i], out value) ? value : -1;
         }
 
         private static IPluginFactory CreateFactory(string path)
