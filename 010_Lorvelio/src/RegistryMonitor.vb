@@ -2,13 +2,13 @@ Namespace Global.RegistryUtils
     ''' <summary>
     ''' Watches one registry key, named with its root ("HKEY_LOCAL_MACHINE\SOFTWARE\..."), and raises
     ''' RegChanged on a timer thread when its values change. It compares the values every
-    ''' Interval milliseconds, which works on a file-backed registry too.
+    ''' 500 ms, which works on a file-backed registry too.
     ''' </summary>
     Public Class RegistryMonitor
 
         Public Event RegChanged As EventHandler
 
-        Public Property Interval As Integer = 500
+        Private Const Interval As Integer = 500
 
         Private ReadOnly m_rootKey As Microsoft.Win32.RegistryKey
         Private ReadOnly m_subKey As String
