@@ -81,6 +81,11 @@ namespace Predator.CNCService.Plugins
             this[key] = value.ToString(CultureInfo.InvariantCulture);
         }
 
+        public uint GetUInt(string key, uint defaultValue)
+        {
+            return GetUInt(key, defaultValue, uint.MinValue, uint.MaxValue);
+        }
+
         public uint GetUInt(string key, uint defaultValue, uint minimum, uint maximum)
         {
             return (uint)GetInRange(key, defaultValue, minimum, maximum);
