@@ -3,9 +3,9 @@ namespace Lorvelio.CLDATAPI
     namespace Enumerations
     {
         /// <summary>
-        /// Declaration order is not numeric order, and the members cover each value from 0 to 14
-        /// once. The seven names shared with ToolSubSystemEnum have the same numbers, so a cast
-        /// between the two keeps those names.
+        /// Declaration order is not numeric order, and the NC_ members cover each value from 0 to 14
+        /// once; the e-prefixed names are other spellings of four of them. The seven names shared
+        /// with ToolSubSystemEnum have the same numbers, so a cast between the two keeps those names.
         /// </summary>
         public enum SubSystemEnum
         {
@@ -23,7 +23,12 @@ namespace Lorvelio.CLDATAPI
             NC_BR = 9,
             NC_BL = 8,
             NC_AR = 7,
-            NC_AL = 6
+            NC_AL = 6,
+            eNC_AL = NC_AL,
+            eNC_AR = NC_AR,
+            eNC_2AL = NC_2AL,
+            eLeft = NC_AL,
+            CurrentSubSystem = -1
         }
 
         public enum TailStockDiameterEnum
@@ -331,7 +336,16 @@ namespace Lorvelio.CLDATAPI
             NC_BR = 9,
             NC_BL = 8,
             NC_AR = 7,
-            NC_AL = 6
+            NC_AL = 6,
+            enBase = 100,
+            enGeometry,
+            enWear,
+            enMount,
+            enControl,
+            enGeometry_Inch,
+            enGeometry_Metric,
+            enWear_Inch,
+            enWear_Metric
         }
 
         public enum ToolTipDirectionEnum
@@ -457,7 +471,11 @@ namespace Lorvelio.CLDATAPI
             CounterD = 3,
             CounterC = 2,
             CounterB = 1,
-            CounterA = 0
+            CounterA = 0,
+            eCOUNTER_A = CounterA,
+            eCOUNTER_B = CounterB,
+            eCOUNTER_C = CounterC,
+            eCOUNTER_D = CounterD
         }
 
         public enum XAxisCoordinateEnum

@@ -1,6 +1,5 @@
 using System;
 using System.Threading;
-using Lorvelio.CLDATAPI.LimitValues;
 using Lorvelio.CLDATAPI.Enumerations;
 
 namespace Lorvelio.CLDATAPI.DataAPI 
@@ -24,6 +23,10 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		private bool		m_blnSingleChainMagazine;
 		private bool		m_blnMatrixMagazine;
 		private CTools		m_objTools;
+
+		public CATC() : base("012", "CATC")
+		{
+		}
 		//=========================================================================
 		// Function:	GetATCType
 		//

@@ -1,6 +1,5 @@
 using System;
 using System.Threading;
-using Lorvelio.CLDATAPI.LimitValues;
 using Lorvelio.CLDATAPI.Enumerations;
 
 namespace Lorvelio.CLDATAPI.DataAPI 
@@ -13,6 +12,38 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		/// </summary>
 		public CAxis() : base("013", "CAxis") 
 		{
+		}
+
+		/// <summary>
+		/// True while the slide is held (feed hold on).
+		/// </summary>
+		public bool GetFeedHold()
+		{
+			return ReadData<sbyte>("GetFeedHold", "() - ", (ref sbyte n) => m_objApi.GetByte(1012, 0, 0, ref n, m_nSubSystem)) != 0;
+		}
+
+		/// <summary>
+		/// Actual feedrate in mm/min, or inch/min in inch data unit.
+		/// </summary>
+		public double GetActualFeedrate()
+		{
+			return ConvertUnitToInch(ReadData<double>("GetActualFeedrate", "() - ", (ref double d) => m_objApi.GetFloat(3115, 0, 0, ref d, m_nSubSystem)));
+		}
+
+		/// <summary>
+		/// Commanded feedrate in mm/min, or inch/min in inch data unit.
+		/// </summary>
+		public double GetCommandFeedrate()
+		{
+			return ConvertUnitToInch(ReadData<double>("GetCommandFeedrate", "() - ", (ref double d) => m_objApi.GetFloat(3218, 0, 0, ref d, m_nSubSystem)));
+		}
+
+		/// <summary>
+		/// Feedrate override in percent.
+		/// </summary>
+		public int GetFeedrateOverride()
+		{
+			return ReadData<short>("GetFeedrateOverride", "() - ", (ref short n) => m_objApi.GetSInt(2944, 0, 0, ref n, m_nSubSystem));
 		}
 		//=========================================================================
 		// Function:		SetDataUnit

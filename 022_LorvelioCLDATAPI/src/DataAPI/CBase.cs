@@ -2147,10 +2147,10 @@ namespace Lorvelio.CLDATAPI.DataAPI
 				strFunctionParameters = strFunctionParameters + ") - ";
 
 				strMessage = strMessage + string.Format("{0}","Validate dependency files version");
-				strError = string.Format("Lorvelio.CLDATAPI.dll requires file {0}","C:\\OSP-P\\Shareddll\\LDATAPI.dll");
-				if (CheckFileVersion("C:\\OSP-P\\Shareddll\\LDATAPI.dll", 1, 0, 2, 0, false) == false)
+				strError = string.Format("Lorvelio.CLDATAPI.dll requires file {0}",LocalPath("C:\\OSP-P\\Shareddll\\LDATAPI.dll"));
+				if (CheckFileVersion(LocalPath("C:\\OSP-P\\Shareddll\\LDATAPI.dll"), 1, 0, 2, 0, false) == false)
 				{
-					strError = string.Format("Lorvelio.CLDATAPI.dll requires {0} file having verion {1} or above","C:\\OSP-P\\Shareddll\\LDATAPI.dll","1.0.2.0");
+					strError = string.Format("Lorvelio.CLDATAPI.dll requires {0} file having verion {1} or above",LocalPath("C:\\OSP-P\\Shareddll\\LDATAPI.dll"),"1.0.2.0");
 					ThrowAE(strMessage,strError);
 				}
 				m_blnValidateDependencyFiles = true;

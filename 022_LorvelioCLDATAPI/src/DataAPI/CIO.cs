@@ -123,6 +123,11 @@ namespace Lorvelio.CLDATAPI.DataAPI
     /// <remarks></remarks>
     public class CIO : CBase
     {
+        public CIO()
+            : base("035", "CIO")
+        {
+        }
+
         #region " Public Methods for received data from NC embodiment "
 
         /// <summary>
@@ -222,6 +227,98 @@ namespace Lorvelio.CLDATAPI.DataAPI
             // rethrows before this line is reached.
             return null;
         }//CIO.GetIO()
+
+
+        /// <summary>
+        /// On/off state of bit enBit (0-15) at an input or output address.
+        /// </summary>
+        public OnOffStateEnum GetBitIO(IOTypeEnum enIO, int intAddressIndex, BitsEnum enBit)
+        {
+            String strParameters = String.Format("(enIO {0}, intAddressIndex {1}, enBit {2}) - ", enIO, intAddressIndex, enBit);
+            if ((int)enBit < 0 || (int)enBit > 15)
+            {
+                ThrowNE("GetBitIO" + strParameters, "Invalid I/O bit number");
+            }
+            int intDataId = GetIODataId(enIO, 901, ref intAddressIndex);
+            sbyte nValue = ReadData<sbyte>("GetBitIO", strParameters, (ref sbyte n) => m_objApi.GetBit(intDataId, (short)intAddressIndex, (short)enBit, ref n, 2));
+            return nValue == 0 ? OnOffStateEnum.OFF : OnOffStateEnum.ON;
+        }
+
+        /// <summary>
+        /// The 16 bits of a word address, 0 to 65535.
+        /// </summary>
+        public int GetWordIO(IOTypeEnum enIO, int intAddressIndex)
+        {
+            String strParameters = String.Format("(enIO {0}, intAddressIndex {1}) - ", enIO, intAddressIndex);
+            int intDataId = GetIODataId(enIO, 2901, ref intAddressIndex);
+            short nValue = ReadData<short>("GetWordIO", strParameters, (ref short n) => m_objApi.GetSInt(intDataId, (short)intAddressIndex, 0, ref n, 2));
+            return nValue < 0 ? nValue + 65536 : nValue;
+        }
+
+        /// <summary>
+        /// The 32 bits of a long word address, 0 to 4294967295.
+        /// </summary>
+        public long GetLongWordIO(IOTypeEnum enIO, int intAddressIndex)
+        {
+            String strParameters = String.Format("(enIO {0}, intAddressIndex {1}) - ", enIO, intAddressIndex);
+            int intDataId = GetIODataId(enIO, 3901, ref intAddressIndex);
+            int intValue = ReadData<int>("GetLongWordIO", strParameters, (ref int n) => m_objApi.GetInt(intDataId, (short)intAddressIndex, 0, ref n, 2));
+            return intValue < 0 ? intValue + 4294967296L : intValue;
+        }
+
+        /// <summary>
+        /// Inputs use intInputDataId; outputs the next id, with output addresses counted from 512.
+        /// </summary>
+        private int GetIODataId(IOTypeEnum enIO, int intInputDataId, ref int intAddressIndex)
+        {
+            switch (enIO)
+            {
+                case IOTypeEnum.Input:
+                    return intInputDataId;
+                case IOTypeEnum.Output:
+                    intAddressIndex -= 512;
+                    return intInputDataId + 1;
+            }
+            ThrowNE("get I/O", String.Format("Invalid I/O variable type: {0}", (int)enIO));
+            return 0;
+        }
+
+        /// <summary>
+        /// Resolves a label through the controller's I/O table, which answers its address form:
+        /// I or Q, then X (bit), W (word) or D (long word), then the address and, for a bit, "." and
+        /// the bit number, e.g. "IX3.6". A label the table does not hold gives Address -1.
+        /// </summary>
+        private CIOAddress LabelToIOAddress(string strLabel)
+        {
+            CIOAddress objIOAddress = new CIOAddress();
+            objIOAddress.Address = -1;
+            if (String.IsNullOrEmpty(strLabel))
+            {
+                ThrowNE("LabelToIOAddress", "Invalid label");
+            }
+            string strReturned = "";
+            short nError = m_objApi.GetIO(strLabel, ref strReturned);
+            if (nError == -3 || nError == -4)
+            {
+                return objIOAddress;
+            }
+            CheckErrorCode(nError, String.Format("LabelToIOAddress(strLabel {0})", strLabel));
+
+            objIOAddress.IOType = strReturned.StartsWith("I") ? IOTypeEnum.Input : strReturned.StartsWith("Q") ? IOTypeEnum.Output : IOTypeEnum.None;
+            int intSize = strReturned.Length < 3 ? -1 : "XWD".IndexOf(strReturned[1]);
+            if (objIOAddress.IOType == IOTypeEnum.None || intSize < 0)
+            {
+                ThrowNE("LabelToIOAddress", String.Format("Invalid I/O label: {0}", strReturned));
+            }
+            objIOAddress.Size = (IOAddressSizeEnum)intSize;
+            string[] strParts = strReturned.Substring(2).Split('.');
+            objIOAddress.Address = Convert.ToInt32(strParts[0], 10);
+            if (objIOAddress.Size == IOAddressSizeEnum.Bit && strParts.Length > 1)
+            {
+                objIOAddress.Bit = (BitsEnum)Convert.ToInt32(strParts[1], 10);
+            }
+            return objIOAddress;
+        }
 
         #endregion
 

@@ -7,6 +7,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 	using System.Runtime.InteropServices;
 	using Lorvelio.Interop.P300SLP.Net4;
 	using Lorvelio.ApiLog2;
+	using LoggingLevelEnum = Lorvelio.CLDATAPI.Enumerations.LoggingLevelEnum;
 	using Lorvelio.CLDATAPI;
 	using Lorvelio.CLDATAPI.Enumerations;
 

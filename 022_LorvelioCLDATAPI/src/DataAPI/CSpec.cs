@@ -146,6 +146,46 @@ namespace Lorvelio.CLDATAPI.DataAPI
             // goes to the base method directly.
             return base.GetControlType();
         }
+
+        /// <summary>
+        /// First word of the machine registration text.
+        /// </summary>
+        public string GetMachineName()
+        {
+            string strValue = ReadData<string>("GetMachineName", "() - ", (ref string s) => m_objApi.GetByString(5915, 0, 0, 0, ref s, 14)) ?? "";
+            return strValue.Split(' ')[0];
+        }
+
+        /// <summary>
+        /// Bit intBit (0-7) of NC specification code intSpecCodeIndex (1-32).
+        /// </summary>
+        public bool GetSpecCode(int intSpecCodeIndex, int intBit)
+        {
+            if (intSpecCodeIndex > 32)
+            {
+                ThrowNE("GetSpecCode", "Invalid Spec Code address index");
+            }
+            return GetSpecBit("GetSpecCode", 2, intSpecCodeIndex, intBit, 14);
+        }
+
+        /// <summary>
+        /// Bit intBit of B specification code intSpecCodeIndex.
+        /// </summary>
+        public bool GetBSpecCode(int intSpecCodeIndex, int intBit)
+        {
+            return GetSpecBit("GetBSpecCode", 1906, intSpecCodeIndex, intBit, 14);
+        }
+
+        // The PLC specification codes tell the machine's build (turrets, spindles, magazine).
+        new public bool GetPLCSpecCode(int intIndex, int intBit)
+        {
+            return base.GetPLCSpecCode(intIndex, intBit);
+        }
+
+        new public bool GetPLCSpecCode2(int intIndex, int intBit)
+        {
+            return base.GetPLCSpecCode2(intIndex, intBit);
+        }
         #endregion
 
     } // End of CSpec class

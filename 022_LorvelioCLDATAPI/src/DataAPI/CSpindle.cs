@@ -464,6 +464,70 @@ namespace Lorvelio.CLDATAPI.DataAPI
             // Returns 0 when the pattern is unrecognised, exactly as GetS1Override does.
             return GetS2OverrideRet;
         }//End of GetS2Override()
+
+        /// <summary>
+        /// Spindle override in percent, decoded from the override switch inputs of spindle 1 or
+        /// spindle 2; other spindles have no switches here.
+        /// </summary>
+        public int GetSpindlerateOverride(SpindleAxisIndexEnum enSpindleAxisIndex)
+        {
+            System.Threading.Monitor.Enter(this.MonitorObject);
+            String strParameters = String.Format("(enSpindleAxisIndex {0}) - ", enSpindleAxisIndex);
+            string strSource = "GetSpindlerateOverride";
+            bool blnExceptionError = false;
+            int intRet = 0;
+            try
+            {
+                switch (enSpindleAxisIndex)
+                {
+                    case SpindleAxisIndexEnum.SpindleAxis_1:
+                        intRet = GetS1Override();
+                        break;
+                    case SpindleAxisIndexEnum.SpindleAxis_2:
+                        intRet = GetS2Override();
+                        break;
+                    default:
+                        ThrowNE(strSource + strParameters, "Invalid spindle axis index");
+                        break;
+                }
+                return intRet;
+            }
+            catch (Exception e)
+            {
+                blnExceptionError = true;
+                AllExceptionHandler(strSource, strParameters, e);
+            }
+            finally
+            {
+                LogMessage(strSource, strParameters, String.Format(" Return {0},", intRet), Enumerations.LoggingLevelEnum.logGet, blnExceptionError);
+                System.Threading.Monitor.Exit(this.MonitorObject);
+            }
+            return 0;
+        }
+
+        /// <summary>
+        /// Actual spindle speed in min-1.
+        /// </summary>
+        public int GetActualSpindlerate()
+        {
+            return ReadData<int>("GetActualSpindlerate", "() - ", (ref int n) => m_objApi.GetInt(1006, 0, 0, ref n, m_nSubSystem));
+        }
+
+        /// <summary>
+        /// Commanded spindle speed in min-1.
+        /// </summary>
+        public int GetCommandSpindlerate()
+        {
+            return ReadData<int>("GetCommandSpindlerate", "() - ", (ref int n) => m_objApi.GetInt(1007, 0, 0, ref n, m_nSubSystem));
+        }
+
+        /// <summary>
+        /// Spindle load in percent.
+        /// </summary>
+        public double GetSpindleLoad()
+        {
+            return ReadData<double>("GetSpindleLoad", "() - ", (ref double d) => m_objApi.GetFloat(1008, 0, 0, ref d, m_nSubSystem));
+        }
         #endregion
 
     } // End of CSpindle class

@@ -3,6 +3,7 @@ using System.IO.Compression;
 using System.Reflection;
 using System.Threading;
 using Lorvelio.ApiLog2;
+using LoggingLevelEnum = Lorvelio.CLDATAPI.Enumerations.LoggingLevelEnum;
 using Lorvelio.CLDATAPI.Enumerations;
 
 namespace Lorvelio.CLDATAPI.DataAPI
@@ -12,6 +13,10 @@ namespace Lorvelio.CLDATAPI.DataAPI
 	/// </summary>
 	public class CTools : CBase
 	{
+		public CTools() : base("030", "CTools")
+		{
+		}
+
 		#region Tool Common Data Management
 		/// <summary>
 		/// Set the unit of Data to be used when setting data to the external variable.
@@ -136,6 +141,27 @@ namespace Lorvelio.CLDATAPI.DataAPI
 				return GetCurrentToolNumber_P200();
 			}
 			return GetCurrentToolNumber_P200();
+		}
+
+		private int GetCurrentToolNumber_P200()
+		{
+			return ReadData<int>("GetCurrentToolNumber", "() - ", (ref int n) => m_objApi.GetInt(3009, 0, 0, ref n, m_nSubSystem));
+		}
+
+		/// <summary>
+		/// With tool management (LTIM/TMIM) the controller reports the tool ID of the current tool.
+		/// </summary>
+		private int GetCurrentToolNumber_P300()
+		{
+			return ReadData<int>("GetCurrentToolNumber", "() - ", (ref int n) => m_objApi.GetInt(3010, 0, 0, ref n, m_nSubSystem));
+		}
+
+		/// <summary>
+		/// True when the registered tool intToolNo is a multi-edge tool.
+		/// </summary>
+		private bool IsMultiEdgesTool(int intToolNo)
+		{
+			return ReadData<sbyte>("IsMultiEdgesTool", String.Format("(intToolNo {0}) - ", intToolNo), (ref sbyte n) => m_objApi.GetByte(3301, (short)intToolNo, 0, ref n, m_nSubSystem)) != 0;
 		}
 		#endregion
 

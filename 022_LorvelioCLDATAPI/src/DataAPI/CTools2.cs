@@ -4,6 +4,7 @@ using System.Threading;
 
 using Lorvelio.CLDATAPI.Enumerations;
 using Lorvelio.ApiLog2;
+using LoggingLevelEnum = Lorvelio.CLDATAPI.Enumerations.LoggingLevelEnum;
 using Lorvelio.FlexNet;
 
 namespace Lorvelio.CLDATAPI.DataAPI

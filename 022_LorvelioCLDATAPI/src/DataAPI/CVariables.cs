@@ -3,6 +3,7 @@ using System.Threading;
 
 using Lorvelio.CLDATAPI.Enumerations;
 using Lorvelio.ApiLog2;
+using LoggingLevelEnum = Lorvelio.CLDATAPI.Enumerations.LoggingLevelEnum;
 using Lorvelio.FlexNet;
 using Lorvelio.CLExchangeIF;
 
@@ -22,8 +23,21 @@ namespace Lorvelio.CLDATAPI.DataAPI
 
         #endregion
 
-     
+        public CVariables()
+            : base("032", "CVariables")
+        {
+        }
+
         #region Public methods
+
+        /// <summary>
+        /// Value of common variable intIndex, counted from 1.
+        /// </summary>
+        public double GetCommonVariableValue(int intIndex)
+        {
+            return ReadData<double>("GetCommonVariableValue", String.Format("(intIndex {0}) - ", intIndex),
+                (ref double d) => m_objApi.GetFloat(4001, (short)(intIndex - 1), 0, ref d, m_nSubSystem));
+        }
 
         /// <summary>
         /// This function is used to get common variable count.

@@ -4,6 +4,7 @@ using System.Threading;
 using Lorvelio.CLDATAPI.Enumerations;
 using Lorvelio.CLExchangeIF;
 using Lorvelio.ApiLog2;
+using LoggingLevelEnum = Lorvelio.CLDATAPI.Enumerations.LoggingLevelEnum;
 using Lorvelio.FlexNet;
 
 
@@ -105,6 +106,19 @@ namespace Lorvelio.CLDATAPI.DataAPI
         }//End of SetDataUnit
         #endregion
 	
+        /// <summary>
+        /// Count of workpiece counter A, B, C or D.
+        /// </summary>
+        public int GetWorkpieceCounter(WorkpieceCounterEnum enCounter)
+        {
+            string strParameters = String.Format("(enCounter {0}) - ", enCounter);
+            if (enCounter < WorkpieceCounterEnum.CounterA || enCounter > WorkpieceCounterEnum.CounterD)
+            {
+                ThrowNE("GetWorkpieceCounter" + strParameters, "Invalid workpiece counter");
+            }
+            return ReadData<int>("GetWorkpieceCounter", strParameters, (ref int n) => m_objApi.GetInt(3040, (short)enCounter, 0, ref n, m_nSubSystem));
+        }
+
         #region Workpiece Zero Point Offset Command
 
         /// <summary>

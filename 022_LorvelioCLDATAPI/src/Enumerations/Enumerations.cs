@@ -25,7 +25,16 @@ namespace Lorvelio.CLDATAPI.Enumerations
         XIR_Axis=15,
         YIR_Axis,
         ZIR_Axis,
-        BA_Axis
+        BA_Axis,
+        RT=8,
+        SUB_RT_01,
+        SUB_RT_02,
+        SUB_RT_03,
+        SUB_RT_04,
+        SUB_RT_05,
+        SUB_RT_06,
+        SUB_RT_07=19,
+        SUB_RT_08
     }
 
     /// <summary>
@@ -44,7 +53,16 @@ namespace Lorvelio.CLDATAPI.Enumerations
         XIR_Axis=15,
         YIR_Axis,
         ZIR_Axis,
-        BA_Axis
+        BA_Axis,
+        SUB_RT=8,
+        SUB_RT_01,
+        SUB_RT_02,
+        SUB_RT_03,
+        SUB_RT_04,
+        SUB_RT_05,
+        SUB_RT_06,
+        SUB_RT_07=19,
+        SUB_RT_08
     }
 
     public enum AxisIndex2Enum
@@ -185,7 +203,11 @@ namespace Lorvelio.CLDATAPI.Enumerations
 
         Bit_14 = 14,
 
-        Bit_15 = 15
+        Bit_15 = 15,
+
+        BIT15 = Bit_15,
+        eBIT0 = Bit_0, eBIT1 = Bit_1, eBIT2 = Bit_2, eBIT3 = Bit_3, eBIT4 = Bit_4, eBIT5 = Bit_5, eBIT6 = Bit_6, eBIT7 = Bit_7,
+        eBIT8 = Bit_8, eBIT9 = Bit_9, eBIT10 = Bit_10, eBIT11 = Bit_11, eBIT12 = Bit_12, eBIT13 = Bit_13, eBIT14 = Bit_14, eBIT15 = Bit_15
     }
 
     /// <summary>
@@ -230,7 +252,9 @@ namespace Lorvelio.CLDATAPI.Enumerations
         P300SMP = 16,
         P300M = 32,
         P300G = 64,
-        None = 0
+        None = 0,
+        P300M_P300MA_P300MB_P200MA_P200MB_P200MC = P300M,
+        enP300L = P300L
     }
 
     /// <summary>
@@ -268,7 +292,9 @@ namespace Lorvelio.CLDATAPI.Enumerations
         /// <summary>
         /// Using imperial unit
         /// </summary>
-        Unit_Inch = 1
+        Unit_Inch = 1,
+
+        unitInch = Unit_Inch
     }
 
     /// <summary>
@@ -294,7 +320,15 @@ namespace Lorvelio.CLDATAPI.Enumerations
         /// <summary>
         /// Program is running
         /// </summary>
-        Running = 1
+        Running = 1,
+
+        AUTO = Running,
+        eRUN = Running
+    }
+
+    internal enum ErrorCodeEnum
+    {
+        NOERROR = 0
     }
 
     internal enum FeatureSetEnum
@@ -369,7 +403,11 @@ namespace Lorvelio.CLDATAPI.Enumerations
 
 		Output = 1,
 
-		None = -1
+		None = -1,
+
+		OUTPUT = Output,
+		eINPUT = Input,
+		eOUTPUT = Output
 		}
 
     /// <summary>
@@ -378,6 +416,8 @@ namespace Lorvelio.CLDATAPI.Enumerations
     /// </summary>
     public enum LoggingLevelEnum
     { 
+        logNone=0,
+
         logException=1,
 
         logSet=2,
@@ -422,7 +462,10 @@ namespace Lorvelio.CLDATAPI.Enumerations
     public enum MachineSideEnum
     {
         RightSide = 0,
-        LeftSide = 1
+        LeftSide = 1,
+        LH = LeftSide,
+        eLATHE1 = RightSide,
+        eLATHE2 = LeftSide
     }
 
     public enum MagazineEnum
@@ -571,7 +614,10 @@ namespace Lorvelio.CLDATAPI.Enumerations
     public enum OnOffStateEnum
     {
         OFF = 0,
-        ON = 1
+        ON = 1,
+        STATE_OFF = OFF,
+        STATE_ON = ON,
+        eOFF = OFF
     }
     public enum OperatingReportDataEnum
     {
@@ -607,7 +653,13 @@ namespace Lorvelio.CLDATAPI.Enumerations
 
         MDI = 1,
 
-        Manual = 2
+        Manual = 2,
+
+        eAUTO = Auto,
+
+        eASSIST = MDI,
+
+        eMANUAL = Manual
     }
 
     public enum OptionSpecEnum
@@ -681,7 +733,12 @@ namespace Lorvelio.CLDATAPI.Enumerations
 
 		SpindleAxis_Left = 2,
 
-		SpindleAxis_Right = 3
+		SpindleAxis_Right = 3,
+
+		eSL1 = SpindleAxis_1,
+		eSL2 = SpindleAxis_2,
+		eSLL = SpindleAxis_Left,
+		eRSL = SpindleAxis_Right
 	}
 
     /// <summary>
