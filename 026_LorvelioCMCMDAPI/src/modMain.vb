@@ -25,6 +25,9 @@ Module modMain
     Public Const REQUIRE_NC_VERSION_41_1_0_0 As Integer = 2
     Public Const REQUIRE_NC_VERSION_43_1_0_0 As Integer = 3
     Public Const REQUIRE_SOFTSWITCH_VERSION_1_0_1_2 As Integer = 4
+
+    Public Const FUNCTION_OK As Integer = 0
+    Public Const FUNCTION_FAIL As Integer = -1
 #End Region
 
 #Region " - Global Constants Declarations - "
@@ -82,14 +85,25 @@ Module modMain
             m_strClassId = strClassID
 
             'Check required files...
-            Call CheckFileVersion(modMain.m_strOCJCommandAPILib, 1, 0, 2, 0, True)
-            Call CheckFileVersion(modMain.m_strOCJSoftswitchILib, 1, 0, 1, 2, True)
+            Call CheckFileVersion(LocalPath(modMain.m_strOCJCommandAPILib), 1, 0, 2, 0, True)
+            Call CheckFileVersion(LocalPath(modMain.m_strOCJSoftswitchILib), 1, 0, 1, 2, True)
         Catch ex As ApplicationException
             Throw ex
         Catch ex As Exception
             Throw ex
         End Try
     End Sub
+    ''' <summary>
+    ''' A drive path such as C:\OSP-P\... is looked up below the folder named by the
+    ''' LORVELIO_DRIVE_ROOT setting (environment), as &lt;root&gt;/C/OSP-P/...; without it the path stays.
+    ''' </summary>
+    Friend Function LocalPath(ByVal strPath As String) As String
+        Dim strRoot As String = Environment.GetEnvironmentVariable("LORVELIO_DRIVE_ROOT")
+        If String.IsNullOrEmpty(strRoot) OrElse strPath.Length < 3 OrElse strPath(1) <> ":"c Then
+            Return strPath
+        End If
+        Return IO.Path.Combine(strRoot, strPath.Substring(0, 1).ToUpperInvariant() & strPath.Substring(2).Replace("\"c, "/"c))
+    End Function
     ''' <summary> 
     ''' This function checks whether a dll and file version is correct for use or 
     ''' not.
@@ -317,7 +331,7 @@ Module modMain
         ' ValidateDependencyFiles, then the number.
         Dim strErrorCode As String = ""
 
-        strErrorCode = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode.ToString)
+        strErrorCode = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
         Return strErrorCode
     End Function
 End Module

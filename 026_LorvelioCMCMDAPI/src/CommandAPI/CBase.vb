@@ -1047,7 +1047,7 @@ Namespace CommandAPI
             Dim strErrorCode As String = ""
             ' The code is "E" followed by LIBRARY_ID, the class id passed to the constructor, and
             ' then the number.
-            strErrorCode = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode.ToString())
+            strErrorCode = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
             Return strErrorCode
         End Function
         Private Function GetErrorNumberFromErrorMessage(ByVal strErrorCode As String) As String
@@ -1064,7 +1064,7 @@ Namespace CommandAPI
             ' The offset of 5000 marks codes built from unexpected exceptions, as opposed to codes
             ' reported by the API.
             intErrorCode = intErrorCode + 5000
-            strErrorCode = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode.ToString())
+            strErrorCode = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
             Return strErrorCode
         End Function
 

@@ -43,6 +43,10 @@ Namespace Enumerations
         P300SMP = 16
         P300M = 32
         P300G = 64
+        TwoLathe = P200
+        LathePath = P300L
+        MachiningCenter = P300SMP
+        mill = MachiningCenter
     End Enum
 #End Region
 #End Region

@@ -8,6 +8,9 @@ Namespace Enumerations
         EightDigitsToolID = 1
         MOPTool = 2
         UserAlarm = 3
+        feature1 = EightDigitsToolID
+        EditLevel = MOPTool
+        Production = UserAlarm
     End Enum
 
 End Namespace

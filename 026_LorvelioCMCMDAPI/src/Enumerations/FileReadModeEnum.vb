@@ -7,6 +7,7 @@ Namespace Enumerations
         A
         B
         S
+        STANDARD = S
     End Enum
 
 End Namespace

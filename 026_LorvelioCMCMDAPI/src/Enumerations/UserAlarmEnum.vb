@@ -7,6 +7,7 @@ Namespace Enumerations
         D = 1
         C
         B
+        LEVEL3 = B
     End Enum
 
 End Namespace
