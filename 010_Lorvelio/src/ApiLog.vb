@@ -31,6 +31,22 @@ Public Class ApiLog  'singleton class
         logSet = 2
         logGet = 3
         logNoMatterWhat = 4
+        loggingRequestException = logException
+        loggingRequestEnter = logSet
+        loggingRequestExit = logSet
+        Standard = logSet
+        Request = logSet
+        RequstOther = logSet
+        write = logSet
+        method = logSet
+        misc = logSet
+        Variables = logSet
+        outHandler = logSet
+        exit_Renamed = logSet
+        Void_Methods = logSet
+        FILE_ONLY = logSet
+        LOG_METHOD_BEGIN = logSet
+        LOG_METHOD_END = logSet
     End Enum
 
     Private Shared myCurrentLogLevel As Int16

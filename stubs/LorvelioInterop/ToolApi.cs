@@ -1,8 +1,11 @@
 // Stand-in for the controller tool-offset interop (ToolApi) of the P300 controls: every call answers
 // NoController.Code.
+using System.Runtime.InteropServices;
+
 namespace Lorvelio.Interop.P300SLP
 {
-	public interface ToolApi
+	[ComImport, Guid("3c5e2a10-7d41-4f6b-9a0e-25c1d3b40a01"), CoClass(typeof(ToolApiClass))]
+	public partial interface ToolApi
 	{
 		int LockApi();
 		int UnLockApi();
@@ -11,7 +14,7 @@ namespace Lorvelio.Interop.P300SLP
 		int CalToolOffsetByStr(short nToolNo, short nEdge, short nCuttingPosition, short nAxis, short nDataType, string strValue);
 	}
 
-	public class ToolApiClass : ToolApi
+	public partial class ToolApiClass : ToolApi
 	{
 		public int LockApi() { return NoController.Code; }
 		public int UnLockApi() { return NoController.Code; }
