@@ -70,8 +70,8 @@ Module modMain
             ' Stored before any check, so GetErrorCode uses the caller's class id.
             m_strClassId = strClassID
 
-            CheckFileVersion(m_strOCJCommandAPILib, 1, 0, 0, 0, True)
-            CheckFileVersion(m_strOCJSoftswitchILib, 1, 0, 1, 2, True, False)
+            CheckFileVersion(LocalPath(m_strOCJCommandAPILib), 1, 0, 0, 0, True)
+            CheckFileVersion(LocalPath(m_strOCJSoftswitchILib), 1, 0, 1, 2, True, False)
 
         Catch ex As ApplicationException
             Throw ex
@@ -81,6 +81,18 @@ Module modMain
     End Sub
 
 #Region "Other Functions/Subroutines"
+
+    ''' <summary>
+    ''' A drive path such as C:\OSP-P\... is looked up below the folder named by the
+    ''' LORVELIO_DRIVE_ROOT setting (environment), as &lt;root&gt;/C/OSP-P/...; without it the path stays.
+    ''' </summary>
+    Friend Function LocalPath(ByVal strPath As String) As String
+        Dim strRoot As String = Environment.GetEnvironmentVariable("LORVELIO_DRIVE_ROOT")
+        If String.IsNullOrEmpty(strRoot) OrElse strPath.Length < 3 OrElse strPath(1) <> ":"c Then
+            Return strPath
+        End If
+        Return Path.Combine(strRoot, strPath.Substring(0, 1).ToUpperInvariant() & strPath.Substring(2).Replace("\"c, "/"c))
+    End Function
 
     ''' <summary>
     ''' Without blnCheckVerion only existence is checked. Otherwise fields are compared in order

@@ -46,6 +46,7 @@ Namespace Enumerations
         logSet = 2
         logGet = 3
         logAll = 4
+        log_writer = logSet
     End Enum
 
 End Namespace
