@@ -3,6 +3,7 @@ using System.Net.Http;
 using System.Web.Http;
 using System.Web.Http.SelfHost;
 using System.Net;
+using System.Configuration;
 
 namespace fenlaDor
 {
@@ -19,14 +20,15 @@ namespace fenlaDor
             {
                 using (System.Net.Sockets.Socket socket = new System.Net.Sockets.Socket(System.Net.Sockets.AddressFamily.InterNetwork, System.Net.Sockets.SocketType.Dgram, System.Net.Sockets.ProtocolType.IP))
                 {
-                    socket.Connect("8.8.8.8", 65530);
+                    socket.Connect(ConfigurationManager.AppSettings["AddressProbeHost"] ?? "8.8.8.8", 65530);
                     System.Net.IPEndPoint endPoint = socket.LocalEndPoint as System.Net.IPEndPoint;
                     ipaddr = endPoint.Address.ToString();
                 }
             }
             catch { };
 
-            string baseAddress = "http://" + ipaddr + ":9000/";
+            string port = ConfigurationManager.AppSettings["Port"] ?? "9000";
+            string baseAddress = "http://" + ipaddr + ":" + port + "/";
             Console.WriteLine("Loading MineLin Robotics Dispatcher at " + baseAddress + "\n");
 
             //Startup Thinc API
@@ -50,7 +52,7 @@ namespace fenlaDor
 
             
             //Configure Api Controller Endpoint
-            var config = new HttpSelfHostConfiguration("http://localhost:9000");
+            var config = new HttpSelfHostConfiguration("http://localhost:" + port);
 
             config.Routes.MapHttpRoute(
                 "DefaultApi", "api/{controller}/{cmd}",
