@@ -60,14 +60,26 @@ Friend Module modMain
         ' LCMDAPI.EXE is checked first. If it fails, Softswitch.EXE is not checked.
         Try
             m_strClassId = strClassID
-            CheckFileVersion(m_strOCJCommandAPILib, 1, 0, 2, 0, True, False)
-            CheckFileVersion(m_strOCJSoftswitchILib, 1, 0, 1, 2, True, False)
+            CheckFileVersion(LocalPath(m_strOCJCommandAPILib), 1, 0, 2, 0, True, False)
+            CheckFileVersion(LocalPath(m_strOCJSoftswitchILib), 1, 0, 1, 2, True, False)
         Catch ex As ApplicationException
             Throw ex
         Catch ex As Exception
             Throw ex
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Windows drive paths such as C:\OSP-P\... are looked up below the folder named by the
+    ''' LORVELIO_DRIVE_ROOT setting (environment), as &lt;root&gt;/C/OSP-P/...; without it the path is used as it is.
+    ''' </summary>
+    Public Function LocalPath(ByVal strPath As String) As String
+        Dim strRoot As String = Environment.GetEnvironmentVariable("LORVELIO_DRIVE_ROOT")
+        If String.IsNullOrEmpty(strRoot) OrElse strPath.Length < 3 OrElse strPath.Chars(1) <> ":"c Then
+            Return strPath
+        End If
+        Return Path.Combine(strRoot, strPath.Substring(0, 1).ToUpperInvariant() & strPath.Substring(2).Replace("\"c, "/"c))
+    End Function
 
     Private Sub CheckFileVersion(ByVal strFilePath As String, ByRef intMajor As Integer, ByRef intMinor As Integer, ByRef intBuild As Integer, ByRef intRevision As Integer, Optional ByVal blnCheckVerion As Boolean = False, Optional ByVal blnLessThan As Boolean = False)
         Dim blnResult As Boolean

@@ -79,7 +79,7 @@ Public MustInherit Class CBase
     ''' <summary>
     ''' Shared across all instances and built at most once by CreateFCommand.
     ''' </summary>
-    Friend Shared m_objFCommand As Lorvelio.Interop.P300LSP.IP300LSPCommand
+    Friend Shared m_objFCommand As IP300LSPCommand
 
     Protected m_intDataUnit As Integer
 
@@ -1113,7 +1113,7 @@ Public MustInherit Class CBase
     End Sub
 
     ' Validation of a specify control type support.
-    Protected Sub ValidateControlType(ByVal intControlType As Integer, ByVal intFunctionErrorCode As Integer, ByVal strSource As String, ByVal enValidateLevel As ValidateLevelEnum)
+    Protected Sub ValidateControlType(ByVal intControlType As Integer, ByVal intFunctionErrorCode As Integer, ByVal strSource As String, Optional ByVal enValidateLevel As ValidateLevelEnum = ValidateLevelEnum.SameOrHigher)
         ' The ordered levels compare the underlying numbers of ControlTypeEnum, so they depend on
         ' the order of its values. All treats intControlType as a bit mask and fails when the
         ' current type shares any bit with it.
@@ -1402,7 +1402,7 @@ Public MustInherit Class CBase
 
     Private Sub CreateLoggingService()
         ' added logging -- now creates instance of logging service global
-        m_objLoggingService = ApiLog.GetInstance(g_strLoggingServiceDatabasePath)
+        m_objLoggingService = ApiLog.GetInstance(LocalPath(g_strLoggingServiceDatabasePath))
     End Sub
 
 #Region " Error Code Functions "

@@ -50,6 +50,8 @@ Namespace Enumerations
     Public Enum DataUnitEnum As Integer
         Unit_mm = 0
         Unit_Inch = 1
+        Metric = Unit_mm
+        Inch = Unit_Inch
     End Enum
 
     ''' <summary>
@@ -127,20 +129,30 @@ Namespace Enumerations
         NegativeDirection = 2
     End Enum
 
-    Public Enum SettingToolKindEnum As Integer
+    Public Enum SettingToolKindEnum As Short
         DummyTool = 1
         L_Tool = 2
         M_Tool = 3
         SensorTool = 4
+        EndMill = 5
+        DrillReamer = 6
+        Reamer = 7
+        Tap = 8
     End Enum
 
-    Public Enum SettingToolSizeEnum As Integer
+    Public Enum SettingToolSizeEnum As Short
         SL_Tool = 1
         H_Tool = 2
         E_Tool = 3
         B_Tool = 4
         BR_Tool = 5
         Standard = 6
+        Plus25 = 7
+        Minus25 = 8
+        Minus50 = 9
+        Minus75 = 10
+        Minus100 = 11
+        Plus50 = 12
     End Enum
 
     Friend Enum SpindleSideEnum As Integer
@@ -235,23 +247,31 @@ Namespace Enumerations
     ''' The numbers differ from SettingToolKindEnum for the same names. M_Tool is 0 here and 3
     ''' there, so convert by name, not by value.
     ''' </summary>
-    Public Enum ToolIDSettingToolKindEnum As Integer
+    Public Enum ToolIDSettingToolKindEnum As Short
         M_Tool = 0
         L_Tool = 1
         SensorTool = 2
         DummyTool = 3
         MultiPoint = 4
+        Off = 5
+        Standard = 6
+        [Long] = 7
     End Enum
 
     ''' <summary>
     ''' 2 is not used, and SL_Tool is 5 here but 1 in SettingToolSizeEnum.
     ''' </summary>
-    Public Enum ToolIDSettingToolSizeEnum As Integer
+    Public Enum ToolIDSettingToolSizeEnum As Short
         None = 0
         E_Tool = 1
         BR_Tool = 3
         B_Tool = 4
         SL_Tool = 5
+        Off = 6
+        Minus25 = 7
+        Minus50 = 8
+        Minus75 = 9
+        Minus100 = 10
     End Enum
 
     Public Enum ToolLocationEnum As Integer
