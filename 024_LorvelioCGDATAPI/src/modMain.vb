@@ -149,6 +149,7 @@ Module modMain
 
         Try
 
+            strFilePath = LocalPath(strFilePath)
             'Check if the library file existed
             If File.Exists(strFilePath) Then
                 ' The parts compared below come from the file-version resource, which can
@@ -361,6 +362,19 @@ Module modMain
             Throw New ApplicationException(String.Format("Exception occurs in GetFileVersion() - {0}", ex.Message))
         End Try
 
+    End Function
+
+    ''' <summary>
+    ''' A drive path such as C:\OSP-P\... is looked up below the folder named by the
+    ''' LORVELIO_DRIVE_ROOT setting (environment), as &lt;root&gt;/C/OSP-P/...; without it the path
+    ''' is used as it is.
+    ''' </summary>
+    Friend Function LocalPath(ByVal strPath As String) As String
+        Dim strRoot As String = Environment.GetEnvironmentVariable("LORVELIO_DRIVE_ROOT")
+        If String.IsNullOrEmpty(strRoot) OrElse strPath.Length < 3 OrElse strPath(1) <> ":"c Then
+            Return strPath
+        End If
+        Return Path.Combine(strRoot, strPath.Substring(0, 1).ToUpperInvariant() & strPath.Substring(2).Replace("\"c, "/"c))
     End Function
 
     ' ######## error handling ############

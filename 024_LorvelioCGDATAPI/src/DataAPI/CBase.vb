@@ -251,6 +251,7 @@ Namespace DataAPI
                         ' Register look up table for the first time
                         ' Log message before API execute it
                         LogMessage(System.Reflection.MethodBase.GetCurrentMethod.ToString, strParametersBuffer, LoggingLevelEnum.logAll)
+                        DetectControlType()
                         ' Create master function list
                         m_arMasterFunctionList = New ArrayList
 
@@ -463,6 +464,7 @@ Namespace DataAPI
                         ' Log message before API execute it
                         LogMessage(System.Reflection.MethodBase.GetCurrentMethod.ToString, strParametersBuffer, LoggingLevelEnum.logAll)
 
+                        DetectControlType()
                         ' Create master function list
                         m_arMasterFunctionList = New ArrayList
                         ' Checking license
@@ -1336,7 +1338,7 @@ Namespace DataAPI
         '   enSubSystem - sub system number
         ' Return :
         '   API sub system number
-        Protected Function GetSubSystem(ByVal enSubSystem As Integer) As Integer
+        Protected Shared Function GetSubSystem(ByVal enSubSystem As Integer) As Integer
             ' Declare local variable
             Dim strMessage As String = ""
 

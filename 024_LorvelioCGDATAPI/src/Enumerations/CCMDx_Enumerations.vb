@@ -9,6 +9,8 @@ Namespace Enumerations
         ''' </summary>
         Unit_mm = 0
         Unit_Inch
+        Metric = Unit_mm
+        Inch = Unit_Inch
     End Enum
 
     ' Define the type of value that are used to specify if program block is running or not
@@ -61,6 +63,11 @@ Namespace Enumerations
         WorkLocatorOffset
         WorkpieceCompensationMeasure
         WorkpieceMasterWork
+        TOOL_OFFSET_COMMON
+        TOOL_OFFSET_SPECIFIED
+        TOOL_OFFSET_ABSOLUTE
+        TOOL_POSITIVE
+        TOOL_POSITIVE_NEGATIVE
     End Enum
 
     ''' <summary>
@@ -123,6 +130,19 @@ Namespace Enumerations
         SpindleRunTime
         ExternalInputTime
         AlarmOnTime
+        ACTUAL_CUTTING
+        IDLE_RUNNING
+        PROGRAM_CYCLE
+        AUTO_STOP_DOWN_TIME
+        ALARM_STOP
+        EMERGENCY_STOP
+        COOLANT
+        AUTO_X
+        NONE_AUTO
+        TOTAL_OPERATION_TIME
+        TOTAL_DOWN_TIME
+        HAND
+        ZERO_ONE_100
     End Enum
 
     Public Enum OperationModeEnum
@@ -210,6 +230,8 @@ Namespace Enumerations
         logSet
         logGet
         logAll
+        logData
+        logDebug
     End Enum
 
     ''' <summary>
@@ -246,6 +268,10 @@ Namespace Enumerations
         All
         Higher
         Lower
+        Equal
+        LessThan
+        GreaterThan
+        AndTo
     End Enum
 
     Public Enum WheelAxisIndexEnum
@@ -281,6 +307,13 @@ Namespace Enumerations
         ''' Specifies a value that represents the PPC Load.
         ''' </summary>
         PPCLoad
+
+        ' Read from the same data numbers as the loads above (13018 to 13022).
+        LoadToSpeedRate = MeasureLoad
+        SpindleLoadMonitor = EffectLoad
+        OscillationGrindingRate = GAPLoad
+        TouchSpindleLoadMonitor = OLLoad
+        TouchOutputValueOfOscillationLoad = PPCLoad
     End Enum
 
     Public Enum ProgramCycleEnum
@@ -318,6 +351,11 @@ Namespace Enumerations
         CounterB
         CounterC
         CounterD
+        ' The four counter selectors the workpiece counter calls accept.
+        _WORKPIECE_COUNTER_RESET_1 = CounterA
+        _WORKPIECE_COUNTER_SET_1 = CounterB
+        _WORKPIECE_COUNTER_RESET_2 = CounterC
+        _WORKPIECE_COUNTER_SET_2 = CounterD
     End Enum
 
     ''' <summary>
@@ -338,6 +376,11 @@ Namespace Enumerations
         ''' Specifies a value that represents the Operating Report at the SPECIFIED period
         ''' </summary>
         PeriodReport
+
+        ' Today, previous and period machining reports (2097, 2098, 2099).
+        enPeriodThisReadOnly = TodayReport
+        enPeriodTenPartsReadOnly = PreviousDayReport
+        enPeriodThisAndPreviousReadOnly = PeriodReport
     End Enum
 
 
@@ -445,6 +488,13 @@ Namespace Enumerations
         ''' Represents NC_AR (=7) subsystem.
         ''' </summary>
         NC_AR
+
+        ' The classes' physical subsystem, index 6.
+        Default_Path = NC_AL
+        L = NC_AL
+        OSP = NC_AL
+        SubSystem4 = NC_AL
+        Wheel = NC_AL
     End Enum
     ''' <summary>
     ''' The loader subsystem name.
@@ -516,5 +566,68 @@ Namespace Enumerations
         ''' The all of the APIs.
         ''' </summary>
         ALL_API = 2
+    End Enum
+
+    ' Return codes of the I/O label look-ups (0 is success).
+    Friend Enum IO_Error
+        IO_DATAFILE_NOT_EXIST1 = -1
+        IO_DATAFILE_NOT_EXIST2 = -2
+        IO_INTERNALLABEL_INCORRECT = -3
+        IO_LABEL_NOT_EXIST = -4
+    End Enum
+
+    ' Spec code address index (1 to 32) and bit (0 to 7) of the micron option.
+    Friend Enum SpecCategoryEnum
+        SpecOption = 1
+    End Enum
+
+    Friend Enum SpecSystemEnum
+        Micron = 0
+    End Enum
+
+    ' Workpiece data keys.
+    Friend Enum UnitGenericKeyEnum
+        _ZEROSHIFT_STD = WORKPIECE_ZERO_OFFSET_MAJOR_INDEX
+        _ZEROSHIFT_USER = WORKPIECE_ZERO_SHIFT_MAJOR_INDEX
+        _WORK_COUNTER = WORKPIECE_COUNTER_COUNT_MAJOR_INDEX
+        _WORK_COUNTER_SET = WORKPIECE_COUNTER_SET_MAJOR_INDEX
+        _MASTER_WORK = WORKPIECE_MASTER_WORK_MAJOR_INDEX
+        _WORKPIECE_COMPENSATION = WORKPIECE_COMPENSATION_MEASURE_MAJOR_INDEX
+        _STOPPER_OFFSET_NEG = WORKPIECE_LOCATOR_NEGATIVE_SIDE_END_FACE_MAJOR_INDEX
+        _STOPPER_OFFSET_POS = WORKPIECE_LOCATOR_POSITIVE_SIDE_END_FACE_MAJOR_INDEX
+    End Enum
+
+    Friend Enum UnitData1Enum
+        _OFFSET
+    End Enum
+
+    ' Operation history items, today and previous day.
+    Friend Enum PLCDataIndexEnum
+        MACMANAGER_OPERATION_HISTORY_TODAY_ACTUAL_CUTTING
+        MACMANAGER_OPERATION_HISTORY_TODAY_IDLE_RUNNING
+        MACMANAGER_OPERATION_HISTORY_TODAY_PROJECTION_ERROR_STOP
+        MACMANAGER_OPERATION_HISTORY_TODAY_AUTO_STOP_DOWN_TIME
+        MACMANAGER_OPERATION_HISTORY_TODAY_ALARM_STOP
+        MACMANAGER_OPERATION_HISTORY_TODAY_EMERGENCY_STOP
+        MACMANAGER_OPERATION_HISTORY_TODAY_COOLANT
+        MACMANAGER_OPERATION_HISTORY_TODAY_AUTO_X
+        MACMANAGER_OPERATION_HISTORY_TODAY_NONE_AUTO
+        MACMANAGER_OPERATION_HISTORY_TODAY_TOTAL_OPERATION_TIME
+        MACMANAGER_OPERATION_HISTORY_TODAY_TOTAL_DOWN_TIME
+        MACMANAGER_OPERATION_HISTORY_TODAY_HAND
+        MACMANAGER_OPERATION_HISTORY_TODAY_ZERO_TO_ONE_HUNDREDR_PERCENT_EXCLUDING_WARNING_STOP
+        MACMANAGER_OPERATION_HISTORY_PREVIOUS_DAY_ACTUAL_CUTTING
+        MACMANAGER_OPERATION_HISTORY_PREVIOUS_DAY_IDLE_RUNNING
+        MACMANAGER_OPERATION_HISTORY_PREVIOUS_DAY_PROJECTION_ERROR_STOP
+        MACMANAGER_OPERATION_HISTORY_PREVIOUS_DAY_AUTO_STOP_DOWN_TIME
+        MACMANAGER_OPERATION_HISTORY_PREVIOUS_DAY_ALARM_STOP
+        MACMANAGER_OPERATION_HISTORY_PREVIOUS_DAY_EMERGENCY_STOP
+        MACMANAGER_OPERATION_HISTORY_PREVIOUS_DAY_COOLANT
+        MACMANAGER_OPERATION_HISTORY_PREVIOUS_DAY_AUTO_X
+        MACMANAGER_OPERATION_HISTORY_PREVIOUS_DAY_NONE_AUTO
+        MACMANAGER_OPERATION_HISTORY_PREVIOUS_DAY_TOTAL_OPERATION_TIME
+        MACMANAGER_OPERATION_HISTORY_PREVIOUS_DAY_TOTAL_DOWN_TIME
+        MACMANAGER_OPERATION_HISTORY_PREVIOUS_DAY_HAND
+        MACMANAGER_OPERATION_HISTORY_PREVIOUS_DAY_ZERO_TO_ONE_HUNDREDR_PERCENT_EXCLUDING_WARNING_STOP
     End Enum
 End Namespace
