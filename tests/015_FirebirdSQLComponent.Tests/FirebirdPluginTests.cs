@@ -59,7 +59,7 @@ namespace FirebirdSQLComponent.Tests
         {
             var config = new DeviceConfig();
             var firebird = new FirebirdSQLConfig(ref config) { ServerName = "127.0.0.1", DatabaseName = database, UserName = "SYSDBA", Password = password };
-            firebird.PollTimers.PollSpeed = 100;
+            firebird.PollTimers.PollSpeed = 1;
             firebird.ConnectionStatusConfiguration.EnableErrorResponse = true;
             firebird.ConnectionStatusConfiguration.StartErrorResponse = "database error";
             SetTag(firebird.TagConfiguration[0], "SELECT STATUS FROM MACHINE", "Status \\Value");

@@ -26,15 +26,16 @@ namespace PredatorCNCServicePluginsStandard.Tests
         }
 
         [Fact]
-        public void PollSpeedFallsBackToItsDefaultOutsideItsRange()
+        public void PollSpeedIsInSecondsAndFallsBackToItsDefaultOutsideItsRange()
         {
             var config = new DeviceConfig();
             var poll = new PollSpeedConfig(ref config);
-            Assert.Equal(1000, poll.GetPollPreferenceInMilliseconds());
-            poll.PollSpeed = 250;
-            Assert.Equal(250, poll.GetPollPreferenceInMilliseconds());
-            config["PollSpeed"] = "5";
-            Assert.Equal(1000, poll.GetPollPreferenceInMilliseconds());
+            Assert.Equal(30000u, poll.GetPollPreferenceInMilliseconds());
+            poll.PollSpeed = 2;
+            Assert.Equal("2", config["PollSpeed"]);
+            Assert.Equal(2000u, poll.GetPollPreferenceInMilliseconds());
+            config["PollSpeed"] = "0";
+            Assert.Equal(30000u, poll.GetPollPreferenceInMilliseconds());
         }
     }
 }

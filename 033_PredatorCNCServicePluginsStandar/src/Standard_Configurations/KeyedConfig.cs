@@ -19,7 +19,5 @@ namespace Predator.CNCService.Plugins.Standard_Configurations
         protected void SetString(string key, string value) { m_InternalConfig.SetString(key, value ?? string.Empty); }
         protected uint GetUInt(string key, uint defaultValue, uint maximum = uint.MaxValue) { return m_InternalConfig.GetUInt(key, defaultValue, 0, maximum); }
         protected void SetUInt(string key, uint value) { m_InternalConfig.SetUInt(key, value); }
-        protected int GetInt(string key, int defaultValue, int minimum, int maximum) { return m_InternalConfig.GetInt(key, defaultValue, minimum, maximum); }
-        protected void SetInt(string key, int value) { m_InternalConfig.SetInt(key, value); }
     }
 }

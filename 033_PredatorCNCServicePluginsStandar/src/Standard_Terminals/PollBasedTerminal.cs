@@ -20,7 +20,7 @@ namespace Predator.CNCService.Plugins.Standard_Terminals
         }
 
         /// <summary>Milliseconds between the end of one poll and the start of the next.</summary>
-        public int PollTimeoutInMilliSeconds { get; set; }
+        public uint PollTimeoutInMilliSeconds { get; set; }
 
         public bool Enterprise { get; set; }
 
@@ -108,7 +108,7 @@ namespace Predator.CNCService.Plugins.Standard_Terminals
                     OnLogError("Exception while polling: {0}", ex.ToString());
                 }
             }
-            while (!stop.WaitOne(Math.Max(1, PollTimeoutInMilliSeconds)));
+            while (!stop.WaitOne((int)Math.Min(Math.Max(1u, PollTimeoutInMilliSeconds), int.MaxValue)));
         }
 
         /// <summary>Sends a message to the host; null or empty messages are skipped.</summary>
