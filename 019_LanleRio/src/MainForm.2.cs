@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Configuration;
 using System.Globalization;
 using System.IO;
 using System.IO.Ports;
@@ -11,7 +12,6 @@ using System.Windows.Forms.DataVisualization.Charting;
 using System.Xml.Serialization;
 using Microsoft.Win32;
 using Lorvelio.CLDATAPI.DataAPI;
-using Lorvelio.Scout;
 using OfficeOpenXml;
 using OfficeOpenXml.Drawing.Chart;
 using System.Reflection;
@@ -362,7 +362,7 @@ namespace LanleRio
             }
             else
             {
-                text2 = @"C:\Users\testuser\Desktop\TURNING.MIN";
+                text2 = ConfigurationManager.AppSettings["G50ProgramFile"] ?? @"C:\Users\testuser\Desktop\TURNING.MIN";
             }
 
             // GetCurrentProgram returns an empty string when the API call fails, so a failure and
@@ -1076,6 +1076,41 @@ namespace LanleRio
             }
             
             return true;
+        }
+
+        /// <summary>
+        /// Writes the force vs RPM curve to "fileName-number.xlsx" in filePath: a sheet with the points and a
+        /// line chart of them.
+        /// </summary>
+        private bool CreateExcelFile(string filePath, string fileName, int number)
+        {
+            try
+            {
+                using (ExcelPackage package = new ExcelPackage(new FileInfo(Path.Combine(filePath, fileName + "-" + number + ".xlsx"))))
+                {
+                    ExcelWorksheet sheet = package.Workbook.Worksheets.Add(fileName);
+                    sheet.Cells[1, 1].Value = "RPM";
+                    sheet.Cells[1, 2].Value = forceRpmChartControl.ChartAreas[0].AxisY.Title;
+                    int row = 1;
+                    foreach (DataPoint point in forceRpmChartControl.Series[0].Points)
+                    {
+                        row++;
+                        sheet.Cells[row, 1].Value = point.XValue;
+                        sheet.Cells[row, 2].Value = point.YValues[0];
+                    }
+
+                    ExcelChart chart = sheet.Drawings.AddChart("GripForce", eChartType.XYScatterLines);
+                    chart.Series.Add(sheet.Cells[2, 2, row, 2], sheet.Cells[2, 1, row, 1]);
+                    chart.SetPosition(1, 0, 3, 0);
+                    package.Save();
+                }
+
+                return true;
+            }
+            catch (Exception)
+            {
+                return false;
+            }
         }
         #endregion
 

@@ -315,7 +315,7 @@ namespace LanleRio
             this.gear2minRPMleftTextBox.Text = this.settings.Gear2leftMinRPM.ToString();
             this.gear3minRPMleftTextBox.Text = this.settings.Gear3leftMinRPM.ToString();
             this.gear4minRPMleftTextBox.Text = this.settings.Gear4leftMinRPM.ToString();
-            this.rightSubSpindeMaxRPMtextBox.Text = this.settings.LeftMainSpindleMaxRPM.ToString();
+            this.rightSubSpindeMaxRPMtextBox.Text = this.settings.RightSubSpindleMaxRPM.ToString();
             this.gear1maxRPMrightTextBox.Text = this.settings.Gear1rightMaxRPM.ToString();
             this.gear2maxRPMrightTextBox.Text = this.settings.Gear2rightMaxRPM.ToString();
             this.gear3maxRPMrightTextBox.Text = this.settings.Gear3rightMaxRPM.ToString();
@@ -1004,7 +1004,7 @@ namespace LanleRio
             // In lathe mode the machine's spindle rate overwrites the RPM taken from the sensor's
             // A-mode line. The subsystem is set first so the read targets the selected side. Each
             // tick can block for about 1.1 s while the spindle is stopped.
-            if (this.appMode == AppMode.Lathe)
+            if (this.appMode == AppMode.OSPmode)
             {
                 // The return value is ignored, so a failed subsystem switch still goes on to read
                 // RPM.

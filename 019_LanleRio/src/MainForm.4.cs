@@ -649,7 +649,7 @@ namespace LanleRio
         {
             // The controller API is released and the serial port emptied and closed before the
             // close may be cancelled below.
-            if (appMode == ApplicationMode.machine)
+            if (appMode == AppMode.OSPmode)
             {
                 DisposeOSPapi();
             }
@@ -805,7 +805,7 @@ namespace LanleRio
                 // On the machine, the generated program counts as ready only if the controller
                 // reports it as selected, and any error from that query disables starting. Away
                 // from the machine, the file's presence in defaultProgramPath is enough.
-                if (appMode == ApplicationMode.machine)
+                if (appMode == AppMode.OSPmode)
                 {
                     try
                     {
@@ -887,7 +887,7 @@ namespace LanleRio
         {
             // The maximum is sent to the controller only in machine mode. Otherwise the button
             // does nothing.
-            if (appMode == ApplicationMode.machine)
+            if (appMode == AppMode.OSPmode)
             {
                 SetG50(useValuesMaxRPMtextBox.Text);
             }

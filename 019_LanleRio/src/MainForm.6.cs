@@ -379,7 +379,7 @@ namespace LanleRio
                                 // the next pass of the loop generates the file again.
                                 if (validProgram)
                                 {
-                                    if (appMode == WorkingMode.liveData) // CNC connected data collection (Auto. Test || Manual Test)
+                                    if (appMode == AppMode.OSPmode) // CNC connected data collection (Auto. Test || Manual Test)
                                     {
                                         try
                                         {
@@ -488,7 +488,7 @@ namespace LanleRio
                                 // An interval of 0 lets the chart choose the Y grid spacing again.
                                 forceTimeChartControl.ChartAreas[0].AxisY.Interval = 0d;
 
-                                if (appMode == WorkingMode.liveData)
+                                if (appMode == AppMode.OSPmode)
                                 {
 
                                     // Retrieve Sub. No.
@@ -534,7 +534,7 @@ namespace LanleRio
 
                     case AutomaticTestStatus.collectingData:
                         {
-                            if (appMode == WorkingMode.liveData)  // COLLECTING DATA FROM CNC
+                            if (appMode == AppMode.OSPmode)  // COLLECTING DATA FROM CNC
                             {
                                 // The whole body runs on the UI thread, including its sleeps. One
                                 // pass holds the UI for about 0.5 s, or about 1 s when a point is

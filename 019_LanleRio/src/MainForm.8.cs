@@ -18,14 +18,14 @@ namespace LanleRio
             /// Members take integer values by position, so inserting or reordering them changes any
             /// value stored or compared as a number.
             /// </summary>
-            done, starting, readyForDataCollection, preparingMachine, machineReady, collectingData, processData, createExcelFile, canceled, idle, abort
+            done, starting, readyForDataCollection, preparingMachine, machineReady, collectingData, processData, createExcelFile, canceled, idle, abort, none
         }
         ///<summary>
         /// Manual Testing State Machine
         ///</summary>
         public enum ManualTestStatus
         {
-            done, starting, waitForAutoStart, restart, stop, readyForDataCollection, collectingData, processData, createExcelFile, canceled, idle, abort
+            done, starting, waitForAutoStart, restart, stop, readyForDataCollection, collectingData, processData, createExcelFile, canceled, idle, abort, none
         }
         /// <summary>
         ///  Unit Selection
@@ -33,17 +33,6 @@ namespace LanleRio
         public enum Units
         {
             N, kgf, lbf, none
-        }
-        public enum MachineType
-        {
-            lathe, mill, lathe1T1SP, lathe1T2SP, lathe2SP, lathe2T1SP, lathe2T2SP, lathe3T2SP, none
-        }
-        public enum AppMode
-        {
-            /// <summary>
-            /// CNCmode runs on the machine's control through the Lorvelio API; PCmode runs on a PC.
-            /// </summary>
-            CNCmode, PCmode
         }
         /// <summary>
         /// Language Selection

@@ -1,6 +1,7 @@
 using Lorvelio.CLCMDAPI;
 using System;
 using System.Collections.Generic;
+using System.ComponentModel;
 using System.Data;
 using System.Drawing;
 using System.Linq;
@@ -13,12 +14,144 @@ using MathNet.Numerics.LinearAlgebra.Double;
 using MathNet.Numerics.LinearAlgebra.Factorization;
 using System.Windows.Forms.DataVisualization.Charting;
 using System.IO.Ports;
+using System.Configuration;
+using System.Diagnostics;
+using System.Globalization;
+using System.Threading;
+using CLDATAPI = Lorvelio.CLDATAPI.DataAPI;
+using CMDATAPI = Lorvelio.CMDATAPI.DataAPI;
 
 
 namespace LanleRio 
 {
     public partial class MainForm : Form
     {
+        private readonly ResourceManager rm = new ResourceManager("LanleRio.Strings", typeof(MainForm).Assembly);
+        private readonly SettingsManager settings = new SettingsManager(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LanleRioSettings.xml"));
+        private readonly NumberFormatInfo numberFormatInfo = CultureInfo.CurrentCulture.NumberFormat;
+        private readonly List<string> sensorOutputStrings = new List<string>();
+        private readonly Stopwatch sensorLinkStopWatch = new Stopwatch();
+        private readonly Stopwatch autoStartStopWatch = new Stopwatch();
+        private readonly Stopwatch autoStopStopWatch = new Stopwatch();
+        private readonly string forceTestProgramName = "GRIPFORCE.MIN";
+        private readonly int unitPrecision = 1;
+        private readonly bool sensorSimulation = false;
+        private readonly bool outputExtraDebugInfo = false;
+
+        private CLDATAPI.CMachine lorvelioLatheMachine;
+        private CLDATAPI.CProgram lorvelioLatheProgram;
+        private CLDATAPI.CSpec lorvelioLatheSpecs;
+        private CLDATAPI.CSpindle lorvelioLatheCSpindle;
+        private CLDATAPI.CIO lorvelioLatheIO;
+        private Lorvelio.CLCMDAPI.CommandAPI.CProgram lorvelioCommandLatheProgram;
+        private CMDATAPI.CMachine objMillMachine;
+        private CMDATAPI.CProgram lorvelioMillProgram;
+        private CMDATAPI.CSpec lorvelioMillSpecs;
+        private MachineType Machine = MachineType.none;
+        private AppMode appMode = AppMode.OSPmode;
+        private string machineName = string.Empty;
+        private string serialNumber = string.Empty;
+        private string defaultProgramPath = string.Empty;
+        private string logFileName;
+        private string prevLogLine = string.Empty;
+
+        private LinkStatus LinkAction = LinkStatus.notConnected;
+        private ManualTestStatus ManualTestAction = ManualTestStatus.none;
+        private AutomaticTestStatus automaticTestAction = AutomaticTestStatus.none;
+        private Thread automaticTestThread;
+        private Thread manualTestThread;
+        private bool stopAutomaticTestThread;
+        private bool stopManualTestThread;
+        private BackgroundWorker sensorConnectionWorker;
+        private SensorDiscovery sensorDiscoveryForm;
+        private string serialDataIn = string.Empty;
+        private double realtimeGripForce;
+        private int realtimeRPM;
+        private Units PrevSystemUnits = Units.none;
+        private int connectionCounter;
+        private int sensorAliveCounter;
+        private int changeUnitCounter;
+        private int sensorResetCounter;
+        private bool unitChangeSuccesfull;
+        private bool sensorResetSuccesfull;
+        private bool canConnect;
+        private bool canConnectDisconnect = true;
+        private bool enableTabChange = true;
+        private bool runSimulatedTest;
+        private int simDataIndex;
+        private int counter;
+        private int prevBlockNumber;
+        private bool allowCallouts;
+        private CalloutAnnotation forceRpmCallout;
+        private CalloutAnnotation forceTimeCallout;
+        private CalloutAnnotation rpmTimeCallout;
+        private Series dataPointSerie;
+        private Series forceTimeSerie;
+        private Series rpmTimeSerie;
+
+        public MainForm()
+        {
+            InitializeComponent();
+
+            // Values for a first start, before a settings file exists.
+            settings.FirstRun = true;
+            settings.SensorUnits = Units.N;
+            settings.MainFormWidth = 1024;
+            settings.MainFormHeight = 768;
+            settings.LeftGearNum = 1;
+            settings.RightGearNum = 1;
+            settings.AutomaticTestMaxRPM = 3000;
+            settings.AutomaticTestMinRPM = 500;
+            settings.AutomaticTestStepsRPM = 250;
+            settings.AutomaticTestDwellRPM = 5;
+            settings.LeftSpindleSelected = true;
+            settings.ExcelFileName = "GripForce";
+            settings.ExcelFilePath = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments);
+            settings.LogFileName = "LanleRio";
+            settings.LogFilePath = settings.ExcelFilePath;
+            settings.SamplingInterval = 100;
+            settings.ComPortName = string.Empty;
+            settings.LoadSettings();
+            logFileName = Path.ChangeExtension(Path.Combine(settings.LogFilePath, settings.LogFileName), "txt");
+
+            // Without the controller API (or its licence) the program runs on this PC and writes its
+            // program to the folder that the ProgramPath setting names.
+            if (!PrepareAPI())
+            {
+                appMode = AppMode.PCmode;
+            }
+
+            if (appMode == AppMode.PCmode)
+            {
+                defaultProgramPath = ConfigurationManager.AppSettings["ProgramPath"] ?? AppDomain.CurrentDomain.BaseDirectory;
+            }
+
+            CustomInitialize();
+            forceRpmChartControl.MouseWheel += ForceRpmChartControl_MouseWheel;
+        }
+
+        /// <summary>
+        /// The automatic test's state. Its thread ends once a phase sets idle, so preparing the machine and
+        /// collecting data each start a new pass of it when none is running.
+        /// </summary>
+        private AutomaticTestStatus AutomaticTestAction
+        {
+            get
+            {
+                return automaticTestAction;
+            }
+
+            set
+            {
+                automaticTestAction = value;
+                if ((value == AutomaticTestStatus.preparingMachine || value == AutomaticTestStatus.readyForDataCollection) && automaticTestThread?.IsAlive != true)
+                {
+                    automaticTestThread = new Thread(AutomaticTestThread) { Name = "AutomaticTestThread", IsBackground = false };
+                    automaticTestThread.Start();
+                }
+            }
+        }
+
         /// <summary>
         /// after mainform is initialized, setup the controls and charts
         /// </summary>

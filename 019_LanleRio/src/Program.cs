@@ -22,12 +22,29 @@ namespace LanleRio
             // Only one instance runs: Nice is true only when this process newly created, and so
             // owns, the mutex named after the product.
             Mutex mu = new Mutex(true, Application.ProductName, out Nice);
+            // Mono does not share named mutexes between processes: there a lock on a file named after the
+            // product tells a second launch that a copy runs.
+            FileStream monoLock = null;
+            if (Nice && Type.GetType("Mono.Runtime") != null)
+            {
+                try
+                {
+                    monoLock = new FileStream(Path.Combine(Path.GetTempPath(), Application.ProductName + ".lock"), FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.ReadWrite);
+                    monoLock.Lock(0, 1);
+                }
+                catch (IOException)
+                {
+                    Nice = false;
+                }
+            }
+
             if (Nice)
             {
                 try
                 {
                     Application.Run(new MainForm());
                     mu.ReleaseMutex();
+                    GC.KeepAlive(monoLock);
                 }
                 catch (Exception ex)
                 {
