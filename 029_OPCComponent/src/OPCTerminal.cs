@@ -139,9 +139,8 @@ namespace OPCComponent
 
             foreach (TagEntryConfig tagConfig in m_Configuration.TagConfiguration.Entries)
             {
-                // Index 11 and up is flagged here, while ProcessTagRequests stops at list position
-                // 10, so the two checks use different numbering.
-                if (tagConfig.Index >= 11u && tagConfig.Enabled)
+                // Index 10 and up, the tags ProcessTagRequests leaves unread.
+                if (tagConfig.Index >= 10u && tagConfig.Enabled)
                 {
                     string errorFormat = "Enterprise feature enabled on non-enterprise install: Tag: '{0}' - {1}";
                     OnLogError(errorFormat, tagConfig.Index, tagConfig.Tag);
