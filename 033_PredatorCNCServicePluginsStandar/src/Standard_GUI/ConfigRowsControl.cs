@@ -54,7 +54,7 @@ namespace Predator.CNCService.Plugins.Standard_GUI
         /// Adds a row for <paramref name="source"/>: a check box bound to its bool property
         /// <paramref name="enabledProperty"/> (a plain label when null), then an editor per property.
         /// </summary>
-        protected void AddRow(string label, object source, string enabledProperty, params string[] properties)
+        protected Control AddRow(string label, object source, string enabledProperty, params string[] properties)
         {
             List<Control> editors = properties.Select(p => Editor(source, p)).ToList();
             Control first;
@@ -76,6 +76,28 @@ namespace Predator.CNCService.Plugins.Standard_GUI
                 first = check;
             }
             AddCells(new[] { first }.Concat(editors).ToArray());
+            return first;
+        }
+
+        /// <summary>Whether the panel's Show&lt;name&gt; property, if it has one, lets the row show.</summary>
+        protected bool Shown(string name)
+        {
+            PropertyInfo show = GetType().GetProperty("Show" + name);
+            return show == null || (bool)show.GetValue(this, null);
+        }
+
+        /// <summary>A panel's own editor for a property (e.g. a list to choose from); null for the standard one.</summary>
+        protected virtual Control CreateEditor(object source, string property)
+        {
+            return null;
+        }
+
+        /// <summary>A drop-down list of <paramref name="items"/> whose text is the value.</summary>
+        protected static ComboBox ChoiceBox(IEnumerable<string> items)
+        {
+            var box = new ComboBox { Dock = DockStyle.Fill };
+            box.Items.AddRange(items.Cast<object>().ToArray());
+            return box;
         }
 
         protected void EndRows()
@@ -100,9 +122,15 @@ namespace Predator.CNCService.Plugins.Standard_GUI
         {
             Type type = source.GetType().GetProperty(property).PropertyType;
             object value = Read(source, property);
-            Control editor;
+            Control editor = CreateEditor(source, property);
             string boundProperty;
-            if (type == typeof(string))
+            if (editor != null)
+            {
+                editor.Text = (string)value;
+                editor.TextChanged += (s, e) => OnSettingsChanged();
+                boundProperty = "Text";
+            }
+            else if (type == typeof(string))
             {
                 var box = new HighlightTextBox { Dock = DockStyle.Fill, Text = (string)value };
                 box.HighlightTexts.AddRange(TemplateHighlights);
