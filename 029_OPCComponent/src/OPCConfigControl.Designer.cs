@@ -113,7 +113,7 @@ namespace OPCComponent
             this.OPCTableLayoutPanel.ColumnStyles.Add(new System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 25F));
             this.OPCTableLayoutPanel.ColumnStyles.Add(new System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50F));
             this.OPCTableLayoutPanel.Controls.Add(this.MachineURLLabel, 0, 1);
-            this.OPCTableLayoutPanel.Controls.Add(this.OPCConnectionMachineStatusControl, 1, 4);
+            this.OPCTableLayoutPanel.Controls.Add(this.OPCConnectionMachineStatusControl, 0, 4);
             this.OPCTableLayoutPanel.Controls.Add(this.MachineURLTextBox, 1, 1);
             this.OPCTableLayoutPanel.Controls.Add(this.OPCPollTimersControl, 0, 2);
             this.OPCTableLayoutPanel.Dock = System.Windows.Forms.DockStyle.Fill;

@@ -139,6 +139,7 @@ namespace OPCComponent.Tests
                 Assert.True(configControl.LoadConfiguration(settings, false));
                 TabControl tabs = Descendants((Control)configControl).OfType<TabControl>().Single();
                 Assert.Equal(new[] { "Connection", "Tag 1 - 10" }, tabs.TabPages.Cast<TabPage>().Select(p => p.Text));
+                Assert.True(Descendants((Control)configControl).OfType<ConnectionMachineStatusControl>().Single().Height > 100);
                 Assert.Equal(0, changes);
 
                 Descendants((Control)configControl).OfType<PingAddressBox>().Single().Text = "Other.OPCServer.2";
