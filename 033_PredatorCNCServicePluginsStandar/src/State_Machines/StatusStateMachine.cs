@@ -43,7 +43,7 @@ namespace Predator.CNCService.Plugins.State_Machines
         public Dictionary<MachineState, string> StateEndResponses { get; set; }
         public MachineState CurrentState { get; private set; }
         public MachineState PreviousState { get; private set; }
-        public IAlarm CurrentAlarm { get; private set; }
+        private IAlarm CurrentAlarm { get; set; }
 
         public string ChangeStateTo(MachineState state)
         {

@@ -35,7 +35,7 @@ namespace Predator.CNCService.Plugins.State_Machines
         public string ValueToMatch { get; set; }
         public string EmptyOutputTemplate { get; set; }
         public ScaledValueSupportType ScaledValueSupport { get; set; }
-        public string CurrentValue { get; private set; }
+        private string CurrentValue { get; set; }
 
         public string ChangeStateTo(string value)
         {
