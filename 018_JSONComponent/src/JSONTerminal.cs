@@ -109,6 +109,7 @@ namespace JSONComponent
             // The tag limit depends on isEnterprise(), which is passed to the protocol here and
             // fixed until settings are loaded again.
             this.PollTimeoutInMilliSeconds = m_Configuration.GetUInt("PollSpeed", 60u) * 1000u;
+            m_Protocol.SetParentTerminal(this);
             return m_Protocol.SetConfiguration(machineConfig, isEnterprise());
         }
 
