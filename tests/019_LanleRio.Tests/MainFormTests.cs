@@ -225,6 +225,8 @@ namespace LanleRio.Tests
         {
             Open();
             Set("Machine", Enum.Parse(typeof(MainForm.MachineType), "lathe1T2SP"));
+            Settings.RightSubSpindleMaxRPM = 4000;
+            Type("automaticTestMaxRpmTextBox", "1400");
             Get<RadioButton>("rigthSpindleRadioButton").Checked = true;
             Settings.RightGearNum = 2;
             Settings.Gear1rightMinRPM = 0;
