@@ -28,6 +28,12 @@ namespace Predator.CNCService.Plugins.State_Machines
         public int Maximum { get; set; }
         public ScaledValueSupportType ScaledValueSupport { get; set; }
 
+        /// <summary>Enabled with a text to send.</summary>
+        public bool ShouldBeProcessed
+        {
+            get { return Enabled && !string.IsNullOrEmpty(Template); }
+        }
+
         public string ChangeStateTo(double value)
         {
             if (!Enabled)

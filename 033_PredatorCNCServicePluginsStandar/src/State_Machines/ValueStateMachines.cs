@@ -67,6 +67,12 @@ namespace Predator.CNCService.Plugins.State_Machines
         public DeltaSupportType DeltaSupport { get; set; }
         public ScaledValueSupportType ScaledValueSupport { get; set; }
 
+        /// <summary>Enabled with a text to send.</summary>
+        public bool ShouldBeProcessed
+        {
+            get { return Enabled && (!string.IsNullOrEmpty(StartTemplate) || !string.IsNullOrEmpty(EndTemplate)); }
+        }
+
         public string ChangeStateTo(string value)
         {
             value = value ?? string.Empty;

@@ -32,6 +32,25 @@ namespace Predator.GUI
 
         public event PropertyChangedEventHandler PropertyChanged;
 
+        /// <summary>Kept for designers that size the host's box (a UserControl there); a text box ignores it.</summary>
+        public AutoSizeMode AutoSizeMode { get; set; }
+
+        private UserControl m_AsUserControl;
+
+        /// <summary>
+        /// The host's box is a UserControl and 020 reaches its TextChanged through that type: the UserControl
+        /// returned here takes the box's text on every change, so its TextChanged follows the box's.
+        /// </summary>
+        public static explicit operator UserControl(HighlightTextBox box)
+        {
+            if (box.m_AsUserControl == null)
+            {
+                box.m_AsUserControl = new UserControl();
+                box.TextChanged += (sender, e) => box.m_AsUserControl.Text = box.Text;
+            }
+            return box.m_AsUserControl;
+        }
+
         protected override void OnTextChanged(EventArgs e)
         {
             base.OnTextChanged(e);
