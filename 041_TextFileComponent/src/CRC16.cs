@@ -34,6 +34,7 @@ namespace TextFileComponent {
                } else {
                   value >>= 1;
                }
+               temp >>= 1;
             }
             table[i] = value;
          }
