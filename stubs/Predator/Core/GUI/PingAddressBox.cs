@@ -35,6 +35,12 @@ namespace Predator.GUI
         public bool DoHttp { get; set; }
         public bool DoFileSystem { get; set; }
 
+        public AutoSizeMode AutoSizeMode
+        {
+            get { return GetAutoSizeMode(); }
+            set { SetAutoSizeMode(value); }
+        }
+
         protected override void OnTextChanged(EventArgs e)
         {
             base.OnTextChanged(e);
