@@ -1,6 +1,7 @@
 // Stand-in for the monitoring host's device settings store (the host is not part of this repository).
 using System;
 using System.Collections.Generic;
+using System.Collections.ObjectModel;
 using System.Globalization;
 using System.Linq;
 using System.Text;
@@ -45,9 +46,36 @@ namespace Predator.CNCService.Plugins
             set { m_Entries[key] = value; }
         }
 
-        public IEnumerable<string> Keys
+        /// <summary>The stored keys. Adding a key stores it with an empty value; removing one removes its value.</summary>
+        public ICollection<string> Keys
         {
-            get { return m_Entries.Keys.ToList(); }
+            get { return new KeyCollection(m_Entries); }
+        }
+
+        private sealed class KeyCollection : Collection<string>
+        {
+            private readonly Dictionary<string, string> m_Entries;
+
+            public KeyCollection(Dictionary<string, string> entries)
+                : base(entries.Keys.ToList())
+            {
+                m_Entries = entries;
+            }
+
+            protected override void InsertItem(int index, string key)
+            {
+                if (!m_Entries.ContainsKey(key))
+                {
+                    m_Entries[key] = string.Empty;
+                    base.InsertItem(index, key);
+                }
+            }
+
+            protected override void RemoveItem(int index)
+            {
+                m_Entries.Remove(this[index]);
+                base.RemoveItem(index);
+            }
         }
 
         public string GetString(string key, string defaultValue)
