@@ -60,7 +60,7 @@ namespace CincinnatiLaserComponent
 
         public bool IsSettingsValid()
         {
-            return false;
+            return true;
         }
 
         public event System.EventHandler SettingsChanged;
