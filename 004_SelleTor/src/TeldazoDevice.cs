@@ -10,8 +10,7 @@ namespace SelleTor
     public class TeldazoDevice
     {
         /// <summary>
-        /// Only ever set to true by GetXMLContent and never cleared, so once one download succeeds
-        /// it stays true even after later failures.
+        /// Set by GetXMLContent: true after a download succeeds, false once all three attempts fail.
         /// </summary>
         public bool isConnected
         {
@@ -98,6 +97,7 @@ namespace SelleTor
 
             // Reached after three failed attempts; the parser still holds whatever was loaded
             // before.
+            this.m_IsConnected = false;
             return false;
         }
 
