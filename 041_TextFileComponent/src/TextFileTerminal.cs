@@ -217,8 +217,8 @@ namespace TextFileComponent
             }
             foreach (RegexEntryConfig tagConfig in m_Configuration.RegexConfiguration.Entries)
             {
-                // Tag entries are checked here by their Index, from 11 upward.
-                if(tagConfig.Index >=11 && tagConfig.Enabled)
+                // Tag entries are checked here by their Index, from 10 (the 11th tag) upward.
+                if(tagConfig.Index >=10 && tagConfig.Enabled)
                 {
                     OnLogError("Enterprise feature enabled on non-enterprise install: Tag: '{0}' - {1}", tagConfig.Index,
                                tagConfig.Regex);

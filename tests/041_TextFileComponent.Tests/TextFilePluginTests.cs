@@ -1,0 +1,221 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Threading;
+using System.Windows.Forms;
+using Predator.CNCService.Plugins;
+using Predator.CNCService.Plugins.Standard_GUI;
+using Predator.GUI;
+using TextFileComponent.Configuration;
+using Xunit;
+
+namespace TextFileComponent.Tests
+{
+    public class TextFilePluginTests : IDisposable
+    {
+        private readonly IPluginFactory m_Factory = new PluginFactory();
+        private readonly string m_Folder = Path.Combine(Path.GetTempPath(), "tf041-" + Guid.NewGuid().ToString("N"));
+
+        public TextFilePluginTests()
+        {
+            Directory.CreateDirectory(m_Folder);
+        }
+
+        public void Dispose()
+        {
+            Directory.Delete(m_Folder, true);
+        }
+
+        /// <summary>Settings reading <paramref name="address"/> every second: two tags, one threshold.</summary>
+        private static DeviceConfig Settings(string address)
+        {
+            var config = new DeviceConfig();
+            var textFile = new TextFileConfig(config) { Address = address };
+            textFile.PollTimers.PollSpeed = 1;
+            SetTag(textFile.RegexConfiguration[0], @"PROGRAM (START|END) (\w+)", @"Program \Value2 \Value1");
+            SetTag(textFile.RegexConfiguration[1], @"ALARM (\d+)", @"Alarm \Value1");
+            textFile.RegexThresholdConfiguration[0].Enabled = true;
+            textFile.RegexThresholdConfiguration[0].Regex = @"LOAD (\S+)";
+            textFile.RegexThresholdConfiguration[0].Output = @"Load \Value";
+            return config;
+        }
+
+        private static void SetTag(RegexEntryConfig tag, string regex, string output)
+        {
+            tag.Enabled = true;
+            tag.Regex = regex;
+            tag.Output = output;
+        }
+
+        private sealed class Run : IDisposable
+        {
+            public readonly List<string> Messages = new List<string>();
+            public readonly List<string> Errors = new List<string>();
+            private readonly ITerminal m_Terminal;
+
+            public Run(IPluginFactory factory, DeviceConfig settings, bool enterprise)
+            {
+                m_Terminal = factory.GetTerminal();
+                m_Terminal.Enterprise = enterprise;
+                m_Terminal.MessageReceived += (s, e) => { lock (Messages) Messages.Add(e.Message); };
+                m_Terminal.LogError += (s, e) => { lock (Errors) Errors.Add(e.Message); };
+                Assert.True(m_Terminal.LoadSettings(settings));
+                Assert.True(m_Terminal.Connect());
+            }
+
+            /// <summary>The messages once <paramref name="count"/> have come (5 s at most) and one more poll has passed.</summary>
+            public List<string> WaitFor(int count)
+            {
+                SpinWait.SpinUntil(() => { lock (Messages) return Messages.Count >= count; }, 5000);
+                Thread.Sleep(1500);
+                lock (Messages) return Messages.ToList();
+            }
+
+            public void Dispose()
+            {
+                Assert.True(m_Terminal.Disconnect());
+            }
+        }
+
+        [Fact]
+        public void PollSendsTagAndThresholdMessagesForNewLinesOnly()
+        {
+            string log = Path.Combine(m_Folder, "machine-" + DateTime.Now.ToString("yyyyMMdd") + ".log");
+            File.WriteAllText(log, "PROGRAM START O1\nLOAD 40\nALARM 7\n");
+            using (var run = new Run(m_Factory, Settings(Path.Combine(m_Folder, @"machine-\LongYear\LongMonth\LongDay.log")), true))
+            {
+                Assert.Equal(new[] { "Program O1 START", "Alarm 7", "Load 40" }, run.WaitFor(3));
+
+                File.AppendAllText(log, "PROGRAM END O1\nLOAD 80\n");
+                Assert.Equal(new[] { "Program O1 START", "Alarm 7", "Load 40", "Program O1 END", "Load 80" }, run.WaitFor(5));
+                Assert.Empty(run.Errors);
+            }
+        }
+
+        [Fact]
+        public void ReadFromEndOnStartSkipsTheLinesAlreadyThere()
+        {
+            string log = Path.Combine(m_Folder, "machine.log");
+            File.WriteAllText(log, "PROGRAM START O1\n");
+            DeviceConfig settings = Settings(log);
+            new TextFileConfig(settings).ReadFromEndOnStart = true;
+            using (var run = new Run(m_Factory, settings, true))
+            {
+                Thread.Sleep(1500);
+                File.AppendAllText(log, "ALARM 9\n");
+                Assert.Equal(new[] { "Alarm 9" }, run.WaitFor(1));
+            }
+        }
+
+        [Fact]
+        public void NonEnterpriseUsesTheFirstTenTagsAndNoThresholds()
+        {
+            string log = Path.Combine(m_Folder, "machine.log");
+            File.WriteAllText(log, "PROGRAM START O1\nLOAD 40\nSPARE 3\n");
+            DeviceConfig settings = Settings(log);
+            SetTag(new TextFileConfig(settings).RegexConfiguration[10], @"SPARE (\d)", @"Spare \Value1");
+            using (var run = new Run(m_Factory, settings, false))
+            {
+                Assert.Equal(new[] { "Program O1 START" }, run.WaitFor(2));
+                Assert.Equal(2, run.Errors.Count(e => e.StartsWith("Enterprise feature enabled on non-enterprise install")));
+            }
+        }
+
+        [Fact]
+        public void ThresholdTakesTheFirstGroupAndSkipsWhatIsNoNumber()
+        {
+            string log = Path.Combine(m_Folder, "machine.log");
+            File.WriteAllText(log, "LOAD 50\nLOAD high\nLOAD 52\nLOAD 70\n");
+            DeviceConfig settings = Settings(log);
+            new TextFileConfig(settings).RegexThresholdConfiguration[0].ThresholdDeltaPercent = 10;
+            using (var run = new Run(m_Factory, settings, true))
+            {
+                Assert.Equal(new[] { "Load 50", "Load 70" }, run.WaitFor(2));
+            }
+        }
+
+        [Fact]
+        public void RequesterResumesAtItsOffsetAndRereadsARewrittenSource()
+        {
+            string log = Path.Combine(m_Folder, "machine.log");
+            string day1 = string.Concat(Enumerable.Range(1, 12).Select(i => "2026-01-05 line " + i.ToString("00") + " of the log\n"));
+            File.WriteAllText(log, day1);
+            var requester = new FileRequester { ResourceLocation = new Uri(log).AbsoluteUri };
+            Assert.Equal(day1, requester.GetLatestContent());
+
+            File.AppendAllText(log, "appended\n");
+            Assert.Equal("appended\n", requester.GetLatestContent());
+
+            // Same length, other first 256 bytes: only the checksum tells the rewrite.
+            string day2 = (day1 + "appended\n").Replace("01-05", "01-06");
+            File.WriteAllText(log, day2);
+            Assert.Equal(day2, requester.GetLatestContent());
+
+            File.WriteAllText(log, "short\n");
+            Assert.Equal("short\n", requester.GetLatestContent());
+            Assert.Equal("", requester.GetLatestContent());
+        }
+
+        [Fact]
+        public void ConfigControlSavesEditsIncludingTheRegexTestDialog()
+        {
+            string log = Path.Combine(m_Folder, "machine.log");
+            DeviceConfig settings = Settings(log);
+            new TextFileConfig(settings).RegexConfiguration[0].Sample = "PROGRAM START O1";
+            IConfigControl configControl = m_Factory.GetConfigControl();
+            int changes = 0;
+            configControl.SettingsChanged += (s, e) => changes++;
+            string dialogResult = null;
+            using (var form = new Form { Size = new System.Drawing.Size(700, 600) })
+            {
+                form.Controls.Add((Control)configControl);
+                form.Show();
+                Assert.True(configControl.LoadConfiguration(settings, true));
+                TabControl tabs = Descendants((Control)configControl).OfType<TabControl>().Single();
+                Assert.Equal(11, tabs.TabPages.Count);
+                var address = Descendants(tabs.TabPages[0]).OfType<TextBox>().Single(t => t.Text == log);
+                address.Text = "/tmp/other.log";
+
+                tabs.SelectedIndex = 1;
+                Application.DoEvents();
+                var timer = new System.Windows.Forms.Timer { Interval = 200 };
+                timer.Tick += (s, e) =>
+                {
+                    timer.Stop();
+                    RegexTestForm dialog = Application.OpenForms.OfType<RegexTestForm>().Single();
+                    dialogResult = dialog.Pattern + "|" + dialog.Template + "|" + dialog.Sample;
+                    dialog.Template = @"\Value1 of \Value2";
+                    dialog.Sample = "PROGRAM END O2";
+                    dialog.DialogResult = DialogResult.OK;
+                };
+                timer.Start();
+                Descendants(tabs.SelectedTab).OfType<Button>().First(b => b.Name == "RegexTestButton1").PerformClick();
+
+                Assert.True(configControl.IsSettingsValid());
+                configControl.LoadConfiguration(settings, false);
+                Assert.Equal(2, tabs.TabPages.Count);
+            }
+            Assert.Equal(@"PROGRAM (START|END) (\w+)|Program \Value2 \Value1|PROGRAM START O1", dialogResult);
+            DeviceConfig saved = configControl.FinalConfiguration(settings);
+            Assert.Equal("/tmp/other.log", saved.GetString("IPAddress", null));
+            Assert.Equal(@"\Value1 of \Value2", saved.GetString("Output0", null));
+            Assert.Equal("PROGRAM END O2", saved.GetString("Sample0", null));
+            Assert.True(changes > 0);
+        }
+
+        [Fact]
+        public void FactoryDescribesThePlugin()
+        {
+            PluginInformation info = m_Factory.GetProtocolInformation();
+            Assert.Equal("Text File", info.Name);
+            Assert.Equal(ProtocolStyle.Collector, info.Style);
+            Assert.Equal(64, info.Icon.Width);
+        }
+
+        private static IEnumerable<Control> Descendants(Control control)
+        {
+            return control.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Descendants(c)));
+        }
+    }
+}
