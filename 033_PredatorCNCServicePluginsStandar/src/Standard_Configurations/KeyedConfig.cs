@@ -29,7 +29,8 @@ namespace Predator.CNCService.Plugins.Standard_Configurations
 
         protected bool Flag([CallerMemberName] string key = null) { return GetBool(key); }
         protected void Flag(bool value, [CallerMemberName] string key = null) { SetBool(key, value); }
-        protected string Text([CallerMemberName] string key = null) { return GetString(key); }
+        // key is an object so that Text(value) in a setter binds to the setter below, not to this getter.
+        protected string Text([CallerMemberName] object key = null) { return GetString((string)key); }
         protected void Text(string value, [CallerMemberName] string key = null) { SetString(key, value); }
 
         /// <summary>The keys of a section whose settable properties are named after their keys.</summary>
