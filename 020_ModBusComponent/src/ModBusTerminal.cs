@@ -189,8 +189,8 @@ namespace ModBusComponent
 
         /// <summary>
         /// Logs each enabled entry whose Index passes the threshold on a non-enterprise install;
-        /// enterprise installs return at once. The logged number is Index + 1, shown one-based; for
-        /// example, Index 11 is logged as '12'.
+        /// enterprise installs return at once. The logged number is the entry's one-based Index; for
+        /// example, the eleventh entry is logged as '11'.
         /// </summary>
         private void EnterpriseFeatureLogging()
         {
@@ -200,7 +200,7 @@ namespace ModBusComponent
             {
                 if ((cfg.Index >= 11u) && cfg.Enabled)
                 {
-                    OnLogError("Enterprise feature enabled on non-enterprise install: Coil: '{0}' - {1}", (cfg.Index + 1), cfg.Address);
+                    OnLogError("Enterprise feature enabled on non-enterprise install: Coil: '{0}' - {1}", cfg.Index, cfg.Address);
                 }
             }
 
@@ -208,7 +208,7 @@ namespace ModBusComponent
             {
                 if ((cfg.Index >= 11u) && cfg.Enabled)
                 {
-                    OnLogError("Enterprise feature enabled on non-enterprise install: Input: '{0}' - {1}", (cfg.Index + 1), cfg.Address);
+                    OnLogError("Enterprise feature enabled on non-enterprise install: Input: '{0}' - {1}", cfg.Index, cfg.Address);
                 }
             }
 
@@ -216,7 +216,7 @@ namespace ModBusComponent
             {
                 if ((cfg.Index >= 11u) && cfg.Enabled)
                 {
-                    OnLogError("Enterprise feature enabled on non-enterprise install: Input Register: '{0}' - {1}", (cfg.Index + 1), cfg.Address);
+                    OnLogError("Enterprise feature enabled on non-enterprise install: Input Register: '{0}' - {1}", cfg.Index, cfg.Address);
                 }
             }
 
@@ -224,7 +224,7 @@ namespace ModBusComponent
             {
                 if ((cfg.Index >= 11u) && cfg.Enabled)
                 {
-                    OnLogError("Enterprise feature enabled on non-enterprise install: Holding Register: '{0}' - {1}", (cfg.Index + 1), cfg.Address);
+                    OnLogError("Enterprise feature enabled on non-enterprise install: Holding Register: '{0}' - {1}", cfg.Index, cfg.Address);
                 }
             }
 
@@ -232,7 +232,7 @@ namespace ModBusComponent
             {
                 if ((cfg.Index >= 11u) && cfg.Enabled)
                 {
-                    OnLogError("Enterprise feature enabled on non-enterprise install: Threshold Input Register: '{0}' - {1}", (cfg.Index + 1), cfg.Address);
+                    OnLogError("Enterprise feature enabled on non-enterprise install: Threshold Input Register: '{0}' - {1}", cfg.Index, cfg.Address);
                 }
             }
 
@@ -240,7 +240,7 @@ namespace ModBusComponent
             {
                 if ((cfg.Index >= 11u) && cfg.Enabled)
                 {
-                    OnLogError("Enterprise feature enabled on non-enterprise install: Threshold Holding Register: '{0}' - {1}", (cfg.Index + 1), cfg.Address);
+                    OnLogError("Enterprise feature enabled on non-enterprise install: Threshold Holding Register: '{0}' - {1}", cfg.Index, cfg.Address);
                 }
             }
         }
