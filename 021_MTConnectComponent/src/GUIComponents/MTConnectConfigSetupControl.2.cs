@@ -464,9 +464,9 @@ namespace MTConnectComponent.GUIComponents {
         /// </summary>
         private void OnSettingsChanged()
         {
-            if (ap != null && m_SettingsChangeEventEnabledFlag)
+            if (m_UnderlyingSettingsChanged != null && m_SettingsChangeEventEnabledFlag)
             {
-                ap(this, EventArgs.Empty);
+                m_UnderlyingSettingsChanged(this, EventArgs.Empty);
             }
         }
 

@@ -545,7 +545,7 @@ namespace MTConnectComponent.Versions.Version1_3
                 ExecutionModeEnum executionMode = GetExecutionMode(path);
 
                 // toggling sequence
-                if (m_Config.SpindleHandlingStyleAsEnum == SpindleHandlingStyleEnum.SpindleSimple)
+                if (m_Config.SpindleHandlingStyleAsEnum == SpindleHandlingStyleEnum.Spindle_1)
                 {
                     if (m_Config.MachineStatus.EnablePaused)
                     {

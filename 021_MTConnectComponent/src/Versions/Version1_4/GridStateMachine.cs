@@ -104,7 +104,7 @@ namespace MTConnectComponent.Versions.Version1_4
         /// </summary>
         private bool IsActuallyReady(ExecutionModeEnum executionMode, ControllerModeEnum controllerMode, DirectionEnum direction)
         {
-            return executionMode == ExecutionModeEnum.Active && controllerMode == ControllerModeEnum.Automatic && direction == DirectionEnum.Stopped;
+            return executionMode == ExecutionModeEnum.Active && controllerMode == ControllerModeEnum.Auto && direction == DirectionEnum.Stopped;
         }
 
         public string ChangeStateTo(ExecutionModeEnum executionMode, ControllerModeEnum controllerMode, List<DirectionEnum?> direction = null)
