@@ -72,6 +72,7 @@ namespace Predator.CNCService.Plugins.State_Machines
         public void InitializeProgramNumber(ref CountersConfig config)
         {
             ProgramNumberState = Value(config.StartProgramNumber, config.EndProgramNumber, config.EnableProgramNumber, DeltaSupportType.Disabled);
+            ProgramLineNumberState = Value(config.StartLineNumber, config.EndLineNumber, config.EnableLineNumber, DeltaSupportType.Disabled);
         }
 
         public void InitializeProgramName(ref CountersConfig config)
