@@ -23,11 +23,11 @@ namespace FanucRobotComponent
 		List<RegisterStateMachine> m_RegisterStateMachines;
 
 		/// <summary>
-		/// The protocol counts as responding once any state other than None has been reached.
+		/// The protocol counts as responding once a state other than None or NoResponse has been reached.
 		/// </summary>
 		protected override bool isProtocolResponding()
 		{
-			if (m_StateMachine.StatusState.CurrentState == MachineState.None)
+			if (m_StateMachine.StatusState.CurrentState == MachineState.None || m_StateMachine.StatusState.CurrentState == MachineState.NoResponse)
 				return false;
 			
 			return true;
@@ -35,27 +35,27 @@ namespace FanucRobotComponent
 
 		protected override void ProtocolPoll()
 		{
-			// Both pages must download before anything is parsed; either failure reports None for
-			// this cycle.
+			// Both pages must download before anything is parsed; either failure reports NoResponse
+			// for this cycle.
 			var statusPageDownload = FanucRobotDevice.DownloadStatusPage(m_Configuration.RobotHost);
 			if (!statusPageDownload.Item1)
 			{
-				OnMessageReceived(m_StateMachine.StatusState.ChangeStateTo(MachineState.None, null));
+				OnMessageReceived(m_StateMachine.StatusState.ChangeStateTo(MachineState.NoResponse, null));
 				return;
 			}
 
 			var registerPageDownload = FanucRobotDevice.DownloadRegisterPage(m_Configuration.RobotHost);
 			if (!registerPageDownload.Item1)
 			{
-				OnMessageReceived(m_StateMachine.StatusState.ChangeStateTo(MachineState.None, null));
+				OnMessageReceived(m_StateMachine.StatusState.ChangeStateTo(MachineState.NoResponse, null));
 				return;
 			}
 
 			var parsedStatus = FanucRobotDevice.ParseStatus(statusPageDownload.Item2, m_StatuPrefs);
 
 			BasicAlarmInformation alarm = null;
-			// An alarm record is attached only for the Safety state.
-			if (parsedStatus.State == MachineState.Safety)
+			// An alarm record is attached only for the Alarm state.
+			if (parsedStatus.State == MachineState.Alarm)
 			{
 				alarm = new BasicAlarmInformation(parsedStatus.AlarmMessage, "Safety Signal", 0);
 			}
@@ -69,8 +69,8 @@ namespace FanucRobotComponent
 				return;
 			}
 
-			// Checked after the state change, so it fires on the first good poll following a None.
-			if (m_StateMachine.StatusState.PreviousState == MachineState.None && m_StateMachine.StatusState.CurrentState != MachineState.None)
+			// Checked after the state change, so it fires on the first good poll following a NoResponse.
+			if (m_StateMachine.StatusState.PreviousState == MachineState.NoResponse && m_StateMachine.StatusState.CurrentState != MachineState.NoResponse)
 			{
 				this.OnLogError("No longer receiving 'No Response' from machine.");
 			}
@@ -110,7 +110,7 @@ namespace FanucRobotComponent
 				TeachPendant = m_Configuration.MachineStatus.EnableTeachPendant
 			};
 
-			base.PollTimeoutInMilliSeconds = m_Configuration.PollTimers.PollSpeed;
+			base.PollTimeoutInMilliSeconds = m_Configuration.PollTimers.GetPollPreferenceInMilliseconds();
 
 			EnterpriseFeatureLogging();
 

@@ -273,8 +273,8 @@ namespace FanucRobotComponent
 
                 if (Int32.TryParse(new String(sanitizedLine[0], 1), out programNumber))
                 {
-                    // The section being collected is stored only when the next numbered line
-                    // appears, so the last section is never added.
+                    // The section being collected is stored when the next numbered line appears;
+                    // the last one after the loop.
                     taskSections.Add(sectionLine);
                     sectionLine = new List<string>();
 
@@ -285,6 +285,8 @@ namespace FanucRobotComponent
                 sectionLine.Add(sanitizedLine);
             }
 
+
+            taskSections.Add(sectionLine);
 
             // Removes the leading group collected before the first numbered line.
             if (taskSections.Count > 0)
