@@ -1,0 +1,210 @@
+using System;
+using System.Collections.Generic;
+using System.Diagnostics;
+using System.IO;
+using System.Linq;
+using System.Net;
+using System.Net.Sockets;
+using System.Threading;
+using System.Windows.Forms;
+using Predator.CNCService.Plugins;
+using Predator.CNCService.Plugins.Standard_GUI;
+using Predator.GUI;
+using Xunit;
+
+namespace CincinnatiLaserComponent.Tests
+{
+    public class LaserPluginTests : IDisposable
+    {
+        private static readonly string Here = AppDomain.CurrentDomain.BaseDirectory;
+        private readonly string m_Folder = Path.Combine(Path.GetTempPath(), "laser003-" + Guid.NewGuid().ToString("N"));
+        private readonly IPluginFactory m_Factory = new PluginFactory();
+        private readonly List<string> m_Messages = new List<string>();
+        private readonly List<string> m_Errors = new List<string>();
+
+        public LaserPluginTests()
+        {
+            Directory.CreateDirectory(m_Folder);
+        }
+
+        public void Dispose()
+        {
+            Directory.Delete(m_Folder, true);
+        }
+
+        /// <summary>Today's log in the test folder, as the laser names it.</summary>
+        private string TodaysLog
+        {
+            get { return Path.Combine(m_Folder, DateTime.Now.ToString("yyyyMMdd") + ".xml"); }
+        }
+
+        private static DeviceConfig Settings(string location)
+        {
+            var config = new DeviceConfig();
+            var laser = new CincinnatiLaserConfig(config) { LogLocation = location };
+            laser.PollTimers.PollSpeed = 1;
+            laser.MachineStatus.EnableCycle = true;
+            laser.MachineStatus.StartCycle = "cycle";
+            laser.MachineStatus.EnableIdle = true;
+            laser.MachineStatus.StartIdle = "idle";
+            laser.MachineStatus.EnableEmergencyStop = true;
+            laser.MachineStatus.StartEmergencyStop = "e-stop";
+            laser.ConnectionStatus.EnableNoResponse = true;
+            laser.ConnectionStatus.StartNoResponse = "not responding";
+            laser.ConnectionStatus.EndNoResponse = "responding";
+            laser.ConnectionStatus.EnableErrorResponse = true;
+            laser.ConnectionStatus.StartErrorResponse = "log error";
+            return config;
+        }
+
+        /// <summary>Polls the factory's terminal until <paramref name="expected"/> messages came (5 s at most).</summary>
+        private ITerminal Poll(string location, int expected)
+        {
+            ITerminal terminal = m_Factory.GetTerminal();
+            terminal.MessageReceived += (s, e) => { lock (m_Messages) m_Messages.Add(e.Message); };
+            terminal.LogError += (s, e) => { lock (m_Errors) m_Errors.Add(e.Message); };
+            Assert.True(terminal.LoadSettings(Settings(location)));
+            Assert.True(terminal.Connect());
+            WaitFor(expected);
+            return terminal;
+        }
+
+        private void WaitFor(int messages)
+        {
+            SpinWait.SpinUntil(() => { lock (m_Messages) return m_Messages.Count >= messages; }, 5000);
+        }
+
+        [Theory]
+        [InlineData("open-program.xml", "cycle")]
+        [InlineData("open-estop.xml", "e-stop")]
+        [InlineData("balanced.xml", "idle")]
+        public void PollReportsTheStateOfTodaysLog(string log, string state)
+        {
+            File.Copy(Path.Combine(Here, log), TodaysLog);
+            ITerminal terminal = Poll(m_Folder, 1);
+            Assert.True(terminal.Disconnect());
+
+            Assert.Equal(state, m_Messages.First());
+            Assert.Empty(m_Errors);
+        }
+
+        [Fact]
+        public void MissingLogIsTheErrorStateAndABlankLogIsNotResponding()
+        {
+            ITerminal terminal = Poll(m_Folder, 1);
+            Assert.Equal("log error", m_Messages[0]);
+            Assert.Contains(m_Errors, e => e.Contains(TodaysLog));
+            Assert.True(terminal.isResponding());
+
+            File.WriteAllText(TodaysLog, " ");
+            WaitFor(2);
+            Assert.Equal("not responding", m_Messages[1]);
+            Assert.False(terminal.isResponding());
+
+            File.Copy(Path.Combine(Here, "open-program.xml"), TodaysLog + ".new");
+            File.Replace(TodaysLog + ".new", TodaysLog, null);
+            WaitFor(4);
+            Assert.True(terminal.Disconnect());
+            Assert.Equal(new[] { "responding", "cycle" }, m_Messages.Skip(2).Take(2));
+            Assert.True(terminal.isResponding());
+        }
+
+        [Fact]
+        public void UnreadableLogIsTheErrorState()
+        {
+            File.WriteAllText(TodaysLog, "<Log><ProgramStart>");
+            ITerminal terminal = Poll(m_Folder, 1);
+            Assert.True(terminal.Disconnect());
+
+            Assert.Equal("log error", m_Messages.First());
+            Assert.Contains(m_Errors, e => e.StartsWith("Failure to load XML content:"));
+        }
+
+        [Fact]
+        public void PollOverHttpReadsTodaysLogAndAMissingOneIsTheErrorState()
+        {
+            var listener = new TcpListener(IPAddress.Loopback, 0);
+            listener.Start();
+            int port = ((IPEndPoint)listener.LocalEndpoint).Port;
+            listener.Stop();
+            Directory.CreateDirectory(Path.Combine(m_Folder, "logs"));
+            string log = Path.Combine(m_Folder, "logs", Path.GetFileName(TodaysLog));
+            File.Copy(Path.Combine(Here, "open-program.xml"), log);
+            var device = Process.Start(new ProcessStartInfo("mono", string.Format("\"{0}\" --port {1} --folder \"{2}\"", Path.Combine(Here, "HttpDevice.exe"), port, m_Folder))
+                                       { UseShellExecute = false, RedirectStandardOutput = true });
+            try
+            {
+                device.StandardOutput.ReadLine();
+                ITerminal terminal = Poll("http://127.0.0.1:" + port + "/logs", 1);
+                File.Delete(log);
+                WaitFor(2);
+                Assert.True(terminal.Disconnect());
+            }
+            finally
+            {
+                device.Kill();
+            }
+            Assert.Equal(new[] { "cycle", "log error" }, m_Messages.Take(2));
+            Assert.Contains(m_Errors, e => e.Contains("404"));
+        }
+
+        [Fact]
+        public void ConfigControlSavesTheEditedLogLocation()
+        {
+            DeviceConfig settings = Settings(m_Folder);
+            IConfigControl configControl = m_Factory.GetConfigControl();
+            int changes = 0;
+            configControl.SettingsChanged += (s, e) => changes++;
+            using (var form = new Form())
+            {
+                form.Controls.Add((Control)configControl);
+                form.Show();
+                Assert.True(configControl.LoadConfiguration(settings, true));
+                Assert.Equal(0, changes);
+                PingAddressBox location = Descendants((Control)configControl).OfType<PingAddressBox>().Single();
+                Assert.Equal(m_Folder, location.Text);
+
+                location.Text = @"\\laser\logs";
+                SpinWait.SpinUntil(() => { Application.DoEvents(); return changes > 0; }, 3000);
+                Assert.True(configControl.IsSettingsValid());
+            }
+            Assert.Equal(@"\\laser\logs", configControl.FinalConfiguration(settings).GetString("LogLocation", null));
+            Assert.Equal(1, changes);
+        }
+
+        [Fact]
+        public void FactoryDescribesThePlugin()
+        {
+            PluginInformation info = m_Factory.GetProtocolInformation();
+            Assert.Equal("Protocol Name", info.Name);
+            Assert.Equal(64, info.Icon.Width);
+        }
+
+        [Theory]
+        [InlineData("<Log><ProgramStop>a</ProgramStop></Log>", false, false)]
+        [InlineData("<Log><ProgramStart>a</ProgramStart><ProgramStart>b</ProgramStart><ProgramStop>a</ProgramStop></Log>", false, true)]
+        [InlineData("<Log><ProgramStart>a</ProgramStart><ProgramStop>a</ProgramStop><Fault>[L:5006] E-Stop</Fault><Fault>[L:5006] E-Stop</Fault><FaultCleared>[L:5006] E-Stop</FaultCleared></Log>", true, false)]
+        [InlineData("<Log><Fault>[L:1200] Door open</Fault><Fault>[L:5006] E-Stop</Fault><FaultCleared>[L:5006] E-Stop</FaultCleared></Log>", false, false)]
+        public void ParserCountsOpenStartsAgainstTheirEnds(string log, bool emergencyStop, bool cycle)
+        {
+            var parser = new CincinnatiLaserParser(new CincinnatiLaserTerminal());
+            Assert.True(parser.LoadXML(log));
+
+            Assert.Equal(emergencyStop, parser.IsEmergencyStop());
+            Assert.Equal(cycle, parser.IsCycle());
+        }
+
+        [Fact]
+        public void TodaysAddressAddsOneSeparatorAndTheDate()
+        {
+            string name = DateTime.Now.ToString("yyyyMMdd") + ".xml";
+            Assert.Equal(@"\\laser\logs\" + name, AddressSanitizer.Sanitize(@"\\laser\logs"));
+            Assert.Equal(@"\\laser\logs\" + name, AddressSanitizer.Sanitize(@"\\laser\logs\"));
+        }
+
+        private static IEnumerable<Control> Descendants(Control control)
+        {
+            return control.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Descendants(c)));
+        }
+    }
+}
