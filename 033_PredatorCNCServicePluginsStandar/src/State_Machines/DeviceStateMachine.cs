@@ -117,10 +117,12 @@ namespace Predator.CNCService.Plugins.State_Machines
             ToolNumberState.Reset();
         }
 
-        /// <summary>Forgets every state and value, so everything is sent again once the machine answers.</summary>
+        /// <summary>
+        /// Forgets every value, so everything is sent again once the machine answers. The status stays (e.g. not
+        /// responding), so it is not sent again and leaving it sends its end text.
+        /// </summary>
         public void Reset()
         {
-            StatusState.Reset();
             NonCycleReset();
             ProgramNumberState.Reset();
             ProgramNameState.Reset();
