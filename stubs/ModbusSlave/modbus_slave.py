@@ -2,7 +2,7 @@
 # Stand-in for the Modbus TCP device that 020 ModBus and 035 MDC3G poll: a slave on 127.0.0.1 run by Debian's
 # python3-pymodbus, its coils, discrete inputs, holding and input registers seeded from a file that is read again
 # whenever it changes, so a run or a test sets what the device reports. Addresses not in the file get the
-# "illegal data address" exception reply. With --unit N only unit N answers (others: "gateway no response").
+# "illegal data address" exception reply. With --unit N only unit N answers (requests to others get no reply).
 #   usage: modbus_slave.py <seed file> [--port 5020] [--unit N]
 # Seed file, one item a line (a line starting with "#" is a comment), the value is the rest of the line:
 #   coil|input <address> <0|1> [<0|1> ...]                 bits from <address> on
