@@ -93,7 +93,9 @@ namespace MTConnectComponent
             // so the protocol can report back through this terminal during the connect.
             m_Protocol.SetParentTerminal(this);
 
-            return m_Protocol.Connect();
+            if (!m_Protocol.Connect()) return false;
+            StartPolling();
+            return true;
         }
 
         protected override bool ProtocolLoadSettings(DeviceConfig machineConfig)
@@ -111,6 +113,7 @@ namespace MTConnectComponent
 
         protected override bool ProtocolDisconnect()
         {
+            StopPolling();
             return true;
         }
     }

@@ -1275,8 +1275,6 @@ namespace MTConnectComponent.Versions.Version1_1
 
             if (objs != null && objs.Count() != 0)
             {
-                // Attribute results such as "/@code" are XAttribute, which is neither Element nor
-                // Text here. They fall through to the empty return below.
                 XObject obj = objs.First() as XObject;
 
                 if (obj == null)
@@ -1289,6 +1287,10 @@ namespace MTConnectComponent.Versions.Version1_1
                     XElement element = (obj as XElement);
 
                     return element.Value;
+                }
+                if (obj.NodeType == XmlNodeType.Attribute)
+                {
+                    return (obj as XAttribute).Value;
                 }
                 // As above, text-node results are returned in escaped XML form.
                 if (obj.NodeType == XmlNodeType.Text)

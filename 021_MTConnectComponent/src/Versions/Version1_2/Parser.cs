@@ -164,6 +164,10 @@ namespace MTConnectComponent.Versions.Version1_2
                     var xElem = xObj as XElement;
                     return xElem.Value;
                 }
+                else if (xObj.NodeType == XmlNodeType.Attribute)
+                {
+                    return (xObj as XAttribute).Value;
+                }
                 else if (xObj.NodeType == XmlNodeType.Text)
                 {
                     return xObj.ToString();

@@ -37,7 +37,7 @@ namespace MTConnectComponent.Versions.Version1_3
         /// </summary>
         private int m_SpindleCount;
         private List<SpindleGridStateMachine> m_Grid = new List<SpindleGridStateMachine>();
-        private MachineState m_CurrentState;
+        private MachineState m_CurrentState = MachineState.Idle;
         private MachineState m_PreviousState;
 
 

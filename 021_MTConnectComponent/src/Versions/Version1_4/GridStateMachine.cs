@@ -14,7 +14,7 @@ namespace MTConnectComponent.Versions.Version1_4
     public class GridStateMachine
     {
         private int m_SpindleCount = 0;
-        private MachineState m_CurrentState;
+        private MachineState m_CurrentState = MachineState.Available;
         private MachineState m_PreviousState;
         private List<SpindleGridStateMachine> m_Grid = new List<SpindleGridStateMachine>();
 

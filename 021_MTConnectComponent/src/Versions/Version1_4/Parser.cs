@@ -603,6 +603,11 @@ namespace MTConnectComponent.Versions.Version1_4
                     return element.Value;
                 }
 
+                if (node.NodeType == XmlNodeType.Attribute)
+                {
+                    return (node as XAttribute).Value;
+                }
+
                 if (node.NodeType == XmlNodeType.Text)
                 {
                     return node.ToString();
