@@ -580,7 +580,7 @@ namespace PelveZo
             name = name.Trim();
             try
             {
-                string serialString = GetPLCResponse("GGNUMSERIE");
+                string serialString = GetPLCResponse(name);
                 if (serialString == "0" || serialString == string.Empty)
                     return false;
 

@@ -100,6 +100,7 @@ namespace PelveZo
             PollTimeoutInMilliSeconds = m_Config.PollTimers.GetPollPreferenceInMilliseconds();
             m_StateMachine.InitializeStateMachine(ref m_Config.MachineStatus, ref m_Config.ConnectionStatusConfiguration);
             m_StateMachine.InitializeSpindleFeedRapid(ref m_Config.SpindleRapidFeedConfiguration);
+            LoadPMCVariables(ref m_Config.DigitalIOConfiguration);
 
             m_Device.LogError += m_Device_LogError;
             m_Device.LogTrace += m_Device_LogTrace;
@@ -238,15 +239,15 @@ namespace PelveZo
         }
 
         /// <summary>
-        /// Fills ten digital I/O slots from configuration entries 1 through 10. Slot i comes from
-        /// entry i + 1.
+        /// Fills ten digital I/O slots from configuration entries 0 through 9. Slot i comes from
+        /// entry i, as ProcessDigitalIO reads them.
         /// </summary>
         private void LoadPMCVariables(ref Predator.CNCService.Plugins.Standard_Configurations.DigitalIOConfig config)
         {
             const int DIGITAL_IO_COUNT = 10;
             for (uint i = 0; i < DIGITAL_IO_COUNT; ++i)
             {
-                LoadPMCVariableIndex((int)i, config[i + 1].Enabled, config[i + 1].High, config[i + 1].Low);
+                LoadPMCVariableIndex((int)i, config[i].Enabled, config[i].High, config[i].Low);
             }
         }
 
