@@ -13,6 +13,7 @@ namespace MTConnectComponent
             try
             {
                 uri = new Uri(uncleanAddress);
+                if (!uri.IsFile && uri.Host.Length == 0) throw new UriFormatException(); // host:port read as a scheme
             }
             catch (Exception)
             {

@@ -91,6 +91,7 @@ namespace MTConnectComponent.Versions.Version1_1
                 // A well-formed absolute address is used as given, with "/current" appended when
                 // missing.
                 m_ValidatedConnectionUri = new Uri(m_Config.Address);
+                if (!m_ValidatedConnectionUri.IsFile && m_ValidatedConnectionUri.Host.Length == 0) throw new UriFormatException(); // host:port read as a scheme
                 if (!m_ValidatedConnectionUri.AbsoluteUri.EndsWith("/current"))
                 {
                     m_ValidatedConnectionUri = new Uri(m_ValidatedConnectionUri.AbsoluteUri.TrimEnd('/') + "/current");
@@ -180,7 +181,7 @@ namespace MTConnectComponent.Versions.Version1_1
                         // raw configured address, without "/current". Any other WebException is
                         // rethrown to the outer retry loop.
                         string appendErrorMessage = "Could not find a part of the path '" + m_ValidatedConnectionUri.LocalPath + "'.";
-                        if (exception.Message != appendErrorMessage)
+                        if (exception.Message.Replace('"', '\'') != appendErrorMessage)
                         {
                             throw exception;
                         }

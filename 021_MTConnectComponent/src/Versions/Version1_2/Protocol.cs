@@ -110,6 +110,7 @@ namespace MTConnectComponent.Versions.Version1_2
                 // First try the address as given. A relative or schemeless address throws here and
                 // falls through to the retry with a scheme added.
                 m_ValidatedConnectionUri = new Uri(m_Config.Address);
+                if (!m_ValidatedConnectionUri.IsFile && m_ValidatedConnectionUri.Host.Length == 0) throw new UriFormatException(); // host:port read as a scheme
                 if(!m_ValidatedConnectionUri.AbsoluteUri.EndsWith("/current"))
                 {
                     m_ValidatedConnectionUri = new Uri(m_ValidatedConnectionUri.AbsoluteUri.TrimEnd('/') + "/current");
@@ -193,7 +194,7 @@ namespace MTConnectComponent.Versions.Version1_2
                         // Any other WebException is rethrown, and that attempt counts as a
                         // failure.
                         string errorMessage = "Could not find a part of the path '" + m_ValidatedConnectionUri.LocalPath + "'.";
-                        if (ex.Message != errorMessage) { throw; }
+                        if (ex.Message.Replace('"', '\'') != errorMessage) { throw; }
                         using (var client = new Predator.Net.WebClient((int)m_Config.PollTimers.Timeout * 1000))
                         {
                             webContent = client.DownloadString(m_Config.Address);

@@ -109,6 +109,7 @@ namespace MTConnectComponent.Versions.Version1_3
             try
             {
                 m_ValidatedConnectionUri = new Uri(m_Config.Address);
+                if (!m_ValidatedConnectionUri.IsFile && m_ValidatedConnectionUri.Host.Length == 0) throw new UriFormatException(); // host:port read as a scheme
 
                 if (!m_ValidatedConnectionUri.AbsoluteUri.EndsWith("/current"))
                 {
@@ -207,7 +208,7 @@ namespace MTConnectComponent.Versions.Version1_3
                         // other web error is rethrown to the retry loop.
                         string webSubString = "Could not find a part of the path '" + m_ValidatedConnectionUri.LocalPath + "'.";
 
-                        if (webfx.Message != webSubString) throw webfx;
+                        if (webfx.Message.Replace('"', '\'') != webSubString) throw webfx;
 
                         using (Predator.Net.WebClient client = new Predator.Net.WebClient((int)m_Config.PollTimers.Timeout * 1000))
                         {

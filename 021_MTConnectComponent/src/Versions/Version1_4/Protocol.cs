@@ -92,6 +92,7 @@ namespace MTConnectComponent.Versions.Version1_4
 			try
 			{
 				m_ValidatedConnectionUri = new Uri(m_Config.Address);
+				if (!m_ValidatedConnectionUri.IsFile && m_ValidatedConnectionUri.Host.Length == 0) throw new UriFormatException(); // host:port read as a scheme
 
 				if (!m_ValidatedConnectionUri.AbsoluteUri.EndsWith("/current"))
 					m_ValidatedConnectionUri = new Uri(m_ValidatedConnectionUri.AbsoluteUri.TrimEnd('/') + "/current");
@@ -179,7 +180,7 @@ namespace MTConnectComponent.Versions.Version1_4
                         // rethrown into the outer retry loop.
                         string errMessage = "Could not find a part of the path '" + m_ValidatedConnectionUri.LocalPath + "'.";
 
-                        if (wEx.Message != errMessage)
+                        if (wEx.Message.Replace('"', '\'') != errMessage)
                             throw wEx;
 
                         using (var wc = new Predator.Net.WebClient((int)m_Config.PollTimers.Timeout * 1000))
