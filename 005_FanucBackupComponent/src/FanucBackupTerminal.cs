@@ -650,10 +650,9 @@ namespace FanucBackupComponent
                 return false;
             }
 
-            // This point is reached when all three tries end in a retryable code. It returns true
-            // even though no handle was obtained.
-            OnLogTrace("Success trying to get Fanuc Handle");
-            return true;
+            // This point is reached when all three tries end in a retryable code: no handle.
+            OnLogTrace("Failed trying to get Fanuc Handle");
+            return false;
 
         }
 
