@@ -74,9 +74,13 @@ namespace Predator.Net
             }
         }
 
-        /// <summary>Waits for the next piece of text from the peer; empty when the peer closed.</summary>
+        /// <summary>Waits for the next piece of text from the peer; empty when the peer closed; a SocketException when not connected.</summary>
         public string ListenForMessage()
         {
+            if (!Connected)
+            {
+                throw new SocketException((int)SocketError.NotConnected);
+            }
             var buffer = new byte[8192];
             int count = m_Socket.Receive(buffer);
             return Encoding.ASCII.GetString(buffer, 0, count);
