@@ -33,6 +33,7 @@ namespace HttpDevice
 
             var listener = new HttpListener();
             listener.Prefixes.Add("http://127.0.0.1:" + port + "/");
+            listener.Prefixes.Add("http://localhost:" + port + "/");
             listener.Start();
             Console.WriteLine("serving {0} on http://127.0.0.1:{1}/", Path.GetFullPath(folder), port);
             while (true)

@@ -56,6 +56,10 @@ namespace Predator.CNCService.Plugins.State_Machines
         COMMS_STOPPED = Unavailable,
         Offline = Unavailable,
         Machine_Offline = Unavailable,
+        // 021 reports an agent's unavailable machine under these names (versions 1.1, 1.2, 1.3).
+        Off = Unavailable,
+        STATE_UNKNOWN = Unavailable,
+        DeviceDisconnected = Unavailable,
 
         // Connection: answering normally.
         Connected = 4,
@@ -152,7 +156,6 @@ namespace Predator.CNCService.Plugins.State_Machines
         Unknown = 30,
         UNKNOWN = Unknown,
         Uknown = Unknown,
-        STATE_UNKNOWN = Unknown,
         UnknownMode = Unknown,
 
         // States only some plug-ins report; they have no template of their own.
@@ -163,13 +166,11 @@ namespace Predator.CNCService.Plugins.State_Machines
         Available,
         Axes_In_Motion,
         CAUTION,
-        DeviceDisconnected,
         DOWN,
         HardwareError,
         NoChange,
         Not_Ready,
         NotInUse,
-        Off,
         OK,
         OptStop,
         OtherError,

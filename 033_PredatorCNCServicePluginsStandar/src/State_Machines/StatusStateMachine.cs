@@ -27,7 +27,7 @@ namespace Predator.CNCService.Plugins.State_Machines
     /// <summary>
     /// The machine's state and the text to send when it changes: the end template of the state left, then the
     /// start template of the state entered. A state with no template (or an empty one) adds nothing; a change to
-    /// the current state sends nothing (and makes PreviousState that state). In the start template "\Value" stands for the alarm's message.
+    /// the current state sends nothing (and makes PreviousState that state). In the start template "\Value" and "\Message" stand for the alarm's message, "\Type" for its type.
     /// </summary>
     public class StatusStateMachine
     {
@@ -80,7 +80,7 @@ namespace Predator.CNCService.Plugins.State_Machines
             {
                 return string.Empty;
             }
-            return alarm == null ? text : text.Replace("\\Value", alarm.Message);
+            return alarm == null ? text : text.Replace("\\Value", alarm.Message).Replace("\\Type", alarm.Type).Replace("\\Message", alarm.Message);
         }
     }
 }
