@@ -21,6 +21,8 @@ namespace ShopFloorAgent
         private static string s_DataPath;
         // The configured data elements (key -> tag); null while the agent holds no configuration.
         private static Dictionary<string, string> s_DataElements;
+        // How many LINE entries (operator input) probes have handed on; each is handed on once.
+        private static int s_LinesServed;
 
         public static int Main(string[] args)
         {
@@ -101,7 +103,9 @@ namespace ShopFloorAgent
                         return new List<string> { "NOT_CONFIGURED\tthe agent holds no configuration" };
                     }
                     var probe = new List<string> { Setting(data, "PROBE", "PROBE_OK") + "\t" + Setting(data, "MESSAGE", "") };
-                    probe.AddRange(data.Where(d => d.Key == "LINE" && d.Value.Length > 0).Select(d => d.Value));
+                    List<string> lines = data.Where(d => d.Key == "LINE" && d.Value.Length > 0).Select(d => d.Value).ToList();
+                    probe.AddRange(lines.Skip(lines.Count < s_LinesServed ? 0 : s_LinesServed));
+                    s_LinesServed = lines.Count;
                     return probe;
                 case "RESPONSE":
                     string[] value = s_DataElements != null && request.Length > 1 && s_DataElements.TryGetValue(request[1], out tag)
