@@ -241,7 +241,7 @@ namespace MTConnectComponent.Versions.Version1_1
 
 		public string ChangeState(MachineState newState, IAlarm alarm = null)
 		{
-			string result = m_MachineStatus.ChangeStateTo(newState, alarm);
+			string result = StartOnlyOutputText(m_MachineStatus.ChangeStateTo(newState, alarm));
 			// Resetting the remembered modes to Invalid makes the next mode reading differ from
 			// them, so the mode message is written again after any status change.
 			m_CurrentControllerMode = ControllerModeEnum.Invalid;

@@ -263,7 +263,7 @@ namespace MTConnectComponent.Versions.Version1_2
         /// </summary>
         public string ChangeState(MachineState newState, IAlarm alarm = null)
         {
-            string retValue = m_MachineStatus.ChangeStateTo(newState, alarm);
+            string retValue = StartOnlyOutputText(m_MachineStatus.ChangeStateTo(newState, alarm));
             switch (newState)
             {
                 case MachineState.EmergencyStop:

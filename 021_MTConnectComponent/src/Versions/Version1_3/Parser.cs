@@ -840,6 +840,10 @@ namespace MTConnectComponent.Versions.Version1_3
 					var element = (XElement)node3 as XElement;
 					return element.Value;
 				}
+				if (node3.NodeType == XmlNodeType.Attribute)
+				{
+					return (node3 as XAttribute).Value;
+				}
 				if (node3.NodeType == XmlNodeType.Text)
 				{
 					return node3.ToString();
