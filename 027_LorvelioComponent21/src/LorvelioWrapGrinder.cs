@@ -601,7 +601,7 @@ namespace LorvelioComponent_21
             Lorvelio.CGDATAPI.Enumerations.OnOffStateEnum onOffState = m_DigitalIO.GetBitIO(ioType, address, bitNumber);
 
             // Only Off maps to false. Every other state the API returns is treated as on.
-            if (onOffState == Lorvelio.CGDATAPI.Enumerations.OnOffStateEnum.Off)
+            if (onOffState == Lorvelio.CGDATAPI.Enumerations.OnOffStateEnum.OFF)
             {
                 return false;
             }
