@@ -17,6 +17,7 @@ Namespace Enumerations
     Public Enum ExecutionModeEnum
         NotRun = 0
         Running
+        CutAndFeed = Running
     End Enum
 
     ''' <summary>
@@ -91,6 +92,8 @@ Namespace Enumerations
         Bit_13
         Bit_14
         Bit_15
+        Bit0 = Bit_0 : Bit1 = Bit_1 : Bit2 = Bit_2 : Bit3 = Bit_3 : Bit4 = Bit_4 : Bit5 = Bit_5 : Bit6 = Bit_6 : Bit7 = Bit_7
+        Bit8 = Bit_8 : Bit9 = Bit_9 : Bit10 = Bit_10 : Bit11 = Bit_11 : Bit12 = Bit_12 : Bit13 = Bit_13 : Bit14 = Bit_14 : Bit15 = Bit_15
     End Enum
 
     ' Define the type of feedrate
@@ -149,6 +152,7 @@ Namespace Enumerations
         Auto = 0
         MDI
         Manual
+        Automatic = Auto : Hand = Manual : Jog = MDI
     End Enum
 
     ''' <summary>
@@ -356,6 +360,7 @@ Namespace Enumerations
         _WORKPIECE_COUNTER_SET_1 = CounterB
         _WORKPIECE_COUNTER_RESET_2 = CounterC
         _WORKPIECE_COUNTER_SET_2 = CounterD
+        A = CounterA : B = CounterB : C = CounterC : D = CounterD
     End Enum
 
     ''' <summary>

@@ -62,7 +62,9 @@ namespace Lorvelio.CMDATAPI.Enumerations
         Bit_3 = 3,             //bit 3.
         Bit_2 = 2,             //bit 2.
         Bit_1 = 1,             //bit 1.
-        Bit_0 = 0              //bit 0.
+        Bit_0 = 0,             //bit 0.
+        Bit0 = Bit_0, Bit1 = Bit_1, Bit2 = Bit_2, Bit3 = Bit_3, Bit4 = Bit_4, Bit5 = Bit_5, Bit6 = Bit_6, Bit7 = Bit_7,
+        Bit8 = Bit_8, Bit9 = Bit_9, Bit10 = Bit_10, Bit11 = Bit_11, Bit12 = Bit_12, Bit13 = Bit_13, Bit14 = Bit_14, Bit15 = Bit_15
     }
 
     /// <summary>
@@ -92,7 +94,8 @@ namespace Lorvelio.CMDATAPI.Enumerations
         FourthCommand = 6,         //Indicate Fourth Command Feedrate.
         ThirdCommand = 4,          //Indicate Third Command Feedrate.
         SecondCommand = 2,         //Indicate second Command Feedrate.
-        CurrentCommand = 0         //Indicate current Command Feedrate.
+        CurrentCommand = 0,        //Indicate current Command Feedrate.
+        Current = CurrentCommand
     }
 
     /// <summary>
@@ -129,7 +132,8 @@ namespace Lorvelio.CMDATAPI.Enumerations
     public enum ExecutionModeEnum
     {
         NotRun,
-        Running
+        Running,
+        Start = Running
     }
 
     public enum FeatureSetEnum
@@ -144,7 +148,8 @@ namespace Lorvelio.CMDATAPI.Enumerations
     public enum FeedrateTypeEnum
     { //Define Feedrate type.
         PerMinute,         //Indicate Feed per minute.
-        PerRevolution      //Indicate Feed per revolution.
+        PerRevolution,     //Indicate Feed per revolution.
+        Cutting = PerMinute, Rapid = PerRevolution
     }
 
     public enum GCodeMacroTypeEnum
@@ -294,6 +299,7 @@ namespace Lorvelio.CMDATAPI.Enumerations
     {
         OFF = 0,           //Indicates that the spindle override setting is turned off. 
         ON,                //Indicates that the spindle override setting is turned on. 
+        Off = OFF
     }
 
     public enum OperatingReportDataEnum
@@ -344,7 +350,8 @@ namespace Lorvelio.CMDATAPI.Enumerations
         ALARM_C,
         ALARM_B,       //ALARM_B
         ALARM_A,
-        ALARM_P
+        ALARM_P,
+        Notice = ALARM_D
     }
 
     /// <summary>
@@ -545,6 +552,7 @@ namespace Lorvelio.CMDATAPI.Enumerations
         CounterA,       //Workpiece counter A
         CounterB,       //Workpiece counter B
         CounterC,       //Workpiece counter C
-        CounterD        //Workpiece counter D
+        CounterD,       //Workpiece counter D
+        A = CounterA, B = CounterB, C = CounterC, D = CounterD
     }
 }
