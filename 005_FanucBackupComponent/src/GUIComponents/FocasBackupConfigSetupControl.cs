@@ -78,9 +78,7 @@ namespace FanucBackupComponent.GUIComponents
             BackupConnectionMachineStatusControl.Bind(ref config.ConnectionStatus);
             TriggerRowsControl.Bind("Trigger", config.BackupStyle, "Trigger Variable", "BackupVariableNumber", "Trigger Value", "BackupVariableTriggerValue");
 
-            OutputStyleComboBox.DataBindings.Clear();
-            OutputStyleComboBox.Text = config.BackupStyle.OutputStyle;
-            OutputStyleComboBox.DataBindings.Add("Text", config.BackupStyle, "OutputStyle", true, DataSourceUpdateMode.OnPropertyChanged);
+            OutputStyleComboBox.SelectedIndex = OutputStyleComboBox.Items.IndexOf(config.BackupStyle.OutputStyle);
             BindOutputStyle(config.BackupStyle.OutputStyle);
 
             VariableRangesControl.Bind(ref config.VariableBackup);
@@ -126,9 +124,10 @@ namespace FanucBackupComponent.GUIComponents
 
         private void OutputStyleComboBox_SelectedIndexChanged(object sender, EventArgs e)
         {
-            if (m_Config != null)
+            if (m_Config != null && OutputStyleComboBox.SelectedItem != null)
             {
-                BindOutputStyle((string)OutputStyleComboBox.SelectedItem);
+                m_Config.BackupStyle.OutputStyle = (string)OutputStyleComboBox.SelectedItem;
+                BindOutputStyle(m_Config.BackupStyle.OutputStyle);
             }
             OnSettingsChanged();
         }

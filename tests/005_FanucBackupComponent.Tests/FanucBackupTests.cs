@@ -1,0 +1,303 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Text.RegularExpressions;
+using System.Threading;
+using System.Windows.Forms;
+using FirebirdSql.Data.FirebirdClient;
+using FanucBackupComponent.Configuration;
+using FanucBackupComponent.TriggerStyle;
+using Predator.CNCService.Plugins;
+using Predator.CNCService.Plugins.Standard_GUI;
+using Xunit;
+
+namespace FanucBackupComponent.Tests
+{
+    /// <summary>A Firebird database of its own behind the Oracle client stand-in (127.0.0.1:3050), dropped afterwards.</summary>
+    public class BackupDatabase : IDisposable
+    {
+        public readonly string Path = "/tmp/fb005-test-" + Guid.NewGuid().ToString("N") + ".fdb";
+        public readonly string Password = Regex.Match(File.ReadAllText("/etc/firebird/3.0/SYSDBA.password"), "ISC_PASSWORD=\"?([^\"\\s]*)").Groups[1].Value;
+
+        public BackupDatabase()
+        {
+            FbConnection.CreateDatabase(ConnectionString);
+            using (var connection = new FbConnection(ConnectionString))
+            {
+                connection.Open();
+                new FbCommand("CREATE TABLE BACKUP (PART DOUBLE PRECISION, VARIABLE_NUMBER INTEGER, VARIABLE_VALUE DOUBLE PRECISION)", connection).ExecuteNonQuery();
+            }
+        }
+
+        public string ConnectionString
+        {
+            get { return "DataSource=127.0.0.1;Database=" + Path + ";User=SYSDBA;Password=" + Password + ";Pooling=false"; }
+        }
+
+        public void Dispose()
+        {
+            FbConnection.ClearAllPools();
+            FbConnection.DropDatabase(ConnectionString);
+        }
+    }
+
+    /// <summary>
+    /// The plug-in as the host joins it (factory, terminal, settings control) against the FOCAS stand-in (stubs/fwlib),
+    /// whose CNC file each test writes. A terminal polls on after Disconnect, so every test's CNC answers on a port of
+    /// its own and the terminals of earlier tests find no CNC.
+    /// </summary>
+    public class FanucBackupTests : IClassFixture<BackupDatabase>, IDisposable
+    {
+        private const string InsertCommand = "INSERT INTO BACKUP (PART, VARIABLE_NUMBER, VARIABLE_VALUE) VALUES (\\MacroValue200, \\Value1, \\Value2)";
+        private static int s_Port = 9100;
+        private static readonly string Folder = System.IO.Path.GetDirectoryName(typeof(FanucBackupTests).Assembly.Location);
+
+        private readonly BackupDatabase m_Database;
+        private readonly IPluginFactory m_Factory = new PluginFactory();
+        private readonly string m_Dir = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "fanuc005-" + Guid.NewGuid().ToString("N"));
+        private readonly string m_CncFile;
+        private readonly uint m_Port = (uint)Interlocked.Increment(ref s_Port);
+        private readonly List<string> m_Messages = new List<string>();
+        private readonly List<string> m_Errors = new List<string>();
+
+        public FanucBackupTests(BackupDatabase database)
+        {
+            m_Database = database;
+            Directory.CreateDirectory(m_Dir);
+            m_CncFile = System.IO.Path.Combine(m_Dir, "cnc.txt");
+            Environment.SetEnvironmentVariable("FWLIB_STANDIN_FILE", m_CncFile);
+            Environment.SetEnvironmentVariable("ODBCSYSINI", System.IO.Path.Combine(Folder, "odbc"));
+        }
+
+        public void Dispose()
+        {
+            Directory.Delete(m_Dir, true);
+        }
+
+        private void WriteCnc(string trigger)
+        {
+            File.WriteAllText(m_CncFile, "address 127.0.0.1 " + m_Port + "\npaths 1\n500 " + trigger + "\n100 12.5\n101 -3\n102\n200 42\n");
+        }
+
+        private bool TriggerIsReset()
+        {
+            return File.ReadAllLines(m_CncFile).Contains("500");
+        }
+
+        /// <summary>Trigger variable 500 fires on 1, variables 100 to 102 and 200 to 201 are backed up.</summary>
+        private DeviceConfig Settings(string outputStyle)
+        {
+            var config = new DeviceConfig();
+            var backup = new FanucBackupMachineConfig(config) { Address = "127.0.0.1", Port = m_Port };
+            backup.PollTimer.PollSpeed = 1;
+            backup.ConnectionStatus.EnableNoResponse = true;
+            backup.ConnectionStatus.StartNoResponse = "no response";
+            backup.BackupStyle.BackupVariableNumber = 500;
+            backup.BackupStyle.BackupVariableTriggerValue = "0001.00000000";
+            backup.BackupStyle.OutputStyle = outputStyle;
+            backup.VariableBackup.EnableVariableRange1 = true;
+            backup.VariableBackup.VariableStart1 = 100;
+            backup.VariableBackup.VariableEnd1 = 102;
+            backup.VariableBackup.VariableStart2 = 300;
+            backup.VariableBackup.VariableEnd2 = 301;
+            backup.VariableBackup.EnableVariableRange3 = true;
+            backup.VariableBackup.VariableStart3 = 201;
+            backup.VariableBackup.VariableEnd3 = 200;
+            return config;
+        }
+
+        /// <summary>Loads the settings into the factory's terminal, connects and polls until <paramref name="done"/> (25 s at most).</summary>
+        private ITerminal Poll(DeviceConfig settings, Func<bool> done)
+        {
+            ITerminal terminal = m_Factory.GetTerminal();
+            terminal.MessageReceived += (s, e) => { lock (m_Messages) m_Messages.Add(e.Message); };
+            terminal.LogError += (s, e) => { lock (m_Errors) m_Errors.Add(e.Message); };
+            Assert.True(terminal.LoadSettings(settings));
+            Assert.True(terminal.Connect());
+            Assert.True(SpinWait.SpinUntil(done, 25000));
+            Assert.True(terminal.Disconnect());
+            return terminal;
+        }
+
+        private const string Rows = "Variable, Value\r\n100, 0012.50000000\r\n101, -0003.00000000\r\n102, NaN\r\n200, 0042.00000000\r\n201, NaN\r\n";
+
+        [Fact]
+        public void TriggerThatDiffersMakesNoBackupAndTheCncRuns()
+        {
+            WriteCnc("2");
+            DeviceConfig settings = Settings("CSV");
+            new CSVBackupConfig(ref settings).SaveLocation = System.IO.Path.Combine(m_Dir, "backup.csv");
+
+            ITerminal terminal = Poll(settings, () => { Thread.Sleep(2500); return true; });
+
+            Assert.True(terminal.isResponding());
+            Assert.Contains("500 2", File.ReadAllLines(m_CncFile));
+            Assert.False(File.Exists(System.IO.Path.Combine(m_Dir, "backup.csv")));
+            Assert.Empty(m_Messages);
+        }
+
+        [Fact]
+        public void TriggeredBackupWritesTheEnabledRangesInOrderToTheTemplatedCsvAndResetsTheTrigger()
+        {
+            WriteCnc("1");
+            DeviceConfig settings = Settings("CSV");
+            new CSVBackupConfig(ref settings).SaveLocation = System.IO.Path.Combine(m_Dir, "part-\\MacroValue200-\\LongYear.csv");
+
+            Poll(settings, TriggerIsReset);
+
+            string file = System.IO.Path.Combine(m_Dir, "part-0042.00000000-" + DateTime.Now.Year + ".csv");
+            Assert.Equal(Rows, File.ReadAllText(file));
+        }
+
+        [Fact]
+        public void CsvAppendAddsABlockPerBackup()
+        {
+            WriteCnc("1");
+            DeviceConfig settings = Settings("CSV Append");
+            string file = System.IO.Path.Combine(m_Dir, "history.csv");
+            new CSVBackupConfig(ref settings).SaveLocation = file;
+
+            bool triggeredAgain = false;
+            Poll(settings, () =>
+            {
+                if (TriggerIsReset() && !triggeredAgain)
+                {
+                    triggeredAgain = true;
+                    WriteCnc("1");
+                }
+                return triggeredAgain && TriggerIsReset();
+            });
+
+            Assert.Equal(Rows + "\n" + Rows + "\n", File.ReadAllText(file));
+        }
+
+        [Theory]
+        [InlineData("127.0.0.1", 1)]
+        [InlineData("127.0.0.1/a b", 0)]
+        public void NoCncGivesTheNoResponseState(string address, uint portOffset)
+        {
+            WriteCnc("1");
+            DeviceConfig settings = Settings("CSV");
+            new FanucBackupMachineConfig(settings) { Address = address, Port = m_Port + portOffset };
+
+            ITerminal terminal = Poll(settings, () => { lock (m_Messages) return m_Messages.Count > 0; });
+
+            Assert.Equal("no response", m_Messages.First());
+            Assert.False(terminal.isResponding());
+            Assert.Contains("500 1", File.ReadAllLines(m_CncFile));
+        }
+
+        [Fact]
+        public void AccessBackupRunsToTheInsertWhichTheReadOnlyDriverRefuses()
+        {
+            WriteCnc("1");
+            DeviceConfig settings = Settings("Access");
+            string database = System.IO.Path.Combine(m_Dir, "backup.mdb");
+            File.Copy(System.IO.Path.Combine(Folder, "sample.mdb"), database);
+            new AccessBackupConfig(ref settings) { DatabasePath = database, SQLBackupCommand = InsertCommand };
+
+            Poll(settings, TriggerIsReset);
+
+            Assert.Equal(5, m_Errors.Count(e => e.StartsWith("Failed to execute Access SQL command") && e.Contains("OdbcException")));
+            Assert.DoesNotContain(m_Errors, e => e.StartsWith("Access Error code"));
+        }
+
+        [Fact]
+        public void OracleBackupInsertsARowPerVariableWithTheMacroValue()
+        {
+            WriteCnc("1");
+            DeviceConfig settings = Settings("Oracle");
+            new OracleBackupConfig(ref settings) { ServerName = "127.0.0.1", DatabaseName = m_Database.Path, UserName = "SYSDBA", Password = m_Database.Password, SQLBackupCommand = InsertCommand };
+
+            Poll(settings, TriggerIsReset);
+
+            var rows = new List<string>();
+            using (var connection = new FbConnection(m_Database.ConnectionString))
+            {
+                connection.Open();
+                var reader = new FbCommand("SELECT PART, VARIABLE_NUMBER, VARIABLE_VALUE FROM BACKUP ORDER BY VARIABLE_NUMBER", connection).ExecuteReader();
+                while (reader.Read())
+                {
+                    rows.Add(string.Format(System.Globalization.CultureInfo.InvariantCulture, "{0} {1} {2}", reader[0], reader[1], reader[2]));
+                }
+            }
+            Assert.Equal(new[] { "42 100 12.5", "42 101 -3", "42 102 ", "42 200 42", "42 201 " }, rows);
+            Assert.Empty(m_Errors);
+        }
+
+        [Fact]
+        public void SqlServerBackupLogsTheFailedConnectionAndResetsTheTrigger()
+        {
+            WriteCnc("1");
+            DeviceConfig settings = Settings("SQL Server");
+            new SQLServerBackupConfig(ref settings) { ServerName = "127.0.0.1,1", DatabaseName = "backup", UserName = "sa", Password = "secret", SQLBackupCommand = InsertCommand };
+
+            Poll(settings, TriggerIsReset);
+
+            Assert.Contains(m_Errors, e => e.StartsWith("SQL Error code") && e.Contains("SqlException"));
+        }
+
+        [Theory]
+        [InlineData("0001.00000000", "0001.00000000", true)]
+        [InlineData("0001.00000000", "1", false)]
+        [InlineData("0001.00000000", "0002.00000000", false)]
+        [InlineData("ON", "ON", false)]
+        public void TriggerFiresOnTheSameNumberText(string reading, string triggerValue, bool fires)
+        {
+            var trigger = new VariableTrigger(500, triggerValue);
+            trigger.SetVariableRequestMethod(number => reading);
+
+            Assert.Equal(fires, trigger.IsTriggered());
+        }
+
+        [Fact]
+        public void ConfigControlEditsTheSettingsOfEachOutputStyle()
+        {
+            DeviceConfig settings = Settings("CSV");
+            IConfigControl configControl = m_Factory.GetConfigControl();
+            int changes = 0;
+            configControl.SettingsChanged += (s, e) => changes++;
+            using (var form = new Form())
+            {
+                form.Controls.Add((Control)configControl);
+                form.Show();
+                Assert.True(configControl.LoadConfiguration(settings, false));
+                ((TabControl)((Control)configControl).Controls.Find("ConfigTabControl", true).Single()).SelectedIndex = 1;
+                var styles = (ComboBox)((Control)configControl).Controls.Find("OutputStyleComboBox", true).Single();
+                Func<TextBox[]> outputBoxes = () => ((Control)configControl).Controls.Find("OutputRowsControl", true).Single().Controls[0].Controls.OfType<TextBox>().ToArray();
+
+                Assert.False(configControl.IsSettingsValid());
+                outputBoxes()[0].Text = "/tmp/backup.csv";
+                Assert.True(configControl.IsSettingsValid());
+
+                styles.SelectedItem = "Oracle";
+                Assert.False(configControl.IsSettingsValid());
+                string[] oracle = { "127.0.0.1", "/tmp/backup.fdb", "BACKUP", "backup", InsertCommand };
+                TextBox[] boxes = outputBoxes();
+                for (int i = 0; i < oracle.Length; i++)
+                {
+                    boxes[i].Text = oracle[i];
+                }
+                Assert.True(configControl.IsSettingsValid());
+            }
+            string file = System.IO.Path.Combine(m_Dir, "settings.xml");
+            configControl.FinalConfiguration(settings).Save(file);
+            DeviceConfig saved = DeviceConfig.Load(file);
+            var savedOracle = new OracleBackupConfig(ref saved);
+            Assert.Equal("Oracle", new BackupStyleConfig(ref saved).OutputStyle);
+            Assert.Equal("/tmp/backup.csv", new CSVBackupConfig(ref saved).SaveLocation);
+            Assert.Equal(new[] { "/tmp/backup.fdb", "BACKUP", "backup", InsertCommand }, new[] { savedOracle.DatabaseName, savedOracle.UserName, savedOracle.Password, savedOracle.SQLBackupCommand });
+            Assert.True(changes > 0);
+        }
+
+        [Fact]
+        public void FactoryDescribesThePlugin()
+        {
+            PluginInformation info = m_Factory.GetProtocolInformation();
+            Assert.Equal("Fanuc Backup", info.Name);
+            Assert.Equal(ProtocolStyle.Backup, info.Style);
+            Assert.Equal(64, info.Icon.Width);
+        }
+    }
+}
