@@ -143,17 +143,16 @@ namespace SecureCincinnatiCM100Component
                     else
                     {
                         busyWaiting = false;
-                        // count grows on every pass, and a pass repeats only after a busy probe.
-                        // So a probe that succeeds on the third pass, after two one-minute busy
-                        // waits, is reported as NoResponse instead of being processed.
-                        if (count == 3)
-                        {
-                            OnLogTrace("Busy wait 3 strikes, this indicates the machine has sent busy for the last 3+ minutes." +
-                                        " Reporting no response instead.");
-                            result = m_Status.ChangeStateTo(MachineState.NoResponse);
-                            OnMessageReceived(result);
-                            return;
-                        }
+                    }
+                    // count grows on every pass, and a pass repeats only after a busy probe, so
+                    // the third busy probe in a row ends the poll as NoResponse.
+                    if (busyWaiting && count == 3)
+                    {
+                        OnLogTrace("Busy wait 3 strikes, this indicates the machine has sent busy for the last 3+ minutes." +
+                                    " Reporting no response instead.");
+                        result = m_Status.ChangeStateTo(MachineState.NoResponse);
+                        OnMessageReceived(result);
+                        return;
                     }
                 } while (busyWaiting);
 
