@@ -75,7 +75,7 @@ namespace SecureSiemensComponent.SecureSiemensDevice
             // Blocks the calling thread for a fixed 5 seconds after configuring.
             System.Threading.Thread.Sleep(TimeSpan.FromSeconds(5));
 
-            string output = ASCIIEncoding.ASCII.GetString(buff);
+            string output = ASCIIEncoding.ASCII.GetString(buff).TrimEnd('\0');
 
             string message = $"Configuring result: {output}";
 
@@ -168,7 +168,7 @@ namespace SecureSiemensComponent.SecureSiemensDevice
         {
             string commandedFeedrateValue = string.Format(RequestTags.CommandedFeedratePartial.Value, m_Channel);
 
-            OnLogTrace($"Configuring request to include SpindleLoad: '{commandedFeedrateValue}'");
+            OnLogTrace($"Configuring request to include Feedrate: '{commandedFeedrateValue}'");
 
             SecureWrap.AddDataElement(RequestTags.CommandedFeedratePartial.Key, commandedFeedrateValue, "STR");
         }
