@@ -7,13 +7,14 @@ using Predator.CNCService.Plugins.Standard_Configurations.EntryConfigs;
 
 namespace Predator.CNCService.Plugins.State_Machines
 {
-    /// <summary>An on/off signal: going high sends HighTemplate, going low LowTemplate; an unchanged signal nothing.</summary>
+    /// <summary>An on/off signal: going high sends HighTemplate, going low LowTemplate; an unchanged signal nothing. Enabled until a caller clears it (as the value machines).</summary>
     public class HighLowStateMachine
     {
         private bool? m_State;
 
         public HighLowStateMachine()
         {
+            Enabled = true;
             HighTemplate = string.Empty;
             LowTemplate = string.Empty;
         }
