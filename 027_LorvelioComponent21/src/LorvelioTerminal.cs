@@ -269,11 +269,7 @@ namespace LorvelioComponent_21
             // indexer throws.
             for (int index = 0; index < 10; index++)
             {
-                m_StateMachine.DigitalIOState.Add(new HighLowStateMachine());
-                // Each pass adds two machines to the list, an empty one and one built from the
-                // config. The Low value is passed as start and High as end, and index 0 is always
-                // passed.
-                LoadDigitalIOIndex(0, digitalIOConfig.Entries[index].Low, digitalIOConfig.Entries[index].High);
+                LoadDigitalIOIndex(index, digitalIOConfig.Entries[index].High, digitalIOConfig.Entries[index].Low);
             }
         }
 
