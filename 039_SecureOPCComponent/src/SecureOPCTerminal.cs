@@ -255,7 +255,7 @@ namespace SecureOPCComponent
 
         /// <summary>
         /// Only logs; it does not disable anything. Non-enterprise installs read at most tags 0 to
-        /// 9, so any enabled entry with Index 11 or above is reported. Every enabled threshold tag
+        /// 9, so any enabled entry with Index 10 or above is reported. Every enabled threshold tag
         /// is also reported, because thresholds are enterprise-only.
         /// </summary>
         private void EnterpriseFeatureLogging()
@@ -267,7 +267,7 @@ namespace SecureOPCComponent
 
             foreach (TagEntryConfig config in this.m_Configuration.TagConfiguration.Entries)
             {
-                if (config.Index >= 11 && config.Enabled)
+                if (config.Index >= 10 && config.Enabled)
                 {
                     this.OnLogError("Enterprise feature enabled on non-enterprise install: Tag: '{0}' - {1}", config.Index, config.Tag);
                 }
