@@ -1,0 +1,227 @@
+using System;
+using System.Collections.Generic;
+using System.Diagnostics;
+using System.IO;
+using System.Linq;
+using System.Net;
+using System.Net.Sockets;
+using System.Threading;
+using System.Windows.Forms;
+using MTConnectComponent.GUIComponents;
+using Predator.CNCService.Plugins;
+using Predator.CNCService.Plugins.Standard_GUI;
+using Predator.GUI;
+using Xunit;
+
+namespace MTConnectComponent.Tests
+{
+    /// <summary>One agent (stubs/HttpDevice) for the class, serving a temporary folder; each test polls its own subfolder.</summary>
+    public sealed class Agent : IDisposable
+    {
+        public static readonly string Here = AppDomain.CurrentDomain.BaseDirectory;
+        public readonly string Folder = Path.Combine(Path.GetTempPath(), "mtc021-" + Guid.NewGuid().ToString("N"));
+        public readonly int Port;
+        private readonly Process m_Process;
+
+        public Agent()
+        {
+            Directory.CreateDirectory(Folder);
+            File.Copy(Path.Combine(Here, "agent", "1.4", "probe.xml"), Path.Combine(Folder, "probe.xml"));
+            var listener = new TcpListener(IPAddress.Loopback, 0);
+            listener.Start();
+            Port = ((IPEndPoint)listener.LocalEndpoint).Port;
+            listener.Stop();
+            m_Process = Process.Start(new ProcessStartInfo("mono", string.Format("\"{0}\" --port {1} --folder \"{2}\" --root-file probe.xml", Path.Combine(Here, "HttpDevice.exe"), Port, Folder))
+                                      { UseShellExecute = false, RedirectStandardOutput = true });
+            m_Process.StandardOutput.ReadLine();
+        }
+
+        /// <summary>A subfolder holding the version's current document with the given replacements; returns its name.</summary>
+        public string Serve(string version, params string[] replacements)
+        {
+            string name = Guid.NewGuid().ToString("N");
+            Directory.CreateDirectory(Path.Combine(Folder, name));
+            Write(name, version, replacements);
+            return name;
+        }
+
+        public void Write(string name, string version, params string[] replacements)
+        {
+            string text = File.ReadAllText(Path.Combine(Here, "agent", version, "current"));
+            for (int i = 0; i + 1 < replacements.Length; i += 2)
+            {
+                text = text.Replace(replacements[i], replacements[i + 1]);
+            }
+            File.WriteAllText(Path.Combine(Folder, name, "current"), text);
+        }
+
+        public void Dispose()
+        {
+            m_Process.Kill();
+            Directory.Delete(Folder, true);
+        }
+    }
+
+    public class MTConnectPluginTests : IClassFixture<Agent>
+    {
+        private const string EStop = "ARMED", Triggered = "TRIGGERED";
+        private const string NoAlarm = "nativeCode=\"0\"/>", Alarm = "nativeCode=\"1010\">Spindle overload</Alarm>";
+        private readonly Agent m_Agent;
+        private readonly IPluginFactory m_Factory = new PluginFactory();
+        private readonly List<string> m_Lines = new List<string>();
+        private readonly List<string> m_Errors = new List<string>();
+
+        public MTConnectPluginTests(Agent agent)
+        {
+            m_Agent = agent;
+        }
+
+        private static DeviceConfig Settings(string address, string version)
+        {
+            DeviceConfig config = DeviceConfig.Load(Path.Combine(Agent.Here, "sample-settings.xml"));
+            config.SetString("Address", address);
+            config.SetString("ProtocolVersion", version);
+            config.SetString("StartAlarm", "Alarm \\Value (\\Type): \\Message");
+            return config;
+        }
+
+        private ITerminal Start(DeviceConfig settings)
+        {
+            ITerminal terminal = m_Factory.GetTerminal();
+            terminal.Enterprise = true;
+            terminal.MessageReceived += (s, e) => { lock (m_Lines) m_Lines.AddRange(e.Message.Split(new[] { '\r', '\n' }, StringSplitOptions.RemoveEmptyEntries)); };
+            terminal.LogError += (s, e) => { lock (m_Errors) m_Errors.Add(e.Message); };
+            Assert.True(terminal.LoadSettings(settings));
+            Assert.True(terminal.Connect());
+            return terminal;
+        }
+
+        private void WaitFor(params string[] lines)
+        {
+            SpinWait.SpinUntil(() => { lock (m_Lines) return lines.All(m_Lines.Contains); }, 5000);
+            lock (m_Lines) Assert.Subset(new HashSet<string>(m_Lines), new HashSet<string>(lines));
+        }
+
+        [Theory]
+        [InlineData("1.1")]
+        [InlineData("1.2")]
+        [InlineData("1.3")]
+        [InlineData("1.4")]
+        public void PollActiveInAutomaticReportsTheGridStateValuesAndTagThroughHostAndPort(string version)
+        {
+            string folder = m_Agent.Serve(version);
+            ITerminal terminal = Start(Settings("localhost:" + m_Agent.Port + "/" + folder, version));
+            WaitFor("CS", "Parts: 42", "Program: O1234", "Spindle: 1200 rpm", "Feed override: 100%", "Program item: pgm");
+            Assert.True(terminal.isResponding());
+            Assert.True(terminal.Disconnect());
+        }
+
+        public static IEnumerable<object[]> States()
+        {
+            foreach (string version in new[] { "1.1", "1.2", "1.3", "1.4" })
+            {
+                bool grid = version == "1.3" || version == "1.4";
+                yield return new object[] { version, EStop, Triggered, "E-stop" };
+                yield return new object[] { version, NoAlarm, Alarm, grid ? "Alarm 1010 (OTHER): Spindle overload" : "Alarm Spindle overload (OTHER): Spindle overload" };
+                yield return new object[] { version, ">AVAILABLE<", ">UNAVAILABLE<", "Machine unavailable" };
+            }
+        }
+
+        [Theory]
+        [MemberData(nameof(States))]
+        public void EStopAlarmAndUnavailableAreReportedAndEndWhenTheyClear(string version, string from, string to, string expected)
+        {
+            string folder = m_Agent.Serve(version, from, to);
+            ITerminal terminal = Start(Settings("http://127.0.0.1:" + m_Agent.Port + "/" + folder, version));
+            WaitFor(expected);
+            Assert.DoesNotContain("CS", m_Lines);
+            m_Agent.Write(folder, version);
+            WaitFor("CS");
+            Assert.True(terminal.Disconnect());
+            Assert.Equal(1, m_Lines.Count(l => l == expected));
+        }
+
+        [Theory]
+        [InlineData("1.3")]
+        [InlineData("1.4")]
+        public void EachSpindleReportsItsOwnGridState(string version)
+        {
+            DeviceConfig settings = Settings("http://127.0.0.1:" + m_Agent.Port + "/" + m_Agent.Serve(version), version);
+            settings.SetString("SpindleHandlingStyle", "2 Spindles");
+            settings.SetString("SpindleName", "S1dir");
+            settings.SetString("SpindleName2", "S2dir");
+            ITerminal terminal = Start(settings);
+            // Spindle 1 turns: active; spindle 2 stands: an active automatic program counts as ready for it.
+            WaitFor("CS", "2CE");
+            Assert.True(terminal.Disconnect());
+        }
+
+        [Theory]
+        [InlineData("1.1")]
+        [InlineData("1.2")]
+        [InlineData("1.3")]
+        [InlineData("1.4")]
+        public void NoAgentIsNotResponding(string version)
+        {
+            ITerminal terminal = Start(Settings("http://127.0.0.1:1/", version));
+            SpinWait.SpinUntil(() => { lock (m_Errors) return m_Errors.Any(e => e.Contains("Connection refused")); }, 10000);
+            Assert.False(terminal.isResponding());
+            Assert.True(terminal.Disconnect());
+            Assert.DoesNotContain("CS", m_Lines);
+        }
+
+        [Fact]
+        public void AFileAddressNotEndingInCurrentIsReadAsGiven()
+        {
+            string folder = m_Agent.Serve("1.4");
+            ITerminal terminal = Start(Settings(Path.Combine(m_Agent.Folder, folder, "current") + ".xml", "1.4"));
+            File.Copy(Path.Combine(m_Agent.Folder, folder, "current"), Path.Combine(m_Agent.Folder, folder, "current.xml"));
+            WaitFor("CS");
+            Assert.True(terminal.Disconnect());
+        }
+
+        [Fact]
+        public void BrowserListsTheAgentsDevices()
+        {
+            using (var browser = new MTConnectBrowser { Address = "localhost:" + m_Agent.Port })
+            {
+                browser.Show();
+                var list = (ListView)browser.Controls.Find("MachineListView", true).Single();
+                var deadline = DateTime.Now.AddSeconds(5);
+                while (list.Items.Count < 2 && DateTime.Now < deadline)
+                {
+                    Application.DoEvents();
+                    Thread.Sleep(20);
+                }
+                Assert.Equal(new[] { "VMC", "Lathe" }, list.Items.Cast<ListViewItem>().Select(i => i.Text));
+            }
+        }
+
+        [Fact]
+        public void SetupControlEditsTheSettingsAndSwitchesVersion()
+        {
+            DeviceConfig settings = Settings("127.0.0.1:5000", "1.4");
+            IConfigControl configControl = m_Factory.GetConfigControl();
+            var control = (Control)configControl;
+            using (var form = new Form())
+            {
+                form.Controls.Add(control);
+                form.Show();
+                Assert.True(configControl.LoadConfiguration(settings, true));
+                control.Controls.Find("MachineURLAddressTextBox", true).Single().Text = "agent:7878";
+                var versions = (ComboBox)control.Controls.Find("VersionSelectComboBox", true).Single();
+                Assert.Equal("Version 1.4", versions.SelectedItem);
+                ((TabControl)control.Controls.Find("ConfigTabControl", true).Single()).SelectedTab = (TabPage)control.Controls.Find("MachineStatusTabPage", true).Single();
+                versions.SelectedItem = "Version 1.2";
+                control.Controls.Find("FeedHoldActive1_2TextBox", true).Single().Text = "HOLD";
+                Assert.True(configControl.IsSettingsValid());
+            }
+            string file = Path.Combine(m_Agent.Folder, "saved.xml");
+            configControl.FinalConfiguration(settings).Save(file);
+            DeviceConfig saved = DeviceConfig.Load(file);
+            Assert.Equal("agent:7878", saved.GetString("Address", null));
+            Assert.Equal("1.2", saved.GetString("ProtocolVersion", null));
+            Assert.Equal("HOLD", saved.GetString("FeedHoldActive", null));
+        }
+    }
+}
