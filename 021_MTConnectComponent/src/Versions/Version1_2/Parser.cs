@@ -79,7 +79,7 @@ namespace MTConnectComponent.Versions.Version1_2
         #region SelectFirstNodeText
         /// <summary>
         /// Returns the text of the first match, or an empty string when nothing matches or the
-        /// match is neither an element nor a text node. The result is never null, so callers can
+        /// match is neither an element, an attribute nor a text node. The result is never null, so callers can
         /// call ToUpper on it without checking.
         /// </summary>
         public string SelectFirstNodeText(string xpath)
