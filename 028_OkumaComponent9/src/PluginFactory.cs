@@ -1,4 +1,5 @@
-using OkumaComponent_9.GUIComponents;
+using LorvelioComponent_21;
+using LorvelioComponent_21.GUIComponents;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_GUI;
 
@@ -16,7 +17,7 @@ namespace OkumaComponent_9
         ITerminal IPluginFactory.GetTerminal()
         {
             // Each call builds a new terminal, so no terminal state is shared between callers.
-            return new OkumaTerminal();
+            return new LorvelioTerminal();
         }
 
         /// <summary>
@@ -27,7 +28,7 @@ namespace OkumaComponent_9
         {
             // A fresh setup control is returned on every call; nothing here caches or reuses an
             // earlier one.
-            return new OkumaConfigSetupControl();
+            return new LorvelioConfigSetupControl();
         }
 
         /// <summary>
