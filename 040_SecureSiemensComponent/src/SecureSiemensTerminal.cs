@@ -941,7 +941,7 @@ namespace SecureSiemensComponent
             }
             foreach (TagEntryConfig entry in m_Configuration.Tags.Entries)
             {
-                if(entry.Index >= 11 && entry.Enabled)
+                if(entry.Index >= 10 && entry.Enabled)
                     OnLogError(@"Enterprise feature enabled on non-enterprise install: Tag: '{0}' - {1}", entry.Index, entry.Tag);
             }
             foreach (ThresholdTagEntryConfig entry in m_Configuration.ThresholdTags.Entries)

@@ -172,6 +172,7 @@ namespace SecureSiemensComponent.Tests
             int port = Agent.FreePort();
             Start(port, false);
             Assert.Contains(m_Errors, e => e.Contains("Threshold Tag: '0'"));
+            Assert.Contains(m_Errors, e => e.Contains("Tag: '10'"));
             WaitFor("no response");
             Assert.False(m_Terminal.isResponding());
             using (var agent = new Agent(port, Machine()))
