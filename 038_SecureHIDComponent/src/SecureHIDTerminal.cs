@@ -248,9 +248,9 @@ namespace SecureHIDComponent
 
 			foreach (var regex in m_Configuration.Entries)
 			{
-				// Entries with an index of 11 or more are treated as enterprise patterns. They are
-				// logged here but still loaded.
-				if (regex.Index >= 11 && regex.Enabled)
+				// Entries from index 10 (the 11th, the first one the poll leaves out) are enterprise
+				// patterns. They are logged here but still loaded.
+				if (regex.Index >= 10 && regex.Enabled)
 				{
 					OnLogError("Enterprise feature enabled on non-enterprise install: Regex: '{0}' - {1}", regex.Index,
 						regex.Regex);
