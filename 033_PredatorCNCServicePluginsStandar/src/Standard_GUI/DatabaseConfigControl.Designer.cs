@@ -1,6 +1,6 @@
-namespace SQLServerComponent
+namespace Predator.CNCService.Plugins.Standard_GUI
 {
-    partial class SQLServerConfigControl
+    partial class DatabaseConfigControl
     {
         private System.ComponentModel.IContainer components = null;
 
@@ -17,30 +17,30 @@ namespace SQLServerComponent
 
         private void InitializeComponent()
         {
-            this.SQLServerTabControl = new System.Windows.Forms.TabControl();
+            this.DatabaseTabControl = new System.Windows.Forms.TabControl();
             this.MachineConnectionTabPage = new System.Windows.Forms.TabPage();
             this.QueryTableLayoutPanel = new System.Windows.Forms.TableLayoutPanel();
             this.ServerNameAddressBox = new Predator.GUI.PingAddressBox();
             this.DatabaseNameTextBox = new System.Windows.Forms.TextBox();
             this.UserNameTextBox = new System.Windows.Forms.TextBox();
             this.PasswordTextBox = new System.Windows.Forms.TextBox();
-            this.SQLServerPollTimersControl = new Predator.CNCService.Plugins.Standard_GUI.PollTimersControl();
+            this.DatabasePollTimersControl = new Predator.CNCService.Plugins.Standard_GUI.PollTimersControl();
             this.QueryConnectionMachineStatusControl = new Predator.CNCService.Plugins.Standard_GUI.ConnectionMachineStatusControl();
             this.QueryTabPages = new System.Windows.Forms.TabPage[5];
             this.ThresholdTabPages = new System.Windows.Forms.TabPage[5];
             this.TagControls = new Predator.CNCService.Plugins.Standard_GUI.TagControl[5];
             this.ThresholdControls = new Predator.CNCService.Plugins.Standard_GUI.TagThresholdControl[5];
-            this.SQLServerTabControl.SuspendLayout();
+            this.DatabaseTabControl.SuspendLayout();
             this.MachineConnectionTabPage.SuspendLayout();
             this.QueryTableLayoutPanel.SuspendLayout();
             this.SuspendLayout();
             // 
-            // SQLServerTabControl
+            // DatabaseTabControl
             // 
-            this.SQLServerTabControl.Controls.Add(this.MachineConnectionTabPage);
-            this.SQLServerTabControl.Dock = System.Windows.Forms.DockStyle.Fill;
-            this.SQLServerTabControl.Name = "SQLServerTabControl";
-            this.SQLServerTabControl.SelectedIndex = 0;
+            this.DatabaseTabControl.Controls.Add(this.MachineConnectionTabPage);
+            this.DatabaseTabControl.Dock = System.Windows.Forms.DockStyle.Fill;
+            this.DatabaseTabControl.Name = "DatabaseTabControl";
+            this.DatabaseTabControl.SelectedIndex = 0;
             // 
             // MachineConnectionTabPage
             // 
@@ -64,11 +64,11 @@ namespace SQLServerComponent
             this.QueryTableLayoutPanel.Controls.Add(this.UserNameTextBox, 1, 2);
             this.QueryTableLayoutPanel.Controls.Add(NewLabel("Password"), 2, 2);
             this.QueryTableLayoutPanel.Controls.Add(this.PasswordTextBox, 3, 2);
-            this.QueryTableLayoutPanel.Controls.Add(this.SQLServerPollTimersControl, 0, 3);
+            this.QueryTableLayoutPanel.Controls.Add(this.DatabasePollTimersControl, 0, 3);
             this.QueryTableLayoutPanel.Controls.Add(this.QueryConnectionMachineStatusControl, 0, 4);
             this.QueryTableLayoutPanel.SetColumnSpan(this.ServerNameAddressBox, 3);
             this.QueryTableLayoutPanel.SetColumnSpan(this.DatabaseNameTextBox, 3);
-            this.QueryTableLayoutPanel.SetColumnSpan(this.SQLServerPollTimersControl, 2);
+            this.QueryTableLayoutPanel.SetColumnSpan(this.DatabasePollTimersControl, 2);
             this.QueryTableLayoutPanel.SetColumnSpan(this.QueryConnectionMachineStatusControl, 4);
             this.QueryTableLayoutPanel.Dock = System.Windows.Forms.DockStyle.Fill;
             this.QueryTableLayoutPanel.Name = "QueryTableLayoutPanel";
@@ -98,11 +98,11 @@ namespace SQLServerComponent
             this.PasswordTextBox.UseSystemPasswordChar = true;
             this.PasswordTextBox.TextChanged += new System.EventHandler(this.AnyControl_SettingsChanged);
             // 
-            // SQLServerPollTimersControl, QueryConnectionMachineStatusControl
+            // DatabasePollTimersControl, QueryConnectionMachineStatusControl
             // 
-            this.SQLServerPollTimersControl.Dock = System.Windows.Forms.DockStyle.Fill;
-            this.SQLServerPollTimersControl.Name = "SQLServerPollTimersControl";
-            this.SQLServerPollTimersControl.SettingsChanged += new System.EventHandler(this.AnyControl_SettingsChanged);
+            this.DatabasePollTimersControl.Dock = System.Windows.Forms.DockStyle.Fill;
+            this.DatabasePollTimersControl.Name = "DatabasePollTimersControl";
+            this.DatabasePollTimersControl.SettingsChanged += new System.EventHandler(this.AnyControl_SettingsChanged);
             this.QueryConnectionMachineStatusControl.Dock = System.Windows.Forms.DockStyle.Fill;
             this.QueryConnectionMachineStatusControl.Name = "QueryConnectionMachineStatusControl";
             this.QueryConnectionMachineStatusControl.ShowUnavailable = false;
@@ -125,19 +125,19 @@ namespace SQLServerComponent
                 this.TagControls[i].SettingsChanged += new System.EventHandler(this.AnyControl_SettingsChanged);
                 this.ThresholdControls[i].SettingsChanged += new System.EventHandler(this.AnyControl_SettingsChanged);
             }
-            this.SQLServerTabControl.Controls.AddRange(this.QueryTabPages);
-            this.SQLServerTabControl.Controls.AddRange(this.ThresholdTabPages);
+            this.DatabaseTabControl.Controls.AddRange(this.QueryTabPages);
+            this.DatabaseTabControl.Controls.AddRange(this.ThresholdTabPages);
             // 
-            // SQLServerConfigControl
+            // DatabaseConfigControl
             // 
             this.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font;
             this.AutoScroll = true;
             this.AutoScrollMinSize = new System.Drawing.Size(500, 510);
-            this.Controls.Add(this.SQLServerTabControl);
+            this.Controls.Add(this.DatabaseTabControl);
             this.Margin = new System.Windows.Forms.Padding(0);
-            this.Name = "SQLServerConfigControl";
+            this.Name = GetType().Name;
             this.Size = new System.Drawing.Size(1040, 700);
-            this.SQLServerTabControl.ResumeLayout(false);
+            this.DatabaseTabControl.ResumeLayout(false);
             this.MachineConnectionTabPage.ResumeLayout(false);
             this.QueryTableLayoutPanel.ResumeLayout(false);
             this.QueryTableLayoutPanel.PerformLayout();
@@ -159,14 +159,14 @@ namespace SQLServerComponent
 
         #endregion
 
-        private System.Windows.Forms.TabControl SQLServerTabControl;
+        private System.Windows.Forms.TabControl DatabaseTabControl;
         private System.Windows.Forms.TabPage MachineConnectionTabPage;
         private System.Windows.Forms.TableLayoutPanel QueryTableLayoutPanel;
         private Predator.GUI.PingAddressBox ServerNameAddressBox;
         private System.Windows.Forms.TextBox DatabaseNameTextBox;
         private System.Windows.Forms.TextBox UserNameTextBox;
         private System.Windows.Forms.TextBox PasswordTextBox;
-        private Predator.CNCService.Plugins.Standard_GUI.PollTimersControl SQLServerPollTimersControl;
+        private Predator.CNCService.Plugins.Standard_GUI.PollTimersControl DatabasePollTimersControl;
         private Predator.CNCService.Plugins.Standard_GUI.ConnectionMachineStatusControl QueryConnectionMachineStatusControl;
         private System.Windows.Forms.TabPage[] QueryTabPages;
         private System.Windows.Forms.TabPage[] ThresholdTabPages;
