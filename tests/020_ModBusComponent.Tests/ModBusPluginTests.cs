@@ -9,6 +9,7 @@ using ModBusComponent.Device;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.GUI;
+using TestSupport;
 using Xunit;
 
 namespace ModBusComponent.Tests
@@ -50,46 +51,16 @@ inputreg 10 float:DCBA 3.25
         }
 
         /// <summary>The factory's terminal, loaded and connected as the host does; disconnected on Dispose.</summary>
-        private sealed class Run : IDisposable
+        private TerminalRecorder Start(DeviceConfig settings, bool enterprise = true)
         {
-            public readonly ITerminal Terminal;
-            private readonly List<string> m_Messages = new List<string>();
-            private readonly List<string> m_Errors = new List<string>();
-
-            public Run(IPluginFactory factory, DeviceConfig settings, bool enterprise = true)
-            {
-                Terminal = factory.GetTerminal();
-                Terminal.Enterprise = enterprise;
-                Terminal.MessageReceived += (s, e) => { lock (m_Messages) m_Messages.Add(e.Message); };
-                Terminal.LogError += (s, e) => { lock (m_Errors) m_Errors.Add(e.Message); };
-                Assert.True(Terminal.LoadSettings(settings));
-                Assert.True(Terminal.Connect());
-            }
-
-            public string[] Messages { get { lock (m_Messages) return m_Messages.ToArray(); } }
-            public string[] Errors { get { lock (m_Errors) return m_Errors.ToArray(); } }
-
-            public void WaitFor(string message)
-            {
-                Assert.True(SpinWait.SpinUntil(() => Messages.Contains(message), 10000), "no '" + message + "' in: " + string.Join(" | ", Messages));
-            }
-
-            public void WaitForError(string part)
-            {
-                Assert.True(SpinWait.SpinUntil(() => Errors.Any(e => e.Contains(part)), 10000), "no '" + part + "' in: " + string.Join(" | ", Errors));
-            }
-
-            public void Dispose()
-            {
-                Terminal.Disconnect();
-            }
+            return new TerminalRecorder().Start(m_Factory, settings, enterprise);
         }
 
         [Fact]
         public void PollReportsBitsOnChangeAndRegistersInEachFormatScaled()
         {
             using (var slave = new ModbusSlave(Seed))
-            using (var run = new Run(m_Factory, Settings(slave.Port, m =>
+            using (var run = Start(Settings(slave.Port, m =>
             {
                 Set(m.Coils[0], 0, "Coil 0 on", "Coil 0 off");
                 Set(m.Coils[1], 1, "Coil 1 on", "Coil 1 off");
@@ -102,9 +73,9 @@ inputreg 10 float:DCBA 3.25
                 Set(m.InputRegisters[1], 10, "Float \\Value", "", ReadType.Float_HL);
             })))
             {
-                run.WaitFor("Parts 70000");
+                run.WaitFor("Parts 70000", 10000);
                 slave.Seed(Seed.Replace("coil 0 1 0", "coil 0 0 0").Replace("string MODBUS", "string O1234"));
-                run.WaitFor("End of MODBUSProgram O1234");
+                run.WaitFor("End of MODBUSProgram O1234", 10000);
 
                 Assert.Equal(new[] { "Coil 0 on", "Coil 1 off", "Door open", "Double 1234.5", "Float 3.25",
                                      "Word 4660 (high 18, low 52) tenths 466", "Float 12.5 doubled 25", "Program MODBUS", "Parts 70000",
@@ -118,7 +89,7 @@ inputreg 10 float:DCBA 3.25
         public void ThresholdRegisterIsReportedWhenItMovesPastItsThreshold()
         {
             using (var slave = new ModbusSlave("inputreg 20 word 75\n"))
-            using (var run = new Run(m_Factory, Settings(slave.Port, m =>
+            using (var run = Start(Settings(slave.Port, m =>
             {
                 ModBusThresholdEntryConfig entry = m.ThresholdInputRegisters[0];
                 entry.Enabled = true;
@@ -127,13 +98,13 @@ inputreg 10 float:DCBA 3.25
                 entry.Output = "Load \\Value (change \\Delta) half \\ScaledValue(0.5)";
             })))
             {
-                run.WaitFor("Load 75 (change 0) half 37.5");
+                run.WaitFor("Load 75 (change 0) half 37.5", 10000);
                 slave.Seed("inputreg 20 word 80\n");
                 Thread.Sleep(2500);
                 slave.Seed("inputreg 20 word 90\n");
-                run.WaitFor("Load 90 (change 15) half 45");
+                run.WaitFor("Load 90 (change 15) half 45", 10000);
 
-                Assert.Equal(2, run.Messages.Length);
+                Assert.Equal(2, run.Messages.Count);
             }
         }
 
@@ -143,14 +114,14 @@ inputreg 10 float:DCBA 3.25
             using (var slave = new ModbusSlave(Seed, 0, "--unit 7"))
             {
                 Action<ModBusConfig, byte> unit = (m, id) => { m.HasUnitID = true; m.UnitID = id; Set(m.Coils[0], 0, "Coil 0 on"); };
-                using (var run = new Run(m_Factory, Settings(slave.Port, m => unit(m, 7))))
+                using (var run = Start(Settings(slave.Port, m => unit(m, 7))))
                 {
-                    run.WaitFor("Coil 0 on");
-                    Assert.Contains("Connection has a UnitID of '7'", run.Errors);
+                    run.WaitFor("Coil 0 on", 10000);
+                    lock (run.Errors) Assert.Contains("Connection has a UnitID of '7'", run.Errors);
                 }
-                using (var run = new Run(m_Factory, Settings(slave.Port, m => unit(m, 8))))
+                using (var run = Start(Settings(slave.Port, m => unit(m, 8))))
                 {
-                    run.WaitForError("Error on Coil Read. Address: 0");
+                    run.Until(() => run.Errors.Any(e => e.Contains("Error on Coil Read. Address: 0")), 10000);
                     Assert.Empty(run.Messages);
                 }
             }
@@ -159,15 +130,15 @@ inputreg 10 float:DCBA 3.25
         [Fact]
         public void NoSlaveReportsNoResponseUntilOneAnswers()
         {
-            int port = ModbusSlave.FreePort();
-            using (var run = new Run(m_Factory, Settings(port, m => Set(m.Coils[0], 0, "Coil 0 on"))))
+            int port = Ports.Free();
+            using (var run = Start(Settings(port, m => Set(m.Coils[0], 0, "Coil 0 on"))))
             {
-                run.WaitFor("no response");
+                run.WaitFor("no response", 10000);
                 Assert.False(run.Terminal.isResponding());
 
                 using (new ModbusSlave(Seed, port))
                 {
-                    run.WaitFor("Coil 0 on");
+                    run.WaitFor("Coil 0 on", 10000);
                 }
                 Assert.Equal(new[] { "no response", "responding", "Coil 0 on" }, run.Messages.Take(3));
                 Assert.True(run.Terminal.isResponding());
@@ -178,30 +149,23 @@ inputreg 10 float:DCBA 3.25
         public void ConfigControlShowsEditsAndSavesTheSettings()
         {
             DeviceConfig settings = Settings(502, m => Set(m.Coils[0], 0, "Coil 0 on", "Coil 0 off"));
-            IConfigControl configControl = m_Factory.GetConfigControl();
-            int changes = 0;
-            configControl.SettingsChanged += (s, e) => changes++;
-            using (var form = new Form())
+            var ui = new ConfigControlForm(m_Factory);
+            using (ui.Form)
             {
-                form.Controls.Add((Control)configControl);
-                form.Show();
-                Assert.True(configControl.LoadConfiguration(settings, true));
-                Control coils = Find<Control>((Control)configControl, "Coil1_10Control");
+                Assert.True(ui.Config.LoadConfiguration(settings, true));
+                Control coils = Find<Control>(ui.Control, "Coil1_10Control");
                 Assert.Equal("Coil 0 off", Find<HighlightTextBox>(coils, "LowTextBox1").Text);
 
-                Find<PingAddressBox>((Control)configControl, "MachineURLTextBox").Text = "localhost";
-                Assert.True(changes > 0);
+                Find<PingAddressBox>(ui.Control, "MachineURLTextBox").Text = "localhost";
+                Assert.True(ui.Changes > 0);
                 // A tab's bindings carry edits once the tab is shown, as when the user opens it.
-                Find<TabControl>((Control)configControl, "ModBusTabControl").SelectedTab = (TabPage)coils.Parent;
+                Find<TabControl>(ui.Control, "ModBusTabControl").SelectedTab = (TabPage)coils.Parent;
                 Find<HighlightTextBox>(coils, "HighTextBox1").Text = "Spindle on";
                 Find<CheckBox>(coils, "EnableCheckBox2").Checked = true;
                 Find<NumericUpDown>(coils, "AddressNumericUpDown2").Value = 7;
-                Assert.True(configControl.IsSettingsValid());
+                Assert.True(ui.Config.IsSettingsValid());
             }
-            string path = Path.GetTempFileName();
-            configControl.FinalConfiguration(settings).Save(path);
-            DeviceConfig saved = DeviceConfig.Load(path);
-            File.Delete(path);
+            DeviceConfig saved = ui.Saved(settings);
             var modbus = new ModBusConfig(ref saved);
             Assert.Equal("localhost", modbus.MachineURL);
             Assert.Equal("Spindle on", modbus.Coils[0].Start);
@@ -213,13 +177,13 @@ inputreg 10 float:DCBA 3.25
         public void NonEnterpriseReadsTenEntriesAndLogsTheEleventh()
         {
             using (var slave = new ModbusSlave(Seed))
-            using (var run = new Run(m_Factory, Settings(slave.Port, m =>
+            using (var run = Start(Settings(slave.Port, m =>
             {
                 for (uint i = 0; i < 11; i++)
                     Set(m.Coils[i], 0, "Coil #" + (i + 1));
             }), false))
             {
-                run.WaitFor("Coil #10");
+                run.WaitFor("Coil #10", 10000);
                 Thread.Sleep(1500);
 
                 Assert.Equal(Enumerable.Range(1, 10).Select(i => "Coil #" + i), run.Messages);
@@ -284,9 +248,7 @@ inputreg 50 string:BA AB-12
         [Fact]
         public void FactoryDescribesThePlugin()
         {
-            PluginInformation info = m_Factory.GetProtocolInformation();
-            Assert.Equal("ModBus", info.Name);
-            Assert.Equal(64, info.Icon.Width);
+            PluginAssert.Describes(m_Factory, "ModBus");
         }
 
         private static T Find<T>(Control parent, string name) where T : Control

@@ -1,68 +1,21 @@
 using System;
 using System.Collections.Generic;
-using System.Diagnostics;
-using System.IO;
 using System.Linq;
-using System.Net;
-using System.Net.Sockets;
 using System.Threading;
 using System.Windows.Forms;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.GUI;
+using TestSupport;
 using Xunit;
+using static TestSupport.ConfigControlForm;
 
 namespace SecureCincinnatiCM100Component.Tests
 {
-    /// <summary>The shop-floor agent stand-in on a free loopback port, answering from a data file the test writes.</summary>
-    public sealed class Agent : IDisposable
-    {
-        public readonly int Port = FreePort();
-        public readonly List<string> Output = new List<string>();
-        private readonly string m_DataFile = Path.GetTempFileName();
-        private readonly Process m_Process;
-
-        public Agent(params string[] data)
-        {
-            Write(data);
-            var start = new ProcessStartInfo("mono", "\"" + typeof(ShopFloorAgent.Program).Assembly.Location + "\" --port " + Port + " --data \"" + m_DataFile + "\"")
-            {
-                UseShellExecute = false,
-                RedirectStandardOutput = true,
-            };
-            m_Process = Process.Start(start);
-            m_Process.OutputDataReceived += (s, e) => { if (e.Data != null) lock (Output) Output.Add(e.Data); };
-            m_Process.BeginOutputReadLine();
-            Assert.True(SpinWait.SpinUntil(() => { lock (Output) return Output.Count > 0; }, 10000), "the agent did not start");
-        }
-
-        public void Write(params string[] data)
-        {
-            File.WriteAllLines(m_DataFile, data);
-        }
-
-        public static int FreePort()
-        {
-            var listener = new TcpListener(IPAddress.Loopback, 0);
-            listener.Start();
-            int port = ((IPEndPoint)listener.LocalEndpoint).Port;
-            listener.Stop();
-            return port;
-        }
-
-        public void Dispose()
-        {
-            m_Process.Kill();
-            m_Process.WaitForExit();
-            File.Delete(m_DataFile);
-        }
-    }
-
     public class SecureCincinnatiCM100PluginTests : IDisposable
     {
         private readonly IPluginFactory m_Factory = new PluginFactory();
-        private readonly List<string> m_Messages = new List<string>();
-        private ITerminal m_Terminal;
+        private readonly TerminalRecorder m_Run = new TerminalRecorder(TerminalRecorder.Trimmed);
 
         private static DeviceConfig Settings(int port)
         {
@@ -80,40 +33,28 @@ namespace SecureCincinnatiCM100Component.Tests
             return config;
         }
 
-        private void Start(int port)
-        {
-            m_Terminal = m_Factory.GetTerminal();
-            m_Terminal.MessageReceived += (s, e) => { if (e.Message.Length > 0) lock (m_Messages) m_Messages.Add(e.Message); };
-            Assert.True(m_Terminal.LoadSettings(Settings(port)));
-            Assert.True(m_Terminal.Connect());
-        }
-
         private void WaitFor(params string[] messages)
         {
-            Assert.True(SpinWait.SpinUntil(() => { lock (m_Messages) return m_Messages.SequenceEqual(messages); }, 8000),
-                "messages: " + string.Join(" | ", m_Messages));
+            m_Run.Until(() => m_Run.Messages.SequenceEqual(messages), 8000);
         }
 
         public void Dispose()
         {
-            if (m_Terminal != null)
-            {
-                m_Terminal.Disconnect();
-            }
+            m_Run.Dispose();
         }
 
         [Fact]
         public void PollReportsCycleIdleAndAlarmFromTheStatusCode()
         {
-            using (var agent = new Agent("STATUS=1900", "ALARM="))
+            using (var agent = new AgentProcess("STATUS=1900", "ALARM="))
             {
-                Start(agent.Port);
+                m_Run.Start(m_Factory, Settings(agent.Port));
                 WaitFor("cycle");
                 agent.Write("STATUS=1902", "ALARM=");
                 WaitFor("cycle", "cycle end;");
                 agent.Write("STATUS=2105", "ALARM=Spindle overload");
                 WaitFor("cycle", "cycle end;", "alarm Spindle overload");
-                Assert.True(m_Terminal.isResponding());
+                Assert.True(m_Run.Terminal.isResponding());
                 lock (agent.Output) Assert.Contains("CONFIGURE DBNM=CM100 -> CONFIGURE_OK", agent.Output);
             }
         }
@@ -121,24 +62,24 @@ namespace SecureCincinnatiCM100Component.Tests
         [Fact]
         public void NoAgentReportsNoResponse()
         {
-            Start(Agent.FreePort());
+            m_Run.Start(m_Factory, Settings(Ports.Free()));
             WaitFor("no response");
-            Assert.False(m_Terminal.isResponding());
+            Assert.False(m_Run.Terminal.isResponding());
         }
 
         [Fact]
         public void UnconfiguredAgentIsConfiguredAgainAndStaleOrUnreadableCodesAreHandled()
         {
-            using (var agent = new Agent("CONFIGURE=CONFIGURE_FAIL no database", "STATUS=1900|STALE", "ALARM="))
+            using (var agent = new AgentProcess("CONFIGURE=CONFIGURE_FAIL no database", "STATUS=1900|STALE", "ALARM="))
             {
-                Start(agent.Port);
+                m_Run.Start(m_Factory, Settings(agent.Port));
                 WaitFor("no response");
                 agent.Write("STATUS=1900|STALE", "ALARM=");
                 WaitFor("no response", "responding;");
                 Thread.Sleep(2500);
                 agent.Write("STATUS=E-STOP", "ALARM=Emergency stop");
                 WaitFor("no response", "responding;", "error response");
-                lock (agent.Output) Assert.Equal(2, agent.Output.Count(l => l.StartsWith("CONFIGURE DBNM=CM100")));
+                Assert.Equal(2, agent.Count("CONFIGURE DBNM=CM100"));
             }
         }
 
@@ -146,41 +87,27 @@ namespace SecureCincinnatiCM100Component.Tests
         public void ConfigControlBindsEditsAndSaves()
         {
             DeviceConfig settings = Settings(8195);
-            IConfigControl configControl = m_Factory.GetConfigControl();
-            int changes = 0;
-            configControl.SettingsChanged += (s, e) => changes++;
-            using (var form = new Form())
+            var ui = new ConfigControlForm(m_Factory);
+            using (ui.Form)
             {
-                form.Controls.Add((Control)configControl);
-                form.Show();
-                Assert.True(configControl.LoadConfiguration(settings, false));
-                List<TextBox> boxes = Descendants((Control)configControl).OfType<TextBox>().ToList();
+                Assert.True(ui.Config.LoadConfiguration(settings, false));
+                List<TextBox> boxes = Descendants(ui.Control).OfType<TextBox>().ToList();
                 Assert.Equal("127.0.0.1:8195", boxes.OfType<PingAddressBox>().Single().Text);
 
                 boxes.OfType<PingAddressBox>().Single().Text = "localhost:8196";
                 boxes.Single(b => b.Name == "DatabasePathTextBox").Text = "CM100B";
-                Assert.True(configControl.IsSettingsValid());
+                Assert.True(ui.Config.IsSettingsValid());
             }
-            string path = Path.GetTempFileName();
-            configControl.FinalConfiguration(settings).Save(path);
-            DeviceConfig saved = DeviceConfig.Load(path);
-            File.Delete(path);
+            DeviceConfig saved = ui.Saved(settings);
             Assert.Equal("localhost:8196", saved.GetString("Address", null));
             Assert.Equal("CM100B", saved.GetString("DatabasePath", null));
-            Assert.True(changes > 0);
+            Assert.True(ui.Changes > 0);
         }
 
         [Fact]
         public void FactoryDescribesThePlugin()
         {
-            PluginInformation info = m_Factory.GetProtocolInformation();
-            Assert.Equal("Secure Cincinnati CM100", info.Name);
-            Assert.Equal(64, info.Icon.Width);
-        }
-
-        private static IEnumerable<Control> Descendants(Control control)
-        {
-            return control.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Descendants(c)));
+            PluginAssert.Describes(m_Factory, "Secure Cincinnati CM100");
         }
     }
 }

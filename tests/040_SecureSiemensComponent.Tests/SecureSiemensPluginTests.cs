@@ -1,10 +1,6 @@
 using System;
 using System.Collections.Generic;
-using System.Diagnostics;
-using System.IO;
 using System.Linq;
-using System.Net;
-using System.Net.Sockets;
 using System.Threading;
 using System.Windows.Forms;
 using Predator.CNCService.Plugins;
@@ -12,63 +8,18 @@ using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.CNCService.Plugins.State_Machines;
 using Predator.GUI;
 using SecureSiemensComponent.SecureSiemensDevice;
+using TestSupport;
 using Xunit;
+using static TestSupport.ConfigControlForm;
 
 namespace SecureSiemensComponent.Tests
 {
-    /// <summary>The shop-floor agent stand-in on a loopback port, answering from a data file the test writes.</summary>
-    public sealed class Agent : IDisposable
-    {
-        public readonly int Port;
-        public readonly List<string> Output = new List<string>();
-        private readonly string m_DataFile = Path.GetTempFileName();
-        private readonly Process m_Process;
-
-        public Agent(int port, params string[] data)
-        {
-            Port = port;
-            Write(data);
-            var start = new ProcessStartInfo("mono", "\"" + typeof(ShopFloorAgent.Program).Assembly.Location + "\" --port " + Port + " --data \"" + m_DataFile + "\"")
-            {
-                UseShellExecute = false,
-                RedirectStandardOutput = true,
-            };
-            m_Process = Process.Start(start);
-            m_Process.OutputDataReceived += (s, e) => { if (e.Data != null) lock (Output) Output.Add(e.Data); };
-            m_Process.BeginOutputReadLine();
-            Assert.True(SpinWait.SpinUntil(() => { lock (Output) return Output.Count > 0; }, 10000), "the agent did not start");
-        }
-
-        public void Write(params string[] data)
-        {
-            File.WriteAllLines(m_DataFile, data);
-        }
-
-        public static int FreePort()
-        {
-            var listener = new TcpListener(IPAddress.Loopback, 0);
-            listener.Start();
-            int port = ((IPEndPoint)listener.LocalEndpoint).Port;
-            listener.Stop();
-            return port;
-        }
-
-        public void Dispose()
-        {
-            m_Process.Kill();
-            m_Process.WaitForExit();
-            File.Delete(m_DataFile);
-        }
-    }
-
     public class SecureSiemensPluginTests : IDisposable
     {
         // A Device's finalizer disconnects the one static agent link: no device may be collected during the run.
         private static readonly List<object> s_KeepAlive = new List<object>();
         private readonly IPluginFactory m_Factory = new PluginFactory();
-        private readonly List<string> m_Messages = new List<string>();
-        private readonly List<string> m_Errors = new List<string>();
-        private ITerminal m_Terminal;
+        private readonly TerminalRecorder m_Run = new TerminalRecorder(TerminalRecorder.Trimmed);
 
         /// <summary>The machine cutting: program PART_42, 42 parts, tool 7, axis at 120.5, overrides 100/90, feed 500, 1200 rpm at 35 %.</summary>
         private static string[] Machine(string alarms = "0", string program = "2", string feedStop = "0", string opMode = "2",
@@ -124,33 +75,23 @@ namespace SecureSiemensComponent.Tests
 
         private void Start(int port, bool enterprise)
         {
-            m_Terminal = m_Factory.GetTerminal();
-            s_KeepAlive.Add(m_Terminal);
-            m_Terminal.Enterprise = enterprise;
-            m_Terminal.MessageReceived += (s, e) => { if (e.Message.Trim().Length > 0) lock (m_Messages) m_Messages.Add(e.Message.Trim()); };
-            m_Terminal.LogError += (s, e) => { lock (m_Errors) m_Errors.Add(e.Message); };
-            Assert.True(m_Terminal.LoadSettings(Settings(port)));
-            Assert.True(m_Terminal.Connect());
+            s_KeepAlive.Add(m_Run.Start(m_Factory, Settings(port), enterprise).Terminal);
         }
 
         private void WaitFor(params string[] messages)
         {
-            Assert.True(SpinWait.SpinUntil(() => { lock (m_Messages) return m_Messages.SequenceEqual(messages); }, 40000),
-                "messages: " + string.Join(" | ", m_Messages));
+            m_Run.Until(() => m_Run.Messages.SequenceEqual(messages), 40000);
         }
 
         public void Dispose()
         {
-            if (m_Terminal != null)
-            {
-                m_Terminal.Disconnect();
-            }
+            m_Run.Dispose();
         }
 
         [Fact]
         public void PollReportsStateProgramCountsCuttingValuesTagsThresholdAndProgramOverride()
         {
-            using (var agent = new Agent(Agent.FreePort(), Machine()))
+            using (var agent = new AgentProcess(Machine()))
             {
                 Start(agent.Port, true);
                 string[] cutting =
@@ -162,20 +103,20 @@ namespace SecureSiemensComponent.Tests
                 // The override program runs: feed and spindle are no longer read, the threshold moved past its 5 %.
                 agent.Write(Machine(name: "_N_WARMUP_MPF", position: "200", feed: "800"));
                 WaitFor(cutting.Concat(new[] { "warm-up WARMUP.MPF", "cycle end;override", "program WARMUP.MPF", "position 200" }).ToArray());
-                Assert.True(m_Terminal.isResponding());
+                Assert.True(m_Run.Terminal.isResponding());
             }
         }
 
         [Fact]
         public void NoAgentReportsNoResponseAndAnAgentWithoutConfigurationIsConfiguredAgainWithoutEnterpriseTags()
         {
-            int port = Agent.FreePort();
+            int port = Ports.Free();
             Start(port, false);
-            Assert.Contains(m_Errors, e => e.Contains("Threshold Tag: '0'"));
-            Assert.Contains(m_Errors, e => e.Contains("Tag: '10'"));
+            Assert.Contains(m_Run.Errors, e => e.Contains("Threshold Tag: '0'"));
+            Assert.Contains(m_Run.Errors, e => e.Contains("Tag: '10'"));
             WaitFor("no response");
-            Assert.False(m_Terminal.isResponding());
-            using (var agent = new Agent(port, Machine()))
+            Assert.False(m_Run.Terminal.isResponding());
+            using (var agent = new AgentProcess(port, Machine()))
             {
                 WaitFor("no response", "responding;", "cycle", "program PART.42.MPF", "parts 42", "tool0 7",
                     "feed override 100", "spindle override 90", "feed 500", "spindle 1200", "load 35");
@@ -193,7 +134,7 @@ namespace SecureSiemensComponent.Tests
         [Fact]
         public void MachineStateFollowsAlarmModeFeedHoldAndProgramStatusInThatOrder()
         {
-            using (var agent = new Agent(Agent.FreePort(), Machine()))
+            using (var agent = new AgentProcess(Machine()))
             {
                 var device = new Device("127.0.0.1", (uint)agent.Port);
                 s_KeepAlive.Add(device);
@@ -234,42 +175,30 @@ namespace SecureSiemensComponent.Tests
         public void ConfigControlBindsEditsAndSavesAndShowsEnterprisePagesOnlyWithEnterprise()
         {
             DeviceConfig settings = Settings(8195);
-            IConfigControl configControl = m_Factory.GetConfigControl();
-            Assert.Equal("Secure Siemens", m_Factory.GetProtocolInformation().Name);
-            int changes = 0;
-            configControl.SettingsChanged += (s, e) => changes++;
-            using (var form = new Form())
+            PluginAssert.Describes(m_Factory, "Secure Siemens");
+            var ui = new ConfigControlForm(m_Factory);
+            using (ui.Form)
             {
-                form.Controls.Add((Control)configControl);
-                form.Show();
-                var tabs = Descendants((Control)configControl).OfType<TabControl>().Single();
-                Assert.True(configControl.LoadConfiguration(settings, false));
+                var tabs = Descendants(ui.Control).OfType<TabControl>().Single();
+                Assert.True(ui.Config.LoadConfiguration(settings, false));
                 Assert.Equal(5, tabs.TabPages.Count);
-                Assert.True(configControl.LoadConfiguration(settings, true));
+                Assert.True(ui.Config.LoadConfiguration(settings, true));
                 Assert.Equal(15, tabs.TabPages.Count);
 
-                PingAddressBox address = Descendants((Control)configControl).OfType<PingAddressBox>().Single();
+                PingAddressBox address = Descendants(ui.Control).OfType<PingAddressBox>().Single();
                 Assert.Equal("127.0.0.1", address.Text);
                 address.Text = "127.0.0.2";
-                Descendants((Control)configControl).OfType<NumericUpDown>().Single(n => n.Name == "SpindleHeadSideNumericUpDown").Value = 2;
-                Control tags = Descendants((Control)configControl).Single(c => c.Name == "Tag1To10Control");
+                Descendants(ui.Control).OfType<NumericUpDown>().Single(n => n.Name == "SpindleHeadSideNumericUpDown").Value = 2;
+                Control tags = Descendants(ui.Control).Single(c => c.Name == "Tag1To10Control");
                 tabs.SelectedTab = (TabPage)tags.Parent;
                 Descendants(tags).OfType<TextBox>().First().Text = "/Channel/State/actParts";
-                Assert.True(configControl.IsSettingsValid());
+                Assert.True(ui.Config.IsSettingsValid());
             }
-            string path = Path.GetTempFileName();
-            configControl.FinalConfiguration(settings).Save(path);
-            DeviceConfig saved = DeviceConfig.Load(path);
-            File.Delete(path);
+            DeviceConfig saved = ui.Saved(settings);
             Assert.Equal("127.0.0.2", saved.GetString("Address", null));
             Assert.Equal("2", saved.GetString("SpindleHeadSide", null));
             Assert.Equal("/Channel/State/actParts", saved.GetString("Tag0", null));
-            Assert.True(changes > 0);
-        }
-
-        private static IEnumerable<Control> Descendants(Control control)
-        {
-            return control.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Descendants(c)));
+            Assert.True(ui.Changes > 0);
         }
     }
 }

@@ -1,11 +1,11 @@
+// Test helper: stubs/ModbusSlave started as a process of its own.
 using System;
 using System.Diagnostics;
 using System.IO;
-using System.Net;
 using System.Net.Sockets;
 using System.Threading;
 
-namespace ModBusComponent.Tests
+namespace TestSupport
 {
     /// <summary>The slave of stubs/ModbusSlave on a loopback port, seeded from a file of its own that Seed rewrites.</summary>
     public sealed class ModbusSlave : IDisposable
@@ -17,7 +17,7 @@ namespace ModBusComponent.Tests
         public ModbusSlave(string seed, int port = 0, string arguments = "")
         {
             File.WriteAllText(SeedPath, seed);
-            Port = port != 0 ? port : FreePort();
+            Port = port != 0 ? port : Ports.Free();
             string script = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "modbus_slave.py");
             var start = new ProcessStartInfo("/usr/bin/python3", $"\"{script}\" \"{SeedPath}\" --port {Port} {arguments}")
             {
@@ -39,15 +39,6 @@ namespace ModBusComponent.Tests
         public void Seed(string seed)
         {
             File.WriteAllText(SeedPath, seed);
-        }
-
-        public static int FreePort()
-        {
-            var listener = new TcpListener(IPAddress.Loopback, 0);
-            listener.Start();
-            int port = ((IPEndPoint)listener.LocalEndpoint).Port;
-            listener.Stop();
-            return port;
         }
 
         private bool Listening()
