@@ -1,16 +1,15 @@
 using System;
 using System.Collections.Generic;
-using System.Diagnostics;
 using System.IO;
 using System.Linq;
-using System.Net;
-using System.Net.Sockets;
 using System.Threading;
 using System.Windows.Forms;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.GUI;
+using TestSupport;
 using Xunit;
+using static TestSupport.ConfigControlForm;
 
 namespace CincinnatiLaserComponent.Tests
 {
@@ -19,8 +18,7 @@ namespace CincinnatiLaserComponent.Tests
         private static readonly string Here = AppDomain.CurrentDomain.BaseDirectory;
         private readonly string m_Folder = Path.Combine(Path.GetTempPath(), "laser003-" + Guid.NewGuid().ToString("N"));
         private readonly IPluginFactory m_Factory = new PluginFactory();
-        private readonly List<string> m_Messages = new List<string>();
-        private readonly List<string> m_Errors = new List<string>();
+        private readonly TerminalRecorder m_Run = new TerminalRecorder();
 
         public LaserPluginTests()
         {
@@ -60,18 +58,8 @@ namespace CincinnatiLaserComponent.Tests
         /// <summary>Polls the factory's terminal until <paramref name="expected"/> messages came (5 s at most).</summary>
         private ITerminal Poll(string location, int expected)
         {
-            ITerminal terminal = m_Factory.GetTerminal();
-            terminal.MessageReceived += (s, e) => { lock (m_Messages) m_Messages.Add(e.Message); };
-            terminal.LogError += (s, e) => { lock (m_Errors) m_Errors.Add(e.Message); };
-            Assert.True(terminal.LoadSettings(Settings(location)));
-            Assert.True(terminal.Connect());
-            WaitFor(expected);
-            return terminal;
-        }
-
-        private void WaitFor(int messages)
-        {
-            SpinWait.SpinUntil(() => { lock (m_Messages) return m_Messages.Count >= messages; }, 5000);
+            m_Run.Start(m_Factory, Settings(location)).WaitFor(expected);
+            return m_Run.Terminal;
         }
 
         [Theory]
@@ -84,28 +72,28 @@ namespace CincinnatiLaserComponent.Tests
             ITerminal terminal = Poll(m_Folder, 1);
             Assert.True(terminal.Disconnect());
 
-            Assert.Equal(state, m_Messages.First());
-            Assert.Empty(m_Errors);
+            Assert.Equal(state, m_Run.Messages.First());
+            Assert.Empty(m_Run.Errors);
         }
 
         [Fact]
         public void MissingLogIsTheErrorStateAndABlankLogIsNotResponding()
         {
             ITerminal terminal = Poll(m_Folder, 1);
-            Assert.Equal("log error", m_Messages[0]);
-            Assert.Contains(m_Errors, e => e.Contains(TodaysLog));
+            Assert.Equal("log error", m_Run.Messages[0]);
+            Assert.Contains(m_Run.Errors, e => e.Contains(TodaysLog));
             Assert.True(terminal.isResponding());
 
             File.WriteAllText(TodaysLog, " ");
-            WaitFor(2);
-            Assert.Equal("not responding", m_Messages[1]);
+            m_Run.WaitFor(2);
+            Assert.Equal("not responding", m_Run.Messages[1]);
             Assert.False(terminal.isResponding());
 
             File.Copy(Path.Combine(Here, "open-program.xml"), TodaysLog + ".new");
             File.Replace(TodaysLog + ".new", TodaysLog, null);
-            WaitFor(4);
+            m_Run.WaitFor(4);
             Assert.True(terminal.Disconnect());
-            Assert.Equal(new[] { "responding", "cycle" }, m_Messages.Skip(2).Take(2));
+            Assert.Equal(new[] { "responding", "cycle" }, m_Run.Messages.Skip(2).Take(2));
             Assert.True(terminal.isResponding());
         }
 
@@ -116,68 +104,51 @@ namespace CincinnatiLaserComponent.Tests
             ITerminal terminal = Poll(m_Folder, 1);
             Assert.True(terminal.Disconnect());
 
-            Assert.Equal("log error", m_Messages.First());
-            Assert.Contains(m_Errors, e => e.StartsWith("Failure to load XML content:"));
+            Assert.Equal("log error", m_Run.Messages.First());
+            Assert.Contains(m_Run.Errors, e => e.StartsWith("Failure to load XML content:"));
         }
 
         [Fact]
         public void PollOverHttpReadsTodaysLogAndAMissingOneIsTheErrorState()
         {
-            var listener = new TcpListener(IPAddress.Loopback, 0);
-            listener.Start();
-            int port = ((IPEndPoint)listener.LocalEndpoint).Port;
-            listener.Stop();
             Directory.CreateDirectory(Path.Combine(m_Folder, "logs"));
             string log = Path.Combine(m_Folder, "logs", Path.GetFileName(TodaysLog));
             File.Copy(Path.Combine(Here, "open-program.xml"), log);
-            var device = Process.Start(new ProcessStartInfo("mono", string.Format("\"{0}\" --port {1} --folder \"{2}\"", Path.Combine(Here, "HttpDevice.exe"), port, m_Folder))
-                                       { UseShellExecute = false, RedirectStandardOutput = true });
-            try
+            using (var device = new HttpDeviceProcess(m_Folder))
             {
-                device.StandardOutput.ReadLine();
-                ITerminal terminal = Poll("http://127.0.0.1:" + port + "/logs", 1);
+                ITerminal terminal = Poll("http://127.0.0.1:" + device.Port + "/logs", 1);
                 File.Delete(log);
-                WaitFor(2);
+                m_Run.WaitFor(2);
                 Assert.True(terminal.Disconnect());
             }
-            finally
-            {
-                device.Kill();
-            }
-            Assert.Equal(new[] { "cycle", "log error" }, m_Messages.Take(2));
-            Assert.Contains(m_Errors, e => e.Contains("404"));
+            Assert.Equal(new[] { "cycle", "log error" }, m_Run.Messages.Take(2));
+            Assert.Contains(m_Run.Errors, e => e.Contains("404"));
         }
 
         [Fact]
         public void ConfigControlSavesTheEditedLogLocation()
         {
             DeviceConfig settings = Settings(m_Folder);
-            IConfigControl configControl = m_Factory.GetConfigControl();
-            int changes = 0;
-            configControl.SettingsChanged += (s, e) => changes++;
-            using (var form = new Form())
+            var ui = new ConfigControlForm(m_Factory);
+            using (ui.Form)
             {
-                form.Controls.Add((Control)configControl);
-                form.Show();
-                Assert.True(configControl.LoadConfiguration(settings, true));
-                Assert.Equal(0, changes);
-                PingAddressBox location = Descendants((Control)configControl).OfType<PingAddressBox>().Single();
+                Assert.True(ui.Config.LoadConfiguration(settings, true));
+                Assert.Equal(0, ui.Changes);
+                PingAddressBox location = Descendants(ui.Control).OfType<PingAddressBox>().Single();
                 Assert.Equal(m_Folder, location.Text);
 
                 location.Text = @"\\laser\logs";
-                SpinWait.SpinUntil(() => { Application.DoEvents(); return changes > 0; }, 3000);
-                Assert.True(configControl.IsSettingsValid());
+                SpinWait.SpinUntil(() => { Application.DoEvents(); return ui.Changes > 0; }, 3000);
+                Assert.True(ui.Config.IsSettingsValid());
             }
-            Assert.Equal(@"\\laser\logs", configControl.FinalConfiguration(settings).GetString("LogLocation", null));
-            Assert.Equal(1, changes);
+            Assert.Equal(@"\\laser\logs", ui.Config.FinalConfiguration(settings).GetString("LogLocation", null));
+            Assert.Equal(1, ui.Changes);
         }
 
         [Fact]
         public void FactoryDescribesThePlugin()
         {
-            PluginInformation info = m_Factory.GetProtocolInformation();
-            Assert.Equal("Protocol Name", info.Name);
-            Assert.Equal(64, info.Icon.Width);
+            PluginAssert.Describes(m_Factory, "Protocol Name");
         }
 
         [Theory]
@@ -202,9 +173,5 @@ namespace CincinnatiLaserComponent.Tests
             Assert.Equal(@"\\laser\logs\" + name, AddressSanitizer.Sanitize(@"\\laser\logs\"));
         }
 
-        private static IEnumerable<Control> Descendants(Control control)
-        {
-            return control.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Descendants(c)));
-        }
     }
 }

@@ -1,60 +1,40 @@
 using System;
 using System.Collections.Generic;
-using System.Diagnostics;
 using System.IO;
 using System.Linq;
-using System.Net;
-using System.Net.Sockets;
 using System.Threading;
 using System.Windows.Forms;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.GUI;
+using TestSupport;
 using Xunit;
+using static TestSupport.ConfigControlForm;
 
 namespace SelleTor.Tests
 {
-    /// <summary>stubs/HttpDevice serving a folder of its own on a free loopback port.</summary>
+    /// <summary>stubs/HttpDevice serving a folder of its own.</summary>
     public class TeldazoDevice004 : IDisposable
     {
         public static readonly string Here = AppDomain.CurrentDomain.BaseDirectory;
-        public readonly string Folder = Path.Combine(Path.GetTempPath(), "teldazo004-" + Guid.NewGuid().ToString("N"));
-        public readonly int Port;
-        private readonly Process m_Device;
+        public readonly string Folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "teldazo004-" + Guid.NewGuid().ToString("N"))).FullName;
+        private readonly HttpDeviceProcess m_Device;
 
         public TeldazoDevice004()
         {
-            Directory.CreateDirectory(Folder);
-            Port = FreePort();
-            m_Device = Process.Start(new ProcessStartInfo("mono", string.Format("\"{0}\" --port {1} --folder \"{2}\"", Path.Combine(Here, "HttpDevice.exe"), Port, Folder))
-                                     { UseShellExecute = false, RedirectStandardOutput = true });
-            m_Device.StandardOutput.ReadLine();
-        }
-
-        public static int FreePort()
-        {
-            var listener = new TcpListener(IPAddress.Loopback, 0);
-            listener.Start();
-            int port = ((IPEndPoint)listener.LocalEndpoint).Port;
-            listener.Stop();
-            return port;
+            m_Device = new HttpDeviceProcess(Folder);
         }
 
         /// <summary>Serves the test's status.xml with each (old, new) pair replaced; returns the address without scheme.</summary>
         public string Serve(string name, params string[] replacements)
         {
-            string xml = File.ReadAllText(Path.Combine(Here, "status.xml"));
-            for (int i = 0; i + 1 < replacements.Length; i += 2)
-            {
-                xml = xml.Replace(replacements[i], replacements[i + 1]);
-            }
-            File.WriteAllText(Path.Combine(Folder, name), xml);
-            return "127.0.0.1:" + Port + "/" + name;
+            File.WriteAllText(Path.Combine(Folder, name), HttpDeviceProcess.Edit(Path.Combine(Here, "status.xml"), replacements));
+            return "127.0.0.1:" + m_Device.Port + "/" + name;
         }
 
         public void Dispose()
         {
-            m_Device.Kill();
+            m_Device.Dispose();
             Directory.Delete(Folder, true);
         }
     }
@@ -63,8 +43,7 @@ namespace SelleTor.Tests
     {
         private readonly TeldazoDevice004 m_Device;
         private readonly IPluginFactory m_Factory = new PluginFactory();
-        private readonly List<string> m_Messages = new List<string>();
-        private readonly List<string> m_Errors = new List<string>();
+        private readonly TerminalRecorder m_Run = new TerminalRecorder(TerminalRecorder.Trimmed);
 
         public SelleTorPluginTests(TeldazoDevice004 device)
         {
@@ -111,20 +90,8 @@ namespace SelleTor.Tests
         /// <summary>Polls the factory's terminal until <paramref name="expected"/> messages came (5 s at most); blank messages are left out.</summary>
         private ITerminal Poll(DeviceConfig settings, bool enterprise, int expected)
         {
-            ITerminal terminal = m_Factory.GetTerminal();
-            terminal.Enterprise = enterprise;
-            terminal.MessageReceived += (s, e) => { lock (m_Messages) if (e.Message.Trim().Length > 0) m_Messages.Add(e.Message.Trim()); };
-            terminal.LogError += (s, e) => { lock (m_Errors) m_Errors.Add(e.Message); };
-            Assert.True(terminal.LoadSettings(settings));
-            Assert.True(terminal.Connect());
-            WaitFor(expected);
-            return terminal;
-        }
-
-        private List<string> WaitFor(int expected)
-        {
-            SpinWait.SpinUntil(() => { lock (m_Messages) return m_Messages.Count >= expected; }, 5000);
-            lock (m_Messages) return m_Messages.ToList();
+            m_Run.Start(m_Factory, settings, enterprise).WaitFor(expected);
+            return m_Run.Terminal;
         }
 
         [Fact]
@@ -135,10 +102,10 @@ namespace SelleTor.Tests
             Assert.True(terminal.isResponding());
             Assert.True(terminal.Disconnect());
             Assert.Equal(new[] { "cycle BRACKET.NC", "program BRACKET.NC", "feed override 100", "rapid override 50", "spindle override 110",
-                                 "tool T12", "feed 1200", "spindle 8000", "load 35" }, m_Messages.Take(9));
+                                 "tool T12", "feed 1200", "spindle 8000", "load 35" }, m_Run.Messages.Take(9));
             Assert.Equal("Machine Serial: [TZ-1001]\r\nModal Functions: [G1, G90, G17]\r\nAxes Count: [3]\r\nConfiguration Version: [3.2]\r\n" +
                          "HMI Version: [5.1]\r\nCNC Version: [7.4]\r\nMaster Version: [2.0]\r\nInterpolator Version: [1.9]\r\nG63 Version: [1.0]\r\n",
-                         m_Errors.Single());
+                         m_Run.Errors.Single());
         }
 
         [Theory]
@@ -151,7 +118,7 @@ namespace SelleTor.Tests
             Poll(Settings(m_Device.Serve(state + ".xml", "<state>RUN</state>", "<state>" + state + "</state>")), true, 2).Disconnect();
 
             Thread.Sleep(1500);
-            Assert.Equal(new[] { expected, "program BRACKET.NC" }, m_Messages);
+            Assert.Equal(new[] { expected, "program BRACKET.NC" }, m_Run.Messages);
         }
 
         [Fact]
@@ -159,12 +126,12 @@ namespace SelleTor.Tests
         {
             const string info = "<message level=\"INFO\" code=\"100\">Door closed</message>";
             Poll(Settings(m_Device.Serve("alarm.xml", info, "<message level=\"ERROR\" code=\"4711\">Spindle overheated</message>")), true, 2).Disconnect();
-            Assert.Equal(new[] { "alarm Spindle overheated", "program BRACKET.NC" }, m_Messages);
+            Assert.Equal(new[] { "alarm Spindle overheated", "program BRACKET.NC" }, m_Run.Messages);
 
-            m_Messages.Clear();
+            m_Run.Messages.Clear();
             Poll(Settings(m_Device.Serve("badcode.xml", info, "<message level=\"ERROR\" code=\"E1\">Spindle overheated</message>")), true, 1).Disconnect();
-            Assert.Empty(m_Messages);
-            Assert.Contains(m_Errors, e => e.StartsWith("An error developed while polling the machine."));
+            Assert.Empty(m_Run.Messages);
+            Assert.Contains(m_Run.Errors, e => e.StartsWith("An error developed while polling the machine."));
         }
 
         [Fact]
@@ -172,18 +139,18 @@ namespace SelleTor.Tests
         {
             Poll(Settings(m_Device.Serve("nostate.xml", "<state>RUN</state>", "")), true, 2).Disconnect();
 
-            Assert.Equal(new[] { "controller error", "program BRACKET.NC" }, m_Messages.Take(2));
-            Assert.Contains("Error trying to read Teldazo State. XML lacks state tag", m_Errors);
+            Assert.Equal(new[] { "controller error", "program BRACKET.NC" }, m_Run.Messages.Take(2));
+            Assert.Contains("Error trying to read Teldazo State. XML lacks state tag", m_Run.Errors);
         }
 
         [Fact]
         public void NoServerIsNotResponding()
         {
-            ITerminal terminal = Poll(Settings("127.0.0.1:" + TeldazoDevice004.FreePort() + "/status.xml"), true, 1);
+            ITerminal terminal = Poll(Settings("127.0.0.1:" + Ports.Free() + "/status.xml"), true, 1);
 
             Assert.False(terminal.isResponding());
             Assert.True(terminal.Disconnect());
-            Assert.Equal("not responding", m_Messages.First());
+            Assert.Equal("not responding", m_Run.Messages.First());
         }
 
         [Fact]
@@ -192,15 +159,15 @@ namespace SelleTor.Tests
             ITerminal terminal = Poll(Settings(m_Device.Serve("gone.xml")), true, 9);
             File.Delete(Path.Combine(m_Device.Folder, "gone.xml"));
 
-            Assert.Equal("not responding", WaitFor(10)[9]);
+            Assert.Equal("not responding", m_Run.WaitFor(10)[9]);
             Assert.False(terminal.isResponding());
             Thread.Sleep(1500);
             m_Device.Serve("gone.xml");
-            Assert.Equal("responding again cycle BRACKET.NC", WaitFor(11)[10]);
+            Assert.Equal("responding again cycle BRACKET.NC", m_Run.WaitFor(11)[10]);
             Assert.True(terminal.isResponding());
             Assert.True(terminal.Disconnect());
-            Assert.Single(m_Messages, "not responding");
-            Assert.Contains("No longer receiving 'No Response' from machine.", m_Errors);
+            Assert.Single(m_Run.Messages, "not responding");
+            Assert.Contains("No longer receiving 'No Response' from machine.", m_Run.Errors);
         }
 
         [Fact]
@@ -208,43 +175,39 @@ namespace SelleTor.Tests
         {
             string address = m_Device.Serve("warmup.xml", "BRACKET.NC", "WARMUP.NC");
             Poll(Settings(address), true, 3).Disconnect();
-            Assert.Equal(new[] { "override", "warm-up WARMUP.NC", "program WARMUP.NC" }, m_Messages.Take(3));
+            Assert.Equal(new[] { "override", "warm-up WARMUP.NC", "program WARMUP.NC" }, m_Run.Messages.Take(3));
 
-            m_Messages.Clear();
+            m_Run.Messages.Clear();
             Poll(Settings(address), false, 1).Disconnect();
-            Assert.Equal("cycle WARMUP.NC", m_Messages.First());
-            Assert.Contains("Enterprise feature enabled on non-enterprise install: Program Override: '0' - WARMUP.NC", m_Errors);
+            Assert.Equal("cycle WARMUP.NC", m_Run.Messages.First());
+            Assert.Contains("Enterprise feature enabled on non-enterprise install: Program Override: '0' - WARMUP.NC", m_Run.Errors);
         }
 
         [Fact]
         public void ConfigControlEditsAndSavesTheSettings()
         {
             DeviceConfig settings = Settings("127.0.0.1/status.xml");
-            IConfigControl configControl = m_Factory.GetConfigControl();
-            int changes = 0;
-            configControl.SettingsChanged += (s, e) => changes++;
-            using (var form = new Form())
+            var ui = new ConfigControlForm(m_Factory);
+            using (ui.Form)
             {
-                form.Controls.Add((Control)configControl);
-                form.Show();
-                Assert.True(configControl.LoadConfiguration(settings, false));
-                TabControl tabs = Descendants((Control)configControl).OfType<TabControl>().Single();
+                Assert.True(ui.Config.LoadConfiguration(settings, false));
+                TabControl tabs = Descendants(ui.Control).OfType<TabControl>().Single();
                 Assert.Equal(4, tabs.TabPages.Count);
 
-                Descendants((Control)configControl).OfType<PingAddressBox>().Single().Text = "10.1.2.3:8080/status.xml";
-                TextBox startCycle = Descendants((Control)configControl).OfType<TextBox>()
+                Descendants(ui.Control).OfType<PingAddressBox>().Single().Text = "10.1.2.3:8080/status.xml";
+                TextBox startCycle = Descendants(ui.Control).OfType<TextBox>()
                     .Single(t => t.DataBindings.Count > 0 && t.DataBindings[0].BindingMemberInfo.BindingField == "StartCycle");
                 tabs.SelectedIndex = 1;
                 startCycle.Text = "cycle running";
-                Assert.True(configControl.IsSettingsValid());
+                Assert.True(ui.Config.IsSettingsValid());
 
-                Assert.True(configControl.LoadConfiguration(settings, true));
-                Assert.Equal(5, Descendants((Control)configControl).OfType<TabControl>().Single().TabPages.Count);
+                Assert.True(ui.Config.LoadConfiguration(settings, true));
+                Assert.Equal(5, Descendants(ui.Control).OfType<TabControl>().Single().TabPages.Count);
             }
-            DeviceConfig saved = configControl.FinalConfiguration(settings);
+            DeviceConfig saved = ui.Config.FinalConfiguration(settings);
             Assert.Equal("10.1.2.3:8080/status.xml", saved.GetString("Address", null));
             Assert.Equal("cycle running", saved.GetString("StartCycle", null));
-            Assert.True(changes > 0);
+            Assert.True(ui.Changes > 0);
         }
 
         [Fact]
@@ -263,9 +226,5 @@ namespace SelleTor.Tests
             Assert.StartsWith("Machine Serial: []\r\nModal Functions: []\r\n", parser.MachineInformation());
         }
 
-        private static IEnumerable<Control> Descendants(Control control)
-        {
-            return control.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Descendants(c)));
-        }
     }
 }

@@ -1,17 +1,16 @@
 using System;
 using System.Collections.Generic;
-using System.Diagnostics;
 using System.IO;
 using System.Linq;
-using System.Net;
-using System.Net.Sockets;
 using System.Threading;
 using System.Windows.Forms;
 using JSONComponent.JSONVersion;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.GUI;
+using TestSupport;
 using Xunit;
+using static TestSupport.ConfigControlForm;
 
 namespace JSONComponent.Tests
 {
@@ -20,8 +19,7 @@ namespace JSONComponent.Tests
         private static readonly string Here = AppDomain.CurrentDomain.BaseDirectory;
         private readonly string m_Folder = Path.Combine(Path.GetTempPath(), "json018-" + Guid.NewGuid().ToString("N"));
         private readonly IPluginFactory m_Factory = new PluginFactory();
-        private readonly List<string> m_Messages = new List<string>();
-        private readonly List<string> m_Errors = new List<string>();
+        private readonly TerminalRecorder m_Run = new TerminalRecorder();
 
         public JSONPluginTests()
         {
@@ -58,37 +56,20 @@ namespace JSONComponent.Tests
         /// <summary>Polls the factory's terminal until <paramref name="expected"/> messages came (5 s at most).</summary>
         private ITerminal Poll(DeviceConfig settings, bool enterprise, int expected)
         {
-            ITerminal terminal = m_Factory.GetTerminal();
-            terminal.Enterprise = enterprise;
-            terminal.MessageReceived += (s, e) => { lock (m_Messages) m_Messages.Add(e.Message); };
-            terminal.LogError += (s, e) => { lock (m_Errors) m_Errors.Add(e.Message); };
-            Assert.True(terminal.LoadSettings(settings));
-            Assert.True(terminal.Connect());
-            SpinWait.SpinUntil(() => { lock (m_Messages) return m_Messages.Count >= expected; }, 5000);
-            return terminal;
+            m_Run.Start(m_Factory, settings, enterprise).WaitFor(expected);
+            return m_Run.Terminal;
         }
 
         [Fact]
         public void PollOverHttpReportsTagsAndTheThreshold()
         {
-            var listener = new TcpListener(IPAddress.Loopback, 0);
-            listener.Start();
-            int port = ((IPEndPoint)listener.LocalEndpoint).Port;
-            listener.Stop();
-            var device = Process.Start(new ProcessStartInfo("mono", string.Format("\"{0}\" --port {1} --folder \"{2}\"", Path.Combine(Here, "HttpDevice.exe"), port, m_Folder))
-                                       { UseShellExecute = false, RedirectStandardOutput = true });
-            try
+            using (var device = new HttpDeviceProcess(m_Folder))
             {
-                device.StandardOutput.ReadLine();
-                ITerminal terminal = Poll(Settings("http://127.0.0.1:" + port + "/machine.json", "$.machine.status", "$.machine.program"), true, 3);
+                ITerminal terminal = Poll(Settings("http://127.0.0.1:" + device.Port + "/machine.json", "$.machine.status", "$.machine.program"), true, 3);
                 Assert.True(terminal.Disconnect());
             }
-            finally
-            {
-                device.Kill();
-            }
-            Assert.Equal(new[] { "T0 RUNNING", "T1 O1234", "Load 42.5" }, m_Messages);
-            Assert.Empty(m_Errors);
+            Assert.Equal(new[] { "T0 RUNNING", "T1 O1234", "Load 42.5" }, m_Run.Messages);
+            Assert.Empty(m_Run.Errors);
         }
 
         [Fact]
@@ -98,10 +79,10 @@ namespace JSONComponent.Tests
             ITerminal terminal = Poll(Settings(file, "$.machine.status"), true, 2);
             Assert.True(terminal.isResponding());
             File.Move(file, file + ".gone");
-            SpinWait.SpinUntil(() => { lock (m_Messages) return m_Messages.Count >= 3; }, 5000);
+            m_Run.WaitFor(3);
             Assert.False(terminal.isResponding());
             Assert.True(terminal.Disconnect());
-            Assert.Equal(new[] { "T0 RUNNING", "Load 42.5", "off" }, m_Messages);
+            Assert.Equal(new[] { "T0 RUNNING", "Load 42.5", "off" }, m_Run.Messages);
         }
 
         [Fact]
@@ -111,8 +92,8 @@ namespace JSONComponent.Tests
                                              "$.alarms[*].text", "$.alarms[?(@.code > 200)].text", "$.[bad", "$.nothing");
             new JSONConfiguration(ref settings).ThresholdTagConfiguration[0].Tag = "$.axes[*].load";
             Assert.True(Poll(settings, true, 3).Disconnect());
-            Assert.Equal(new[] { "T0 Door open", "T1 Low oil", "Load 12" }, m_Messages);
-            Assert.Empty(m_Errors);
+            Assert.Equal(new[] { "T0 Door open", "T1 Low oil", "Load 12" }, m_Run.Messages);
+            Assert.Empty(m_Run.Errors);
         }
 
         [Fact]
@@ -121,9 +102,9 @@ namespace JSONComponent.Tests
             var tags = new string[12];
             tags[0] = tags[10] = tags[11] = "$.machine.status";
             Assert.True(Poll(Settings(Path.Combine(m_Folder, "machine.json"), tags), false, 1).Disconnect());
-            Assert.Equal(new[] { "T0 RUNNING" }, m_Messages);
+            Assert.Equal(new[] { "T0 RUNNING" }, m_Run.Messages);
             Assert.Equal(new[] { "Enterprise feature enabled on non-enterprise install: Tag: '11' - $.machine.status",
-                                 "Enterprise feature enabled on non-enterprise install: Threshold Tag: '0' - $.machine.spindle.load" }, m_Errors);
+                                 "Enterprise feature enabled on non-enterprise install: Threshold Tag: '0' - $.machine.spindle.load" }, m_Run.Errors);
         }
 
         [Fact]
@@ -133,44 +114,35 @@ namespace JSONComponent.Tests
             File.WriteAllText(file, "{ \"machine\": ");
             ITerminal terminal = Poll(Settings(file, "$.machine.status"), true, 1);
             File.WriteAllText(file, "null");
-            SpinWait.SpinUntil(() => { lock (m_Errors) return m_Errors.Count >= 2; }, 5000);
+            m_Run.Wait(() => m_Run.Errors.Count >= 2, 5000);
             Assert.True(terminal.Disconnect());
-            Assert.Equal(new[] { "read error" }, m_Messages);
-            Assert.StartsWith("Exception during XML document load", m_Errors[0]);
-            Assert.Equal("Downloaded content [null] was parsed by JSON parser into a Null JSON document: ", m_Errors[1]);
+            Assert.Equal(new[] { "read error" }, m_Run.Messages);
+            Assert.StartsWith("Exception during XML document load", m_Run.Errors[0]);
+            Assert.Equal("Downloaded content [null] was parsed by JSON parser into a Null JSON document: ", m_Run.Errors[1]);
         }
 
         [Fact]
         public void ConfigControlSavesTheAddressAndShowsTwoPagesWithoutEnterprise()
         {
             DeviceConfig settings = Settings("http://127.0.0.1/old.json");
-            IConfigControl configControl = m_Factory.GetConfigControl();
-            using (var form = new Form())
+            var ui = new ConfigControlForm(m_Factory);
+            using (ui.Form)
             {
-                form.Controls.Add((Control)configControl);
-                form.Show();
-                Assert.True(configControl.LoadConfiguration(settings, false));
-                Assert.Equal(2, Descendants((Control)configControl).OfType<TabControl>().Single().TabPages.Count);
-                PingAddressBox address = Descendants((Control)configControl).OfType<PingAddressBox>().Single();
+                Assert.True(ui.Config.LoadConfiguration(settings, false));
+                Assert.Equal(2, Descendants(ui.Control).OfType<TabControl>().Single().TabPages.Count);
+                PingAddressBox address = Descendants(ui.Control).OfType<PingAddressBox>().Single();
                 Assert.Equal("http://127.0.0.1/old.json", address.Text);
                 address.Text = "/var/data/machine.json";
-                Assert.True(configControl.IsSettingsValid());
+                Assert.True(ui.Config.IsSettingsValid());
             }
-            Assert.Equal("/var/data/machine.json", configControl.FinalConfiguration(null).GetString("Address", null));
+            Assert.Equal("/var/data/machine.json", ui.Config.FinalConfiguration(null).GetString("Address", null));
         }
 
         [Fact]
         public void FactoryDescribesThePlugin()
         {
-            PluginInformation info = m_Factory.GetProtocolInformation();
-            Assert.Equal("JSON", info.Name);
-            Assert.False(string.IsNullOrEmpty(info.Details));
-            Assert.Equal(64, info.Icon.Width);
+            Assert.False(string.IsNullOrEmpty(PluginAssert.Describes(m_Factory, "JSON").Details));
         }
 
-        private static IEnumerable<Control> Descendants(Control control)
-        {
-            return control.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Descendants(c)));
-        }
     }
 }

@@ -1,16 +1,14 @@
 using System;
 using System.Collections.Generic;
-using System.Diagnostics;
 using System.IO;
 using System.Linq;
-using System.Net;
-using System.Net.Sockets;
 using System.Threading;
 using System.Windows.Forms;
 using MTConnectComponent.GUIComponents;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.GUI;
+using TestSupport;
 using Xunit;
 
 namespace MTConnectComponent.Tests
@@ -21,19 +19,14 @@ namespace MTConnectComponent.Tests
         public static readonly string Here = AppDomain.CurrentDomain.BaseDirectory;
         public readonly string Folder = Path.Combine(Path.GetTempPath(), "mtc021-" + Guid.NewGuid().ToString("N"));
         public readonly int Port;
-        private readonly Process m_Process;
+        private readonly HttpDeviceProcess m_Device;
 
         public Agent()
         {
             Directory.CreateDirectory(Folder);
             File.Copy(Path.Combine(Here, "agent", "1.4", "probe.xml"), Path.Combine(Folder, "probe.xml"));
-            var listener = new TcpListener(IPAddress.Loopback, 0);
-            listener.Start();
-            Port = ((IPEndPoint)listener.LocalEndpoint).Port;
-            listener.Stop();
-            m_Process = Process.Start(new ProcessStartInfo("mono", string.Format("\"{0}\" --port {1} --folder \"{2}\" --root-file probe.xml", Path.Combine(Here, "HttpDevice.exe"), Port, Folder))
-                                      { UseShellExecute = false, RedirectStandardOutput = true });
-            m_Process.StandardOutput.ReadLine();
+            m_Device = new HttpDeviceProcess(Folder, 0, "probe.xml");
+            Port = m_Device.Port;
         }
 
         /// <summary>A subfolder holding the version's current document with the given replacements; returns its name.</summary>
@@ -47,17 +40,12 @@ namespace MTConnectComponent.Tests
 
         public void Write(string name, string version, params string[] replacements)
         {
-            string text = File.ReadAllText(Path.Combine(Here, "agent", version, "current"));
-            for (int i = 0; i + 1 < replacements.Length; i += 2)
-            {
-                text = text.Replace(replacements[i], replacements[i + 1]);
-            }
-            File.WriteAllText(Path.Combine(Folder, name, "current"), text);
+            File.WriteAllText(Path.Combine(Folder, name, "current"), HttpDeviceProcess.Edit(Path.Combine(Here, "agent", version, "current"), replacements));
         }
 
         public void Dispose()
         {
-            m_Process.Kill();
+            m_Device.Dispose();
             Directory.Delete(Folder, true);
         }
     }
@@ -68,8 +56,7 @@ namespace MTConnectComponent.Tests
         private const string NoAlarm = "nativeCode=\"0\"/>", Alarm = "nativeCode=\"1010\">Spindle overload</Alarm>";
         private readonly Agent m_Agent;
         private readonly IPluginFactory m_Factory = new PluginFactory();
-        private readonly List<string> m_Lines = new List<string>();
-        private readonly List<string> m_Errors = new List<string>();
+        private readonly TerminalRecorder m_Run = new TerminalRecorder(TerminalRecorder.Lines);
 
         public MTConnectPluginTests(Agent agent)
         {
@@ -87,19 +74,12 @@ namespace MTConnectComponent.Tests
 
         private ITerminal Start(DeviceConfig settings)
         {
-            ITerminal terminal = m_Factory.GetTerminal();
-            terminal.Enterprise = true;
-            terminal.MessageReceived += (s, e) => { lock (m_Lines) m_Lines.AddRange(e.Message.Split(new[] { '\r', '\n' }, StringSplitOptions.RemoveEmptyEntries)); };
-            terminal.LogError += (s, e) => { lock (m_Errors) m_Errors.Add(e.Message); };
-            Assert.True(terminal.LoadSettings(settings));
-            Assert.True(terminal.Connect());
-            return terminal;
+            return m_Run.Start(m_Factory, settings, true).Terminal;
         }
 
         private void WaitFor(params string[] lines)
         {
-            SpinWait.SpinUntil(() => { lock (m_Lines) return lines.All(m_Lines.Contains); }, 5000);
-            lock (m_Lines) Assert.Subset(new HashSet<string>(m_Lines), new HashSet<string>(lines));
+            m_Run.Until(() => lines.All(m_Run.Messages.Contains), 5000);
         }
 
         [Theory]
@@ -134,11 +114,11 @@ namespace MTConnectComponent.Tests
             string folder = m_Agent.Serve(version, from, to);
             ITerminal terminal = Start(Settings("http://127.0.0.1:" + m_Agent.Port + "/" + folder, version));
             WaitFor(expected);
-            Assert.DoesNotContain("CS", m_Lines);
+            Assert.DoesNotContain("CS", m_Run.Messages);
             m_Agent.Write(folder, version);
             WaitFor("CS");
             Assert.True(terminal.Disconnect());
-            Assert.Equal(1, m_Lines.Count(l => l == expected));
+            Assert.Equal(1, m_Run.Messages.Count(l => l == expected));
         }
 
         [Theory]
@@ -164,10 +144,10 @@ namespace MTConnectComponent.Tests
         public void NoAgentIsNotResponding(string version)
         {
             ITerminal terminal = Start(Settings("http://127.0.0.1:1/", version));
-            SpinWait.SpinUntil(() => { lock (m_Errors) return m_Errors.Any(e => e.Contains("Connection refused")); }, 10000);
+            m_Run.Wait(() => m_Run.Errors.Any(e => e.Contains("Connection refused")), 10000);
             Assert.False(terminal.isResponding());
             Assert.True(terminal.Disconnect());
-            Assert.DoesNotContain("CS", m_Lines);
+            Assert.DoesNotContain("CS", m_Run.Messages);
         }
 
         [Fact]
@@ -201,24 +181,20 @@ namespace MTConnectComponent.Tests
         public void SetupControlEditsTheSettingsAndSwitchesVersion()
         {
             DeviceConfig settings = Settings("127.0.0.1:5000", "1.4");
-            IConfigControl configControl = m_Factory.GetConfigControl();
-            var control = (Control)configControl;
-            using (var form = new Form())
+            var ui = new ConfigControlForm(m_Factory);
+            Control control = ui.Control;
+            using (ui.Form)
             {
-                form.Controls.Add(control);
-                form.Show();
-                Assert.True(configControl.LoadConfiguration(settings, true));
+                Assert.True(ui.Config.LoadConfiguration(settings, true));
                 control.Controls.Find("MachineURLAddressTextBox", true).Single().Text = "agent:7878";
                 var versions = (ComboBox)control.Controls.Find("VersionSelectComboBox", true).Single();
                 Assert.Equal("Version 1.4", versions.SelectedItem);
                 ((TabControl)control.Controls.Find("ConfigTabControl", true).Single()).SelectedTab = (TabPage)control.Controls.Find("MachineStatusTabPage", true).Single();
                 versions.SelectedItem = "Version 1.2";
                 control.Controls.Find("FeedHoldActive1_2TextBox", true).Single().Text = "HOLD";
-                Assert.True(configControl.IsSettingsValid());
+                Assert.True(ui.Config.IsSettingsValid());
             }
-            string file = Path.Combine(m_Agent.Folder, "saved.xml");
-            configControl.FinalConfiguration(settings).Save(file);
-            DeviceConfig saved = DeviceConfig.Load(file);
+            DeviceConfig saved = ui.Saved(settings);
             Assert.Equal("agent:7878", saved.GetString("Address", null));
             Assert.Equal("1.2", saved.GetString("ProtocolVersion", null));
             Assert.Equal("HOLD", saved.GetString("FeedHoldActive", null));
