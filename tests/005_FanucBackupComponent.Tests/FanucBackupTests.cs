@@ -2,43 +2,24 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Linq;
-using System.Text.RegularExpressions;
 using System.Threading;
 using System.Windows.Forms;
-using FirebirdSql.Data.FirebirdClient;
 using FanucBackupComponent.Configuration;
 using FanucBackupComponent.TriggerStyle;
+using FirebirdSql.Data.FirebirdClient;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_GUI;
+using TestSupport;
 using Xunit;
 
 namespace FanucBackupComponent.Tests
 {
     /// <summary>A Firebird database of its own behind the Oracle client stand-in (127.0.0.1:3050), dropped afterwards.</summary>
-    public class BackupDatabase : IDisposable
+    public class BackupDatabase : FirebirdTestDatabase
     {
-        public readonly string Path = "/tmp/fb005-test-" + Guid.NewGuid().ToString("N") + ".fdb";
-        public readonly string Password = Regex.Match(File.ReadAllText("/etc/firebird/3.0/SYSDBA.password"), "ISC_PASSWORD=\"?([^\"\\s]*)").Groups[1].Value;
-
         public BackupDatabase()
+            : base("CREATE TABLE BACKUP (PART DOUBLE PRECISION, VARIABLE_NUMBER INTEGER, VARIABLE_VALUE DOUBLE PRECISION)")
         {
-            FbConnection.CreateDatabase(ConnectionString);
-            using (var connection = new FbConnection(ConnectionString))
-            {
-                connection.Open();
-                new FbCommand("CREATE TABLE BACKUP (PART DOUBLE PRECISION, VARIABLE_NUMBER INTEGER, VARIABLE_VALUE DOUBLE PRECISION)", connection).ExecuteNonQuery();
-            }
-        }
-
-        public string ConnectionString
-        {
-            get { return "DataSource=127.0.0.1;Database=" + Path + ";User=SYSDBA;Password=" + Password + ";Pooling=false"; }
-        }
-
-        public void Dispose()
-        {
-            FbConnection.ClearAllPools();
-            FbConnection.DropDatabase(ConnectionString);
         }
     }
 
@@ -58,8 +39,7 @@ namespace FanucBackupComponent.Tests
         private readonly string m_Dir = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "fanuc005-" + Guid.NewGuid().ToString("N"));
         private readonly string m_CncFile;
         private readonly uint m_Port = (uint)Interlocked.Increment(ref s_Port);
-        private readonly List<string> m_Messages = new List<string>();
-        private readonly List<string> m_Errors = new List<string>();
+        private readonly TerminalRecorder m_Run = new TerminalRecorder();
 
         public FanucBackupTests(BackupDatabase database)
         {
@@ -110,13 +90,9 @@ namespace FanucBackupComponent.Tests
         /// <summary>Loads the settings into the factory's terminal, connects and polls until <paramref name="done"/> (25 s at most).</summary>
         private ITerminal Poll(DeviceConfig settings, Func<bool> done)
         {
-            ITerminal terminal = m_Factory.GetTerminal();
-            terminal.MessageReceived += (s, e) => { lock (m_Messages) m_Messages.Add(e.Message); };
-            terminal.LogError += (s, e) => { lock (m_Errors) m_Errors.Add(e.Message); };
-            Assert.True(terminal.LoadSettings(settings));
-            Assert.True(terminal.Connect());
+            ITerminal terminal = m_Run.Start(m_Factory, settings).Terminal;
             Assert.True(SpinWait.SpinUntil(done, 25000));
-            Assert.True(terminal.Disconnect());
+            m_Run.Stop();
             return terminal;
         }
 
@@ -134,7 +110,7 @@ namespace FanucBackupComponent.Tests
             Assert.True(terminal.isResponding());
             Assert.Contains("500 2", File.ReadAllLines(m_CncFile));
             Assert.False(File.Exists(System.IO.Path.Combine(m_Dir, "backup.csv")));
-            Assert.Empty(m_Messages);
+            Assert.Empty(m_Run.Messages);
         }
 
         [Fact]
@@ -181,9 +157,9 @@ namespace FanucBackupComponent.Tests
             DeviceConfig settings = Settings("CSV");
             new FanucBackupMachineConfig(settings) { Address = address, Port = m_Port + portOffset };
 
-            ITerminal terminal = Poll(settings, () => { lock (m_Messages) return m_Messages.Count > 0; });
+            ITerminal terminal = Poll(settings, () => { lock (m_Run.Messages) return m_Run.Messages.Count > 0; });
 
-            Assert.Equal("no response", m_Messages.First());
+            Assert.Equal("no response", m_Run.Messages.First());
             Assert.False(terminal.isResponding());
             Assert.Contains("500 1", File.ReadAllLines(m_CncFile));
         }
@@ -199,8 +175,8 @@ namespace FanucBackupComponent.Tests
 
             Poll(settings, TriggerIsReset);
 
-            Assert.Equal(5, m_Errors.Count(e => e.StartsWith("Failed to execute Access SQL command") && e.Contains("OdbcException")));
-            Assert.DoesNotContain(m_Errors, e => e.StartsWith("Access Error code"));
+            Assert.Equal(5, m_Run.Errors.Count(e => e.StartsWith("Failed to execute Access SQL command") && e.Contains("OdbcException")));
+            Assert.DoesNotContain(m_Run.Errors, e => e.StartsWith("Access Error code"));
         }
 
         [Fact]
@@ -223,7 +199,7 @@ namespace FanucBackupComponent.Tests
                 }
             }
             Assert.Equal(new[] { "42 100 12.5", "42 101 -3", "42 102 ", "42 200 42", "42 201 " }, rows);
-            Assert.Empty(m_Errors);
+            Assert.Empty(m_Run.Errors);
         }
 
         [Fact]
@@ -235,7 +211,7 @@ namespace FanucBackupComponent.Tests
 
             Poll(settings, TriggerIsReset);
 
-            Assert.Contains(m_Errors, e => e.StartsWith("SQL Error code") && e.Contains("SqlException"));
+            Assert.Contains(m_Run.Errors, e => e.StartsWith("SQL Error code") && e.Contains("SqlException"));
         }
 
         [Theory]
@@ -255,49 +231,40 @@ namespace FanucBackupComponent.Tests
         public void ConfigControlEditsTheSettingsOfEachOutputStyle()
         {
             DeviceConfig settings = Settings("CSV");
-            IConfigControl configControl = m_Factory.GetConfigControl();
-            int changes = 0;
-            configControl.SettingsChanged += (s, e) => changes++;
-            using (var form = new Form())
+            var ui = new ConfigControlForm(m_Factory);
+            using (ui.Form)
             {
-                form.Controls.Add((Control)configControl);
-                form.Show();
-                Assert.True(configControl.LoadConfiguration(settings, false));
-                ((TabControl)((Control)configControl).Controls.Find("ConfigTabControl", true).Single()).SelectedIndex = 1;
-                var styles = (ComboBox)((Control)configControl).Controls.Find("OutputStyleComboBox", true).Single();
-                Func<TextBox[]> outputBoxes = () => ((Control)configControl).Controls.Find("OutputRowsControl", true).Single().Controls[0].Controls.OfType<TextBox>().ToArray();
+                Assert.True(ui.Config.LoadConfiguration(settings, false));
+                ((TabControl)ui.Control.Controls.Find("ConfigTabControl", true).Single()).SelectedIndex = 1;
+                var styles = (ComboBox)ui.Control.Controls.Find("OutputStyleComboBox", true).Single();
+                Func<TextBox[]> outputBoxes = () => ui.Control.Controls.Find("OutputRowsControl", true).Single().Controls[0].Controls.OfType<TextBox>().ToArray();
 
-                Assert.False(configControl.IsSettingsValid());
+                Assert.False(ui.Config.IsSettingsValid());
                 outputBoxes()[0].Text = "/tmp/backup.csv";
-                Assert.True(configControl.IsSettingsValid());
+                Assert.True(ui.Config.IsSettingsValid());
 
                 styles.SelectedItem = "Oracle";
-                Assert.False(configControl.IsSettingsValid());
+                Assert.False(ui.Config.IsSettingsValid());
                 string[] oracle = { "127.0.0.1", "/tmp/backup.fdb", "BACKUP", "backup", InsertCommand };
                 TextBox[] boxes = outputBoxes();
                 for (int i = 0; i < oracle.Length; i++)
                 {
                     boxes[i].Text = oracle[i];
                 }
-                Assert.True(configControl.IsSettingsValid());
+                Assert.True(ui.Config.IsSettingsValid());
             }
-            string file = System.IO.Path.Combine(m_Dir, "settings.xml");
-            configControl.FinalConfiguration(settings).Save(file);
-            DeviceConfig saved = DeviceConfig.Load(file);
+            DeviceConfig saved = ui.Saved(settings);
             var savedOracle = new OracleBackupConfig(ref saved);
             Assert.Equal("Oracle", new BackupStyleConfig(ref saved).OutputStyle);
             Assert.Equal("/tmp/backup.csv", new CSVBackupConfig(ref saved).SaveLocation);
             Assert.Equal(new[] { "/tmp/backup.fdb", "BACKUP", "backup", InsertCommand }, new[] { savedOracle.DatabaseName, savedOracle.UserName, savedOracle.Password, savedOracle.SQLBackupCommand });
-            Assert.True(changes > 0);
+            Assert.True(ui.Changes > 0);
         }
 
         [Fact]
         public void FactoryDescribesThePlugin()
         {
-            PluginInformation info = m_Factory.GetProtocolInformation();
-            Assert.Equal("Fanuc Backup", info.Name);
-            Assert.Equal(ProtocolStyle.Backup, info.Style);
-            Assert.Equal(64, info.Icon.Width);
+            Assert.Equal(ProtocolStyle.Backup, PluginAssert.Describes(m_Factory, "Fanuc Backup").Style);
         }
     }
 }
