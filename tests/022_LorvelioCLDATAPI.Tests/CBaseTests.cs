@@ -1,7 +1,6 @@
 using System;
-using System.IO;
 using Lorvelio.CLDATAPI.DataAPI;
-using Microsoft.Win32;
+using TestSupport;
 using Xunit;
 
 namespace Lorvelio.CLDATAPI.Tests
@@ -14,25 +13,7 @@ namespace Lorvelio.CLDATAPI.Tests
     {
         private static void Seed(object objControlType)
         {
-            string strRoot = Path.Combine(Path.GetTempPath(), "lorvelio-drives-" + Guid.NewGuid().ToString("N"));
-            string strDll = Path.Combine(strRoot, "C/OSP-P/Shareddll/LDATAPI.dll");
-            Directory.CreateDirectory(Path.GetDirectoryName(strDll));
-            // Any file with a version resource of 1.0.2.0 or above will do.
-            File.Copy(typeof(object).Assembly.Location, strDll);
-            Environment.SetEnvironmentVariable("LORVELIO_DRIVE_ROOT", strRoot);
-
-            using (RegistryKey objKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\\OAC\\Thinc-API"))
-            {
-                if (objControlType == null)
-                {
-                    objKey.DeleteValue("OSPCONTROL", false);
-                }
-                else
-                {
-                    objKey.SetValue("OSPCONTROL", objControlType);
-                }
-                objKey.SetValue("MICRON", "False");
-            }
+            LorvelioDrives.Seed("Shareddll/LDATAPI.dll", objControlType, LorvelioDrives.OacKey);
         }
 
         [Fact]

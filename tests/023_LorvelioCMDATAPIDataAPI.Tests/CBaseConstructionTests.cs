@@ -1,8 +1,7 @@
 using System;
-using System.IO;
 using Lorvelio.CMDATAPI.DataAPI;
 using Lorvelio.Licensing;
-using Microsoft.Win32;
+using TestSupport;
 using Xunit;
 
 namespace Lorvelio.CMDATAPI.Tests
@@ -17,21 +16,7 @@ namespace Lorvelio.CMDATAPI.Tests
 
         private static void Seed(bool blnDependencyFile, object objControlType)
         {
-            string strRoot = Path.Combine(Path.GetTempPath(), "lorvelio-drives-" + Guid.NewGuid().ToString("N"));
-            string strDll = Path.Combine(strRoot, "C/OSP-P/Shareddll/MDATAPI.dll");
-            Directory.CreateDirectory(Path.GetDirectoryName(strDll));
-            if (blnDependencyFile)
-            {
-                // Any file with a version resource of 1.0.2.0 or above will do.
-                File.Copy(typeof(object).Assembly.Location, strDll);
-            }
-            Environment.SetEnvironmentVariable("LORVELIO_DRIVE_ROOT", strRoot);
-
-            using (RegistryKey objKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\\VELNENEX\\Thinc-API"))
-            {
-                objKey.SetValue("OSPCONTROL", objControlType);
-                objKey.SetValue("MICRON", "False");
-            }
+            LorvelioDrives.Seed(blnDependencyFile ? "Shareddll/MDATAPI.dll" : "", objControlType, LorvelioDrives.VelnenexKey);
         }
 
         [Fact]

@@ -7,11 +7,12 @@ using System.Runtime.Remoting.Messaging;
 using System.Runtime.Remoting.Proxies;
 using System.Threading;
 using System.Windows.Forms;
-using Microsoft.Win32;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.CNCService.Plugins.State_Machines;
+using TestSupport;
 using Xunit;
+using static TestSupport.ConfigControlForm;
 
 namespace LorvelioComponent_21.Tests
 {
@@ -29,51 +30,24 @@ namespace LorvelioComponent_21.Tests
             return DeviceConfig.Load(Path.Combine(PartFolder, "sample-" + kind.ToLower() + ".xml"));
         }
 
-        /// <summary>The controller files an API checks (any file of a high enough version) and the control type it reads.</summary>
-        private static void SeedControllers(string files)
-        {
-            string root = Path.Combine(Path.GetTempPath(), "lorvelio-drives-" + Guid.NewGuid().ToString("N"));
-            foreach (string file in files.Split(';'))
-            {
-                string path = Path.Combine(root, "C/OSP-P", file);
-                Directory.CreateDirectory(Path.GetDirectoryName(path));
-                File.Copy(typeof(object).Assembly.Location, path);
-            }
-            Environment.SetEnvironmentVariable("LORVELIO_DRIVE_ROOT", root);
-            foreach (string key in new[] { "SOFTWARE\\OAC\\Thinc-API", "SOFTWARE\\VELNENEX\\Thinc-API" })
-            {
-                using (RegistryKey thincApi = Registry.CurrentUser.CreateSubKey(key))
-                {
-                    thincApi.SetValue("OSPCONTROL", "8");
-                    thincApi.SetValue("MICRON", "False");
-                }
-            }
-        }
-
         [Theory]
         [InlineData("Lathe", "Shareddll/LDATAPI.dll", "Lorvelio.CLDATAPI.All")]
         [InlineData("Mill", "Shareddll/MDATAPI.dll", "Lorvelio.CMDATAPI.All")]
         [InlineData("Grinder", "SharedDll/GDatapi.dll;VOLANTE/CRAD/GCMDAPI.EXE;VOLANTE/Softswitch.EXE", "Lorvelio.CGDATAPI.All")]
         public void PollLogsTheLicenceRefusalOnEveryPollAndKeepsPolling(string kind, string files, string feature)
         {
-            SeedControllers(files);
+            LorvelioDrives.Seed(files, "8", LorvelioDrives.OacKey, LorvelioDrives.VelnenexKey);
             DeviceConfig settings = Sample(kind);
             settings.SetString("PollSpeed", "1");
-            ITerminal terminal = m_Factory.GetTerminal();
-            var errors = new List<string>();
-            var messages = new List<string>();
-            terminal.LogError += (s, e) => { lock (errors) errors.Add(e.Message); };
-            terminal.MessageReceived += (s, e) => { lock (messages) messages.Add(e.Message); };
-
-            Assert.True(terminal.LoadSettings(settings));
-            Assert.True(terminal.Connect());
-            SpinWait.SpinUntil(() => { lock (errors) return errors.Count >= 3; }, 10000);
-            Assert.True(terminal.Disconnect());
+            var run = new TerminalRecorder().Start(m_Factory, settings);
+            ITerminal terminal = run.Terminal;
+            run.Wait(() => run.Errors.Count >= 3, 10000);
+            run.Stop();
 
             string refusal = "E01080010002 Failed to check out feature '" + feature + "' version '0.0' - No such feature exists or no licence server answers (-5)";
-            Assert.True(errors.Count >= 3);
-            Assert.All(errors, e => Assert.Equal(refusal, e));
-            Assert.Empty(messages);
+            Assert.True(run.Errors.Count >= 3);
+            Assert.All(run.Errors, e => Assert.Equal(refusal, e));
+            Assert.Empty(run.Messages);
             Assert.True(terminal.isResponding());
         }
 
@@ -94,41 +68,32 @@ namespace LorvelioComponent_21.Tests
         public void ConfigControlSwitchesTheMachineKindAndSavesTheEdits()
         {
             DeviceConfig settings = Sample("Mill");
-            IConfigControl configControl = m_Factory.GetConfigControl();
-            int changes = 0;
-            configControl.SettingsChanged += (s, e) => changes++;
-            using (var form = new Form())
+            var ui = new ConfigControlForm(m_Factory);
+            using (ui.Form)
             {
-                form.Controls.Add((Control)configControl);
-                form.Show();
-                Assert.True(configControl.LoadConfiguration(settings, false));
-                List<Control> controls = Descendants((Control)configControl).ToList();
+                Assert.True(ui.Config.LoadConfiguration(settings, false));
+                List<Control> controls = Descendants(ui.Control).ToList();
                 ComboBox kind = controls.OfType<ComboBox>().First(c => c.Text == "Mill");
                 TextBox noResponse = controls.OfType<TextBox>().First(c => c.Text == "Machine not responding");
 
                 kind.Text = "Router";
-                Assert.False(configControl.IsSettingsValid());
+                Assert.False(ui.Config.IsSettingsValid());
                 kind.Text = "Grinder";
                 noResponse.Text = "Grinder offline";
-                Assert.True(configControl.IsSettingsValid());
+                Assert.True(ui.Config.IsSettingsValid());
                 Assert.Equal(10, controls.OfType<CheckBox>().Count(c => c.Text.StartsWith("Macro Variable ")));
             }
-            string path = Path.GetTempFileName();
-            configControl.FinalConfiguration(settings).Save(path);
-            DeviceConfig saved = DeviceConfig.Load(path);
+            DeviceConfig saved = ui.Saved(settings);
             Assert.Equal("Grinder", saved.GetString("MachineKind", null));
             Assert.Equal("Grinder offline", saved.GetString("StartNoResponse", null));
             Assert.Equal("Job: \\Value", saved.GetString("MacroVariableStart0", null));
-            Assert.True(changes > 0);
+            Assert.True(ui.Changes > 0);
         }
 
         [Fact]
         public void FactoryDescribesThePlugin()
         {
-            PluginInformation info = m_Factory.GetProtocolInformation();
-            Assert.Equal("Lorvelio Open API", info.Name);
-            Assert.Equal(ProtocolStyle.MillingComm, info.Style);
-            Assert.Equal(64, info.Icon.Width);
+            Assert.Equal(ProtocolStyle.MillingComm, PluginAssert.Describes(m_Factory, "Lorvelio Open API").Style);
         }
 
         // The status override: a state reported by the machine, then the configured override signal.
@@ -220,11 +185,6 @@ namespace LorvelioComponent_21.Tests
             {
                 throw e.InnerException;
             }
-        }
-
-        private static IEnumerable<Control> Descendants(Control control)
-        {
-            return control.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Descendants(c)));
         }
 
         /// <summary>
