@@ -7,7 +7,9 @@ using System.Windows.Forms;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_Configurations.EntryConfigs;
 using Predator.CNCService.Plugins.Standard_GUI;
+using TestSupport;
 using Xunit;
+using static TestSupport.ConfigControlForm;
 
 namespace AccessComponent.Tests
 {
@@ -19,6 +21,7 @@ namespace AccessComponent.Tests
     {
         private static readonly string Folder = AppDomain.CurrentDomain.BaseDirectory;
         private readonly IPluginFactory m_Factory = new PluginFactory();
+        private readonly TerminalRecorder m_Run = new TerminalRecorder();
 
         static AccessPluginTests()
         {
@@ -48,28 +51,20 @@ namespace AccessComponent.Tests
         }
 
         /// <summary>Loads the settings into the factory's terminal and polls until <paramref name="expected"/> messages came (5 s at most).</summary>
-        private List<string> Poll(DeviceConfig settings, bool enterprise, int expected, List<string> errors)
+        private List<string> Poll(DeviceConfig settings, bool enterprise, int expected)
         {
-            ITerminal terminal = m_Factory.GetTerminal();
-            terminal.Enterprise = enterprise;
-            var messages = new List<string>();
-            terminal.MessageReceived += (s, e) => { lock (messages) messages.Add(e.Message); };
-            terminal.LogError += (s, e) => { lock (errors) errors.Add(e.Message); };
-            Assert.True(terminal.LoadSettings(settings));
-            Assert.True(terminal.Connect());
-            SpinWait.SpinUntil(() => { lock (messages) return messages.Count >= expected; }, 5000);
-            Assert.True(terminal.Disconnect());
-            return messages;
+            m_Run.Start(m_Factory, settings, enterprise).WaitFor(expected);
+            m_Run.Stop();
+            return m_Run.Messages;
         }
 
         [Fact]
         public void PollRunsEveryTagQueryAndTheThreshold()
         {
-            var errors = new List<string>();
-            List<string> messages = Poll(Settings(Path.Combine(Folder, "sample.mdb")), true, 3, errors);
+            List<string> messages = Poll(Settings(Path.Combine(Folder, "sample.mdb")), true, 3);
 
             Assert.Equal(new[] { "Status RUNNING", "Parts 42", "Load 55.5" }, messages.Take(3));
-            Assert.Empty(errors);
+            Assert.Empty(m_Run.Errors);
         }
 
         [Theory]
@@ -77,21 +72,19 @@ namespace AccessComponent.Tests
         [InlineData("")]
         public void MissingOrEmptyDatabasePathReportsTheConnectErrorState(string path)
         {
-            var errors = new List<string>();
-            List<string> messages = Poll(Settings(path), true, 1, errors);
+            List<string> messages = Poll(Settings(path), true, 1);
 
             Assert.Equal("database error", messages.First());
-            Assert.Contains(errors, e => e.Contains("Error while opening connection"));
+            Assert.Contains(m_Run.Errors, e => e.Contains("Error while opening connection"));
         }
 
         [Fact]
         public void OutsideEnterpriseThresholdsAreLoggedAndNotRun()
         {
-            var errors = new List<string>();
-            List<string> messages = Poll(Settings(Path.Combine(Folder, "sample.mdb")), false, 2, errors);
+            List<string> messages = Poll(Settings(Path.Combine(Folder, "sample.mdb")), false, 2);
 
             Assert.Equal(new[] { "Status RUNNING", "Parts 42" }, messages);
-            Assert.Contains(errors, e => e.StartsWith("Enterprise feature enabled on non-enterprise install: Threshold Tag"));
+            Assert.Contains(m_Run.Errors, e => e.StartsWith("Enterprise feature enabled on non-enterprise install: Threshold Tag"));
         }
 
         [Fact]
@@ -99,53 +92,41 @@ namespace AccessComponent.Tests
         {
             DeviceConfig settings = Settings(Path.Combine(Folder, "sample.mdb"), "SELECT STATUS FROM MACHINE");
             new AccessConfig(ref settings).TagConfiguration[0].Tag = "SELECT NO_SUCH_COLUMN FROM MACHINE";
-            var errors = new List<string>();
-            List<string> messages = Poll(settings, true, 1, errors);
+            List<string> messages = Poll(settings, true, 1);
 
             Assert.Equal("Parts 42", messages.First());
-            Assert.Contains(errors, e => e.StartsWith("Failed to read query: SELECT NO_SUCH_COLUMN"));
-            Assert.Contains(errors, e => e.Contains("has a value of 'RUNNING' which is not a number"));
+            Assert.Contains(m_Run.Errors, e => e.StartsWith("Failed to read query: SELECT NO_SUCH_COLUMN"));
+            Assert.Contains(m_Run.Errors, e => e.Contains("has a value of 'RUNNING' which is not a number"));
         }
 
         [Fact]
         public void ConfigControlSavesEditsAndRefusesNoSettings()
         {
             DeviceConfig settings = Settings(Path.Combine(Folder, "sample.mdb"));
-            IConfigControl configControl = m_Factory.GetConfigControl();
-            int changes = 0;
-            configControl.SettingsChanged += (s, e) => changes++;
-            Assert.False(configControl.LoadConfiguration(null, true));
-            using (var form = new Form())
+            var ui = new ConfigControlForm(m_Factory);
+            Assert.False(ui.Config.LoadConfiguration(null, true));
+            using (ui.Form)
             {
-                form.Controls.Add((Control)configControl);
-                form.Show();
-                Assert.True(configControl.LoadConfiguration(settings, true));
-                Control userName = Descendants((Control)configControl).Single(c => c.Name == "UserNameTextBox");
-                Control password = Descendants((Control)configControl).Single(c => c.Name == "PasswordTextBox");
+                Assert.True(ui.Config.LoadConfiguration(settings, true));
+                Control userName = Descendants(ui.Control).Single(c => c.Name == "UserNameTextBox");
+                Control password = Descendants(ui.Control).Single(c => c.Name == "PasswordTextBox");
                 userName.Text = "monitor";
                 password.Text = "secret";
-                Assert.True(configControl.IsSettingsValid());
+                Assert.True(ui.Config.IsSettingsValid());
             }
-            DeviceConfig saved = configControl.FinalConfiguration(settings);
+            DeviceConfig saved = ui.Config.FinalConfiguration(settings);
             var access = new AccessConfig(ref saved);
             Assert.Equal("monitor", access.UserName);
             Assert.Equal("secret", access.Password);
             Assert.EndsWith("UID=monitor;PWD=secret;", access.ConnectionToken);
-            Assert.True(changes > 0);
+            Assert.True(ui.Changes > 0);
         }
 
         [Fact]
         public void FactoryDescribesThePlugin()
         {
-            PluginInformation info = m_Factory.GetProtocolInformation();
-            Assert.Equal("Microsoft Access", info.Name);
-            Assert.False(string.IsNullOrEmpty(info.Details));
-            Assert.Equal(64, info.Icon.Width);
+            Assert.False(string.IsNullOrEmpty(PluginAssert.Describes(m_Factory, "Microsoft Access").Details));
         }
 
-        private static IEnumerable<Control> Descendants(Control control)
-        {
-            return control.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Descendants(c)));
-        }
     }
 }

@@ -7,7 +7,9 @@ using System.Windows.Forms;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.GUI;
+using TestSupport;
 using Xunit;
+using static TestSupport.ConfigControlForm;
 
 namespace VelvitraComponent.Tests
 {
@@ -16,8 +18,7 @@ namespace VelvitraComponent.Tests
     {
         private readonly string m_File = Path.GetTempFileName();
         private readonly IPluginFactory m_Factory = new PluginFactory();
-        private readonly List<string> m_Messages = new List<string>();
-        private readonly List<string> m_Errors = new List<string>();
+        private readonly TerminalRecorder m_Run = new TerminalRecorder();
 
         public VelvitraPluginTests()
         {
@@ -61,20 +62,11 @@ namespace VelvitraComponent.Tests
         /// <summary>Connects the factory's terminal, polls until <paramref name="expected"/> messages came (5 s at most) and disconnects.</summary>
         private ITerminal Poll(int expected, Action whilePolling = null)
         {
-            ITerminal terminal = m_Factory.GetTerminal();
-            terminal.MessageReceived += (s, e) => { lock (m_Messages) m_Messages.Add(e.Message); };
-            terminal.LogError += (s, e) => { lock (m_Errors) m_Errors.Add(e.Message); };
-            Assert.True(terminal.LoadSettings(Settings()));
-            Assert.True(terminal.Connect());
+            ITerminal terminal = m_Run.Start(m_Factory, Settings()).Terminal;
             if (whilePolling != null) whilePolling();
-            SpinWait.SpinUntil(() => { lock (m_Messages) return m_Messages.Count >= expected; }, 5000);
-            Assert.True(terminal.Disconnect());
+            m_Run.WaitFor(expected);
+            m_Run.Stop();
             return terminal;
-        }
-
-        private void WaitForMessages(int count)
-        {
-            SpinWait.SpinUntil(() => { lock (m_Messages) return m_Messages.Count >= count; }, 5000);
         }
 
         [Theory]
@@ -88,7 +80,7 @@ namespace VelvitraComponent.Tests
         {
             WriteControl(status, mode);
             Poll(1);
-            Assert.Equal(expected, m_Messages.First());
+            Assert.Equal(expected, m_Run.Messages.First());
         }
 
         [Fact]
@@ -96,8 +88,8 @@ namespace VelvitraComponent.Tests
         {
             WriteControl("0: Started", "4: Automatic");
             Poll(3);
-            Assert.Equal(new[] { "cycle ", "program PART1", "line 12" }, m_Messages.Take(3));
-            Assert.Contains("TNC Version: TNC 640", m_Errors);
+            Assert.Equal(new[] { "cycle ", "program PART1", "line 12" }, m_Run.Messages.Take(3));
+            Assert.Contains("TNC Version: TNC 640", m_Run.Errors);
         }
 
         [Theory]
@@ -107,7 +99,7 @@ namespace VelvitraComponent.Tests
         {
             WriteControl(status, "4: Automatic", error);
             Poll(1);
-            Assert.Equal("alarm Text of " + error, m_Messages.First());
+            Assert.Equal("alarm Text of " + error, m_Run.Messages.First());
         }
 
         [Fact]
@@ -115,8 +107,8 @@ namespace VelvitraComponent.Tests
         {
             WriteControl("0: Started", "4: Automatic", tnc: "TNC 426/430 PA");
             ITerminal terminal = Poll(1);
-            Assert.Equal(new[] { "not supported" }, m_Messages);
-            Assert.Contains("This control model is not supported", m_Errors);
+            Assert.Equal(new[] { "not supported" }, m_Run.Messages);
+            Assert.Contains("This control model is not supported", m_Run.Errors);
             Assert.True(terminal.isResponding());
         }
 
@@ -125,7 +117,7 @@ namespace VelvitraComponent.Tests
         {
             File.Delete(m_File);
             ITerminal terminal = Poll(1);
-            Assert.Equal("not connected ", m_Messages.Single());
+            Assert.Equal("not connected ", m_Run.Messages.Single());
             Assert.False(terminal.isResponding());
         }
 
@@ -135,50 +127,39 @@ namespace VelvitraComponent.Tests
             WriteControl("0: Started", "4: Automatic");
             Poll(5, () =>
             {
-                WaitForMessages(3);
+                m_Run.WaitFor(3);
                 File.Delete(m_File);
-                WaitForMessages(4);
+                m_Run.WaitFor(4);
                 WriteControl("0: Started", "4: Automatic");
             });
-            Assert.Equal(new[] { "not connected ", "connected cycle " }, m_Messages.Skip(3).Take(2));
+            Assert.Equal(new[] { "not connected ", "connected cycle " }, m_Run.Messages.Skip(3).Take(2));
         }
 
         [Fact]
         public void ConfigControlEditsTheAddressAndRefusesAnEmptyOne()
         {
             DeviceConfig settings = Settings();
-            IConfigControl configControl = m_Factory.GetConfigControl();
-            int changes = 0;
-            configControl.SettingsChanged += (s, e) => changes++;
-            using (var form = new Form())
+            var ui = new ConfigControlForm(m_Factory);
+            using (ui.Form)
             {
-                form.Controls.Add((Control)configControl);
-                form.Show();
-                Assert.True(configControl.LoadConfiguration(settings, false));
-                PingAddressBox address = Descendants((Control)configControl).OfType<PingAddressBox>().Single();
+                Assert.True(ui.Config.LoadConfiguration(settings, false));
+                PingAddressBox address = Descendants(ui.Control).OfType<PingAddressBox>().Single();
                 Assert.Equal("127.0.0.1", address.Text);
 
                 address.Text = "";
-                Assert.False(configControl.IsSettingsValid());
+                Assert.False(ui.Config.IsSettingsValid());
                 address.Text = "localhost";
-                Assert.True(configControl.IsSettingsValid());
+                Assert.True(ui.Config.IsSettingsValid());
             }
-            Assert.Equal("localhost", configControl.FinalConfiguration(settings).GetString("Address", null));
-            Assert.True(changes > 0);
+            Assert.Equal("localhost", ui.Config.FinalConfiguration(settings).GetString("Address", null));
+            Assert.True(ui.Changes > 0);
         }
 
         [Fact]
         public void FactoryDescribesThePlugin()
         {
-            PluginInformation info = m_Factory.GetProtocolInformation();
-            Assert.Equal("Velvitra", info.Name);
-            Assert.False(string.IsNullOrEmpty(info.Details));
-            Assert.Equal(64, info.Icon.Width);
+            Assert.False(string.IsNullOrEmpty(PluginAssert.Describes(m_Factory, "Velvitra").Details));
         }
 
-        private static IEnumerable<Control> Descendants(Control control)
-        {
-            return control.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Descendants(c)));
-        }
     }
 }

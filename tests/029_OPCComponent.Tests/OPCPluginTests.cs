@@ -7,7 +7,9 @@ using System.Windows.Forms;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.GUI;
+using TestSupport;
 using Xunit;
+using static TestSupport.ConfigControlForm;
 
 namespace OPCComponent.Tests
 {
@@ -15,8 +17,7 @@ namespace OPCComponent.Tests
     public class OPCPluginTests
     {
         private readonly IPluginFactory m_Factory = new PluginFactory();
-        private readonly List<string> m_Messages = new List<string>();
-        private readonly List<string> m_Errors = new List<string>();
+        private readonly TerminalRecorder m_Run = new TerminalRecorder(TerminalRecorder.Trimmed);
 
         public OPCPluginTests()
         {
@@ -50,20 +51,7 @@ namespace OPCComponent.Tests
 
         private ITerminal Start(DeviceConfig settings, bool enterprise)
         {
-            ITerminal terminal = m_Factory.GetTerminal();
-            terminal.Enterprise = enterprise;
-            terminal.MessageReceived += (s, e) => { if (e.Message.Trim().Length > 0) lock (m_Messages) m_Messages.Add(e.Message.Trim()); };
-            terminal.LogError += (s, e) => { lock (m_Errors) m_Errors.Add(e.Message); };
-            Assert.True(terminal.LoadSettings(settings));
-            Assert.True(terminal.Connect());
-            return terminal;
-        }
-
-        /// <summary>Waits (5 s at most) until <paramref name="count"/> messages came.</summary>
-        private List<string> Messages(int count)
-        {
-            SpinWait.SpinUntil(() => { lock (m_Messages) return m_Messages.Count >= count; }, 5000);
-            lock (m_Messages) return m_Messages.ToList();
+            return m_Run.Start(m_Factory, settings, enterprise).Terminal;
         }
 
         [Fact]
@@ -72,12 +60,12 @@ namespace OPCComponent.Tests
             DeviceConfig settings = Settings("Test.OPCServer.1", "Machine.State", "Machine.PartCount");
             SetThreshold(settings, "Spindle.Speed");
             ITerminal terminal = Start(settings, true);
-            List<string> messages = Messages(3);
+            List<string> messages = m_Run.WaitFor(3);
             Assert.True(terminal.isResponding());
             Assert.True(terminal.Disconnect());
 
             Assert.Equal(new[] { "Machine.State Running", "Machine.PartCount 42", "Threshold 1200.5" }, messages);
-            Assert.Empty(m_Errors);
+            Assert.Empty(m_Run.Errors);
         }
 
         [Fact]
@@ -85,11 +73,11 @@ namespace OPCComponent.Tests
         {
             DeviceConfig settings = Settings("No.Such.Server", "Machine.State");
             ITerminal terminal = Start(settings, true);
-            Assert.Equal(new[] { "not found" }, Messages(1));
+            Assert.Equal(new[] { "not found" }, m_Run.WaitFor(1));
             Assert.False(terminal.isResponding());
 
             settings.SetString("MachineURL", "Test.OPCServer.1");
-            List<string> messages = Messages(3);
+            List<string> messages = m_Run.WaitFor(3);
             Assert.True(terminal.isResponding());
             Assert.True(terminal.Disconnect());
             Assert.Equal(new[] { "not found", "found", "Machine.State Running" }, messages);
@@ -104,9 +92,9 @@ namespace OPCComponent.Tests
             Thread.Sleep(1500);
             Assert.True(terminal.Disconnect());
 
-            Assert.Equal(Enumerable.Repeat("Machine.State Running", 10), m_Messages);
+            Assert.Equal(Enumerable.Repeat("Machine.State Running", 10), m_Run.Messages);
             Assert.Equal(new[] { "Enterprise feature enabled on non-enterprise install: Tag: '10' - Machine.PartCount",
-                                 "Enterprise feature enabled on non-enterprise install: Threshold Tag: '0' - Spindle.Speed" }, m_Errors);
+                                 "Enterprise feature enabled on non-enterprise install: Threshold Tag: '0' - Spindle.Speed" }, m_Run.Errors);
         }
 
         [Fact]
@@ -115,54 +103,42 @@ namespace OPCComponent.Tests
             DeviceConfig settings = Settings("Test.OPCServer.1", "No.Such.Tag", "Machine.PartCount");
             SetThreshold(settings, "Machine.Mode");
             ITerminal terminal = Start(settings, true);
-            List<string> messages = Messages(1);
+            List<string> messages = m_Run.WaitFor(1);
             Thread.Sleep(200);
             Assert.True(terminal.Disconnect());
 
             Assert.Equal(new[] { "Machine.PartCount 42" }, messages);
-            Assert.Contains("Attempted to read No.Such.Tag, from Test.OPCServer.1. Unable to add item to group.\r\n", m_Errors);
-            Assert.Contains(m_Errors, e => e.Contains("Tag Machine.Mode has a value of 'Auto' which is not a number."));
+            Assert.Contains("Attempted to read No.Such.Tag, from Test.OPCServer.1. Unable to add item to group.\r\n", m_Run.Errors);
+            Assert.Contains(m_Run.Errors, e => e.Contains("Tag Machine.Mode has a value of 'Auto' which is not a number."));
         }
 
         [Fact]
         public void ConfigControlSavesTheServerNameAndHidesEnterpriseTabs()
         {
             DeviceConfig settings = Settings("Test.OPCServer.1", "Machine.State");
-            IConfigControl configControl = m_Factory.GetConfigControl();
-            int changes = 0;
-            configControl.SettingsChanged += (s, e) => changes++;
-            Assert.False(configControl.LoadConfiguration(null, true));
-            using (var form = new Form())
+            var ui = new ConfigControlForm(m_Factory);
+            Assert.False(ui.Config.LoadConfiguration(null, true));
+            using (ui.Form)
             {
-                form.Controls.Add((Control)configControl);
-                form.Show();
-                Assert.True(configControl.LoadConfiguration(settings, false));
-                TabControl tabs = Descendants((Control)configControl).OfType<TabControl>().Single();
+                Assert.True(ui.Config.LoadConfiguration(settings, false));
+                TabControl tabs = Descendants(ui.Control).OfType<TabControl>().Single();
                 Assert.Equal(new[] { "Connection", "Tag 1 - 10" }, tabs.TabPages.Cast<TabPage>().Select(p => p.Text));
-                Assert.True(Descendants((Control)configControl).OfType<ConnectionMachineStatusControl>().Single().Height > 100);
-                Assert.Equal(0, changes);
+                Assert.True(Descendants(ui.Control).OfType<ConnectionMachineStatusControl>().Single().Height > 100);
+                Assert.Equal(0, ui.Changes);
 
-                Descendants((Control)configControl).OfType<PingAddressBox>().Single().Text = "Other.OPCServer.2";
-                Assert.True(configControl.IsSettingsValid());
-                Assert.True(configControl.LoadConfiguration(settings, true));
+                Descendants(ui.Control).OfType<PingAddressBox>().Single().Text = "Other.OPCServer.2";
+                Assert.True(ui.Config.IsSettingsValid());
+                Assert.True(ui.Config.LoadConfiguration(settings, true));
                 Assert.Equal(11, tabs.TabPages.Count);
             }
-            Assert.Equal("Other.OPCServer.2", configControl.FinalConfiguration(settings).GetString("MachineURL", null));
-            Assert.True(changes > 0);
+            Assert.Equal("Other.OPCServer.2", ui.Config.FinalConfiguration(settings).GetString("MachineURL", null));
+            Assert.True(ui.Changes > 0);
         }
 
         [Fact]
         public void FactoryDescribesThePlugin()
         {
-            PluginInformation info = m_Factory.GetProtocolInformation();
-            Assert.Equal("OPC", info.Name);
-            Assert.Equal(ProtocolStyle.ETHERNET, info.Style);
-            Assert.Equal(64, info.Icon.Width);
-        }
-
-        private static IEnumerable<Control> Descendants(Control control)
-        {
-            return control.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Descendants(c)));
+            Assert.Equal(ProtocolStyle.ETHERNET, PluginAssert.Describes(m_Factory, "OPC").Style);
         }
     }
 }

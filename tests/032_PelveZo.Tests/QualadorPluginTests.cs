@@ -8,6 +8,7 @@ using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.CNCService.Plugins.State_Machines;
 using Predator.Net;
+using TestSupport;
 using Xunit;
 
 namespace PelveZo.Tests
@@ -22,7 +23,7 @@ namespace PelveZo.Tests
         private static int s_Port = 40600;
         private readonly string m_Variables = Path.GetTempFileName();
         private readonly IPluginFactory m_Factory = new PluginFactory();
-        private readonly List<string> m_Messages = new List<string>();
+        private readonly TerminalRecorder m_Run = new TerminalRecorder();
 
         public QualadorPluginTests()
         {
@@ -47,26 +48,18 @@ namespace PelveZo.Tests
             File.WriteAllText(m_Variables, variables.Replace(' ', '\n'));
         }
 
-        private void WaitForMessages(int count)
-        {
-            SpinWait.SpinUntil(() => { lock (m_Messages) return m_Messages.Count >= count; }, 10000);
-        }
-
         /// <summary>Connects the factory's terminal, waits for <paramref name="expected"/> messages (10 s at most) and disconnects.</summary>
         private ITerminal Poll(int expected, Action whilePolling = null)
         {
-            ITerminal terminal = m_Factory.GetTerminal();
-            terminal.MessageReceived += (s, e) => { lock (m_Messages) m_Messages.Add(e.Message); };
-            Assert.True(terminal.LoadSettings(Settings()));
-            Assert.True(terminal.Connect());
+            ITerminal terminal = m_Run.Start(m_Factory, Settings()).Terminal;
             try
             {
                 if (whilePolling != null) whilePolling();
-                WaitForMessages(expected);
+                m_Run.WaitFor(expected, 10000);
             }
             finally
             {
-                Assert.True(terminal.Disconnect());
+                m_Run.Stop();
             }
             return terminal;
         }
@@ -77,11 +70,11 @@ namespace PelveZo.Tests
             WriteVariables("ZZSTATOTAS[0]=1 0U=2 OE=0 ZZERCODE=0 2E=0 1E=41040 BE=160 GGNUMSERIE=Z1 GGPA[1].0=1 GGPA[2].3=0");
             Poll(7, () =>
             {
-                WaitForMessages(6);
+                m_Run.WaitFor(6, 10000);
                 WriteVariables("ZZSTATOTAS[0]=1 0U=2 ZZERCODE=1203 2E=0");
             });
             Assert.Equal(new[] { "Cycle start", "Door open", "Coolant off", "Feed override: 50%", "Rapid override: 100%",
-                                 "Spindle override: 100%", "Cycle endAlarm: CNC Alarm" }, m_Messages.Take(7));
+                                 "Spindle override: 100%", "Cycle endAlarm: CNC Alarm" }, m_Run.Messages.Take(7));
         }
 
         [Theory]
@@ -92,7 +85,7 @@ namespace PelveZo.Tests
             if (!helperThere) Directory.SetCurrentDirectory(Path.GetTempPath());
             File.Delete(m_Variables);
             ITerminal terminal = Poll(1);
-            Assert.Equal("Qualador not responding", m_Messages.Single());
+            Assert.Equal("Qualador not responding", m_Run.Messages.Single());
             Assert.False(terminal.isResponding());
         }
 
@@ -100,32 +93,26 @@ namespace PelveZo.Tests
         public void ConfigControlEditsAndSavesTheSettings()
         {
             DeviceConfig settings = Settings();
-            IConfigControl configControl = m_Factory.GetConfigControl();
-            int changes = 0;
-            configControl.SettingsChanged += (s, e) => changes++;
-            using (var form = new Form())
+            var ui = new ConfigControlForm(m_Factory);
+            using (ui.Form)
             {
-                form.Controls.Add((Control)configControl);
-                form.Show();
-                Assert.True(configControl.LoadConfiguration(settings, false));
-                Control control = (Control)configControl;
+                Assert.True(ui.Config.LoadConfiguration(settings, false));
+                Control control = ui.Control;
                 Assert.Equal("127.0.0.1", control.Controls.Find("MachineIPTextBox", true).Single().Text);
                 control.Controls.Find("MachineIPTextBox", true).Single().Text = "localhost";
                 ((NumericUpDown)control.Controls.Find("PortNumericUpDown", true).Single()).Value = 4062;
-                Assert.True(configControl.IsSettingsValid());
+                Assert.True(ui.Config.IsSettingsValid());
             }
-            DeviceConfig saved = configControl.FinalConfiguration(settings);
+            DeviceConfig saved = ui.Config.FinalConfiguration(settings);
             Assert.Equal("localhost", saved.GetString("MachineIP", null));
             Assert.Equal(4062u, saved.GetUInt("MachinePort", 0, 0, uint.MaxValue));
-            Assert.True(changes > 0);
+            Assert.True(ui.Changes > 0);
         }
 
         [Fact]
         public void FactoryDescribesThePlugin()
         {
-            PluginInformation info = m_Factory.GetProtocolInformation();
-            Assert.Equal("Qualador", info.Name);
-            Assert.Equal(64, info.Icon.Width);
+            PluginAssert.Describes(m_Factory, "Qualador");
         }
 
         [Theory]

@@ -7,8 +7,10 @@ using System.Windows.Forms;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.GUI;
+using TestSupport;
 using TextFileComponent.Configuration;
 using Xunit;
+using static TestSupport.ConfigControlForm;
 
 namespace TextFileComponent.Tests
 {
@@ -48,34 +50,17 @@ namespace TextFileComponent.Tests
             tag.Output = output;
         }
 
-        private sealed class Run : IDisposable
+        private TerminalRecorder Start(DeviceConfig settings, bool enterprise)
         {
-            public readonly List<string> Messages = new List<string>();
-            public readonly List<string> Errors = new List<string>();
-            private readonly ITerminal m_Terminal;
+            return new TerminalRecorder().Start(m_Factory, settings, enterprise);
+        }
 
-            public Run(IPluginFactory factory, DeviceConfig settings, bool enterprise)
-            {
-                m_Terminal = factory.GetTerminal();
-                m_Terminal.Enterprise = enterprise;
-                m_Terminal.MessageReceived += (s, e) => { lock (Messages) Messages.Add(e.Message); };
-                m_Terminal.LogError += (s, e) => { lock (Errors) Errors.Add(e.Message); };
-                Assert.True(m_Terminal.LoadSettings(settings));
-                Assert.True(m_Terminal.Connect());
-            }
-
-            /// <summary>The messages once <paramref name="count"/> have come (5 s at most) and one more poll has passed.</summary>
-            public List<string> WaitFor(int count)
-            {
-                SpinWait.SpinUntil(() => { lock (Messages) return Messages.Count >= count; }, 5000);
-                Thread.Sleep(1500);
-                lock (Messages) return Messages.ToList();
-            }
-
-            public void Dispose()
-            {
-                Assert.True(m_Terminal.Disconnect());
-            }
+        /// <summary>The messages once <paramref name="count"/> have come (5 s at most) and one more poll has passed.</summary>
+        private static List<string> WaitFor(TerminalRecorder run, int count)
+        {
+            run.WaitFor(count);
+            Thread.Sleep(1500);
+            return run.WaitFor(0);
         }
 
         [Fact]
@@ -83,12 +68,12 @@ namespace TextFileComponent.Tests
         {
             string log = Path.Combine(m_Folder, "machine-" + DateTime.Now.ToString("yyyyMMdd") + ".log");
             File.WriteAllText(log, "PROGRAM START O1\nLOAD 40\nALARM 7\n");
-            using (var run = new Run(m_Factory, Settings(Path.Combine(m_Folder, @"machine-\LongYear\LongMonth\LongDay.log")), true))
+            using (var run = Start(Settings(Path.Combine(m_Folder, @"machine-\LongYear\LongMonth\LongDay.log")), true))
             {
-                Assert.Equal(new[] { "Program O1 START", "Alarm 7", "Load 40" }, run.WaitFor(3));
+                Assert.Equal(new[] { "Program O1 START", "Alarm 7", "Load 40" }, WaitFor(run, 3));
 
                 File.AppendAllText(log, "PROGRAM END O1\nLOAD 80\n");
-                Assert.Equal(new[] { "Program O1 START", "Alarm 7", "Load 40", "Program O1 END", "Load 80" }, run.WaitFor(5));
+                Assert.Equal(new[] { "Program O1 START", "Alarm 7", "Load 40", "Program O1 END", "Load 80" }, WaitFor(run, 5));
                 Assert.Empty(run.Errors);
             }
         }
@@ -100,11 +85,11 @@ namespace TextFileComponent.Tests
             File.WriteAllText(log, "PROGRAM START O1\n");
             DeviceConfig settings = Settings(log);
             new TextFileConfig(settings).ReadFromEndOnStart = true;
-            using (var run = new Run(m_Factory, settings, true))
+            using (var run = Start(settings, true))
             {
                 Thread.Sleep(1500);
                 File.AppendAllText(log, "ALARM 9\n");
-                Assert.Equal(new[] { "Alarm 9" }, run.WaitFor(1));
+                Assert.Equal(new[] { "Alarm 9" }, WaitFor(run, 1));
             }
         }
 
@@ -115,9 +100,9 @@ namespace TextFileComponent.Tests
             File.WriteAllText(log, "PROGRAM START O1\nLOAD 40\nSPARE 3\n");
             DeviceConfig settings = Settings(log);
             SetTag(new TextFileConfig(settings).RegexConfiguration[10], @"SPARE (\d)", @"Spare \Value1");
-            using (var run = new Run(m_Factory, settings, false))
+            using (var run = Start(settings, false))
             {
-                Assert.Equal(new[] { "Program O1 START" }, run.WaitFor(2));
+                Assert.Equal(new[] { "Program O1 START" }, WaitFor(run, 2));
                 Assert.Equal(2, run.Errors.Count(e => e.StartsWith("Enterprise feature enabled on non-enterprise install")));
             }
         }
@@ -129,9 +114,9 @@ namespace TextFileComponent.Tests
             File.WriteAllText(log, "LOAD 50\nLOAD high\nLOAD 52\nLOAD 70\n");
             DeviceConfig settings = Settings(log);
             new TextFileConfig(settings).RegexThresholdConfiguration[0].ThresholdDeltaPercent = 10;
-            using (var run = new Run(m_Factory, settings, true))
+            using (var run = Start(settings, true))
             {
-                Assert.Equal(new[] { "Load 50", "Load 70" }, run.WaitFor(2));
+                Assert.Equal(new[] { "Load 50", "Load 70" }, WaitFor(run, 2));
             }
         }
 
@@ -163,16 +148,12 @@ namespace TextFileComponent.Tests
             string log = Path.Combine(m_Folder, "machine.log");
             DeviceConfig settings = Settings(log);
             new TextFileConfig(settings).RegexConfiguration[0].Sample = "PROGRAM START O1";
-            IConfigControl configControl = m_Factory.GetConfigControl();
-            int changes = 0;
-            configControl.SettingsChanged += (s, e) => changes++;
             string dialogResult = null;
-            using (var form = new Form { Size = new System.Drawing.Size(700, 600) })
+            var ui = new ConfigControlForm(m_Factory, new Form { Size = new System.Drawing.Size(700, 600) });
+            using (ui.Form)
             {
-                form.Controls.Add((Control)configControl);
-                form.Show();
-                Assert.True(configControl.LoadConfiguration(settings, true));
-                TabControl tabs = Descendants((Control)configControl).OfType<TabControl>().Single();
+                Assert.True(ui.Config.LoadConfiguration(settings, true));
+                TabControl tabs = Descendants(ui.Control).OfType<TabControl>().Single();
                 Assert.Equal(11, tabs.TabPages.Count);
                 var address = Descendants(tabs.TabPages[0]).OfType<TextBox>().Single(t => t.Text == log);
                 address.Text = "/tmp/other.log";
@@ -192,30 +173,22 @@ namespace TextFileComponent.Tests
                 timer.Start();
                 Descendants(tabs.SelectedTab).OfType<Button>().First(b => b.Name == "RegexTestButton1").PerformClick();
 
-                Assert.True(configControl.IsSettingsValid());
-                configControl.LoadConfiguration(settings, false);
+                Assert.True(ui.Config.IsSettingsValid());
+                ui.Config.LoadConfiguration(settings, false);
                 Assert.Equal(2, tabs.TabPages.Count);
             }
             Assert.Equal(@"PROGRAM (START|END) (\w+)|Program \Value2 \Value1|PROGRAM START O1", dialogResult);
-            DeviceConfig saved = configControl.FinalConfiguration(settings);
+            DeviceConfig saved = ui.Config.FinalConfiguration(settings);
             Assert.Equal("/tmp/other.log", saved.GetString("IPAddress", null));
             Assert.Equal(@"\Value1 of \Value2", saved.GetString("Output0", null));
             Assert.Equal("PROGRAM END O2", saved.GetString("Sample0", null));
-            Assert.True(changes > 0);
+            Assert.True(ui.Changes > 0);
         }
 
         [Fact]
         public void FactoryDescribesThePlugin()
         {
-            PluginInformation info = m_Factory.GetProtocolInformation();
-            Assert.Equal("Text File", info.Name);
-            Assert.Equal(ProtocolStyle.Collector, info.Style);
-            Assert.Equal(64, info.Icon.Width);
-        }
-
-        private static IEnumerable<Control> Descendants(Control control)
-        {
-            return control.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Descendants(c)));
+            Assert.Equal(ProtocolStyle.Collector, PluginAssert.Describes(m_Factory, "Text File").Style);
         }
     }
 }

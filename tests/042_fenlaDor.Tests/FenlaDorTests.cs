@@ -4,8 +4,8 @@ using System.IO;
 using System.Linq;
 using System.Net;
 using System.Net.Http;
-using System.Net.Sockets;
 using Microsoft.Win32;
+using TestSupport;
 using Xunit;
 
 namespace fenlaDor.Tests
@@ -40,10 +40,7 @@ namespace fenlaDor.Tests
             {
                 File.Copy(file, Path.Combine(dir, Path.GetFileName(file)));
             }
-            TcpListener listener = new TcpListener(IPAddress.Loopback, 0);
-            listener.Start();
-            Port = ((IPEndPoint)listener.LocalEndpoint).Port;
-            listener.Stop();
+            Port = Ports.Free();
             File.WriteAllText(Path.Combine(dir, "fenlaDor.exe.config"), "<configuration><appSettings><add key=\"AddressProbeHost\" value=\"127.0.0.1\" />"
                 + "<add key=\"Port\" value=\"" + Port + "\" /></appSettings></configuration>");
 
