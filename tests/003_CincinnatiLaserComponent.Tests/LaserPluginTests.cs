@@ -1,11 +1,9 @@
 using System;
-using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using System.Threading;
 using System.Windows.Forms;
 using Predator.CNCService.Plugins;
-using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.GUI;
 using TestSupport;
 using Xunit;

@@ -8,7 +8,6 @@ using FanucBackupComponent.Configuration;
 using FanucBackupComponent.TriggerStyle;
 using FirebirdSql.Data.FirebirdClient;
 using Predator.CNCService.Plugins;
-using Predator.CNCService.Plugins.Standard_GUI;
 using TestSupport;
 using Xunit;
 

@@ -1,12 +1,10 @@
 using System;
-using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using System.Threading;
 using System.Windows.Forms;
 using FanucRobotComponent.GUIComponents;
 using Predator.CNCService.Plugins;
-using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.CNCService.Plugins.State_Machines;
 using Predator.GUI;
 using TestSupport;

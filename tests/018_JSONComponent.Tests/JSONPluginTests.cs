@@ -1,12 +1,9 @@
 using System;
-using System.Collections.Generic;
 using System.IO;
 using System.Linq;
-using System.Threading;
 using System.Windows.Forms;
 using JSONComponent.JSONVersion;
 using Predator.CNCService.Plugins;
-using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.GUI;
 using TestSupport;
 using Xunit;

@@ -6,7 +6,6 @@ using System.Threading;
 using System.Windows.Forms;
 using MTConnectComponent.GUIComponents;
 using Predator.CNCService.Plugins;
-using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.GUI;
 using TestSupport;
 using Xunit;

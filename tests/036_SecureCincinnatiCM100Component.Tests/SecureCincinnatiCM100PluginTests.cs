@@ -4,7 +4,6 @@ using System.Linq;
 using System.Threading;
 using System.Windows.Forms;
 using Predator.CNCService.Plugins;
-using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.GUI;
 using TestSupport;
 using Xunit;

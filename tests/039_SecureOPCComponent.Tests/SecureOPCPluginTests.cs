@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using System.Threading;
 using System.Windows.Forms;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_GUI;
