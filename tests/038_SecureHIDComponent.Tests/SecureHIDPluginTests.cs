@@ -4,7 +4,6 @@ using System.Linq;
 using System.Threading;
 using System.Windows.Forms;
 using Predator.CNCService.Plugins;
-using Predator.CNCService.Plugins.Standard_GUI;
 using SecureHIDComponent.Configuration;
 using TestSupport;
 using Xunit;
@@ -153,18 +152,8 @@ namespace SecureHIDComponent.Tests
 
                 tabs.SelectedIndex = 1;
                 Application.DoEvents();
-                var timer = new System.Windows.Forms.Timer { Interval = 200 };
-                timer.Tick += (s, e) =>
-                {
-                    timer.Stop();
-                    RegexTestForm test = Application.OpenForms.OfType<RegexTestForm>().Single();
-                    dialog = test.Pattern + "|" + test.Template + "|" + test.Sample;
-                    test.Template = @"\Value2 of job \Value1";
-                    test.Sample = "JOB 3 OP 4";
-                    test.DialogResult = DialogResult.OK;
-                };
-                timer.Start();
-                Descendants(tabs.SelectedTab).OfType<Button>().Single(b => b.Name == "RegexTestButton1").PerformClick();
+                Button test = Descendants(tabs.SelectedTab).OfType<Button>().Single(b => b.Name == "RegexTestButton1");
+                dialog = AnswerRegexTest(test, @"\Value2 of job \Value1", "JOB 3 OP 4");
                 Assert.Equal(@"\Value2 of job \Value1", Descendants(tabs.SelectedTab).Single(c => c.Name == "OutputTextBox1").Text);
                 // Under Mono the radio's text boxes follow it only at the next load, and the dialog pushes them back: edit it after.
                 ((RadioButton)controls.Single(c => c.Name == "HIDWindowHotKeyRadioButton")).PerformClick();

@@ -5,7 +5,6 @@ using System.Linq;
 using System.Threading;
 using System.Windows.Forms;
 using Predator.CNCService.Plugins;
-using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.GUI;
 using TestSupport;
 using TextFileComponent.Configuration;
@@ -160,18 +159,8 @@ namespace TextFileComponent.Tests
 
                 tabs.SelectedIndex = 1;
                 Application.DoEvents();
-                var timer = new System.Windows.Forms.Timer { Interval = 200 };
-                timer.Tick += (s, e) =>
-                {
-                    timer.Stop();
-                    RegexTestForm dialog = Application.OpenForms.OfType<RegexTestForm>().Single();
-                    dialogResult = dialog.Pattern + "|" + dialog.Template + "|" + dialog.Sample;
-                    dialog.Template = @"\Value1 of \Value2";
-                    dialog.Sample = "PROGRAM END O2";
-                    dialog.DialogResult = DialogResult.OK;
-                };
-                timer.Start();
-                Descendants(tabs.SelectedTab).OfType<Button>().First(b => b.Name == "RegexTestButton1").PerformClick();
+                Button test = Descendants(tabs.SelectedTab).OfType<Button>().First(b => b.Name == "RegexTestButton1");
+                dialogResult = AnswerRegexTest(test, @"\Value1 of \Value2", "PROGRAM END O2");
 
                 Assert.True(ui.Config.IsSettingsValid());
                 ui.Config.LoadConfiguration(settings, false);

@@ -33,6 +33,28 @@ namespace TestSupport
             return control.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Descendants(c)));
         }
 
+        /// <summary>
+        /// Clicks <paramref name="button"/>, which opens the regex test dialog, and closes the dialog with OK after
+        /// entering <paramref name="template"/> and <paramref name="sample"/>; returns its pattern|template|sample as shown.
+        /// </summary>
+        public static string AnswerRegexTest(Button button, string template, string sample)
+        {
+            string shown = null;
+            var timer = new Timer { Interval = 200 };
+            timer.Tick += (s, e) =>
+            {
+                timer.Stop();
+                RegexTestForm dialog = Application.OpenForms.OfType<RegexTestForm>().Single();
+                shown = dialog.Pattern + "|" + dialog.Template + "|" + dialog.Sample;
+                dialog.Template = template;
+                dialog.Sample = sample;
+                dialog.DialogResult = DialogResult.OK;
+            };
+            timer.Start();
+            button.PerformClick();
+            return shown;
+        }
+
         /// <summary>The control's final settings, saved to a file and loaded again as the host keeps them.</summary>
         public DeviceConfig Saved(DeviceConfig settings)
         {
