@@ -2,12 +2,12 @@ using System;
 using System.Collections.Generic;
 using System.Data.SqlClient;
 using System.Linq;
-using System.Threading;
 using System.Windows.Forms;
 using Predator.CNCService.Plugins;
-using Predator.CNCService.Plugins.Standard_GUI;
 using Predator.GUI;
+using TestSupport;
 using Xunit;
+using static TestSupport.ConfigControlForm;
 
 namespace SQLServerComponent.Tests
 {
@@ -15,6 +15,7 @@ namespace SQLServerComponent.Tests
     public class SQLServerPluginTests
     {
         private readonly IPluginFactory m_Factory = new PluginFactory();
+        private readonly TerminalRecorder m_Run = new TerminalRecorder();
 
         private static DeviceConfig Settings()
         {
@@ -30,28 +31,20 @@ namespace SQLServerComponent.Tests
         }
 
         /// <summary>Loads the settings into the factory's terminal and polls until the first message came (30 s at most).</summary>
-        private List<string> Poll(DeviceConfig settings, List<string> errors)
+        private List<string> Poll(DeviceConfig settings)
         {
-            ITerminal terminal = m_Factory.GetTerminal();
-            terminal.Enterprise = true;
-            var messages = new List<string>();
-            terminal.MessageReceived += (s, e) => { lock (messages) messages.Add(e.Message); };
-            terminal.LogError += (s, e) => { lock (errors) errors.Add(e.Message); };
-            Assert.True(terminal.LoadSettings(settings));
-            Assert.True(terminal.Connect());
-            SpinWait.SpinUntil(() => { lock (messages) return messages.Count >= 1; }, 30000);
-            Assert.True(terminal.Disconnect());
-            return messages;
+            m_Run.Start(m_Factory, settings, true).WaitFor(1, 30000);
+            m_Run.Stop();
+            return m_Run.Messages;
         }
 
         [Fact]
         public void PollWhereNothingListensReportsTheConnectErrorState()
         {
-            var errors = new List<string>();
-            List<string> messages = Poll(Settings(), errors);
+            List<string> messages = Poll(Settings());
 
             Assert.Equal(new[] { "database error" }, messages);
-            Assert.Contains(errors, e => e.StartsWith("SQL Server Error code:") && e.Contains("SqlException"));
+            Assert.Contains(m_Run.Errors, e => e.StartsWith("SQL Server Error code:") && e.Contains("SqlException"));
         }
 
         [Fact]
@@ -59,44 +52,36 @@ namespace SQLServerComponent.Tests
         {
             DeviceConfig settings = Settings();
             settings.SetString("Password", "not encoded!");
-            var errors = new List<string>();
-            List<string> messages = Poll(settings, errors);
+            List<string> messages = Poll(settings);
 
             Assert.Equal(new[] { "database error" }, messages);
-            Assert.Contains(errors, e => e.StartsWith("Error while opening connection.") && e.Contains("ConnectionString"));
+            Assert.Contains(m_Run.Errors, e => e.StartsWith("Error while opening connection.") && e.Contains("ConnectionString"));
         }
 
         [Fact]
         public void ConfigControlSavesEditsAndRefusesAnEmptyServer()
         {
             DeviceConfig settings = Settings();
-            IConfigControl configControl = m_Factory.GetConfigControl();
-            int changes = 0;
-            configControl.SettingsChanged += (s, e) => changes++;
-            using (var form = new Form())
+            var ui = new ConfigControlForm(m_Factory);
+            using (ui.Form)
             {
-                form.Controls.Add((Control)configControl);
-                form.Show();
-                Assert.True(configControl.LoadConfiguration(settings, true));
-                PingAddressBox server = Descendants((Control)configControl).OfType<PingAddressBox>().Single();
+                Assert.True(ui.Config.LoadConfiguration(settings, true));
+                PingAddressBox server = Descendants(ui.Control).OfType<PingAddressBox>().Single();
 
                 server.Text = "db.example";
-                Assert.True(configControl.IsSettingsValid());
+                Assert.True(ui.Config.IsSettingsValid());
                 Assert.Equal("db.example", settings.GetString("ServerName", null));
                 server.Text = "";
-                Assert.False(configControl.IsSettingsValid());
+                Assert.False(ui.Config.IsSettingsValid());
             }
-            Assert.Equal("", configControl.FinalConfiguration(settings).GetString("ServerName", null));
-            Assert.True(changes > 0);
+            Assert.Equal("", ui.Config.FinalConfiguration(settings).GetString("ServerName", null));
+            Assert.True(ui.Changes > 0);
         }
 
         [Fact]
         public void FactoryDescribesThePlugin()
         {
-            PluginInformation info = m_Factory.GetProtocolInformation();
-            Assert.Equal("SQL Server", info.Name);
-            Assert.Equal(ProtocolStyle.Network, info.Style);
-            Assert.NotNull(info.Icon);
+            Assert.Equal(ProtocolStyle.Network, PluginAssert.Describes(m_Factory, "SQL Server").Style);
         }
 
         [Theory]
@@ -123,11 +108,6 @@ namespace SQLServerComponent.Tests
             Assert.Equal("monitor", parsed.UserID);
             Assert.Equal("p=w;\"x'", parsed.Password);
             Assert.False(parsed.IntegratedSecurity);
-        }
-
-        private static IEnumerable<Control> Descendants(Control control)
-        {
-            return control.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Descendants(c)));
         }
     }
 }

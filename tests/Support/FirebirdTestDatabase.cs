@@ -36,4 +36,14 @@ namespace TestSupport
             FbConnection.DropDatabase(ConnectionString);
         }
     }
+
+    /// <summary>A database whose table MACHINE holds one row: STATUS 'RUNNING', PARTS 42, SPINDLE_LOAD 55.5.</summary>
+    public sealed class MachineDatabase : FirebirdTestDatabase
+    {
+        public MachineDatabase()
+            : base("CREATE TABLE MACHINE (STATUS VARCHAR(20), PARTS INTEGER, SPINDLE_LOAD DOUBLE PRECISION)",
+                   "INSERT INTO MACHINE VALUES ('RUNNING', 42, 55.5)")
+        {
+        }
+    }
 }
