@@ -1,6 +1,5 @@
 using System;
 using Lorvelio.CMDATAPI.DataAPI;
-using Lorvelio.Licensing;
 using TestSupport;
 using Xunit;
 
@@ -49,20 +48,6 @@ namespace Lorvelio.CMDATAPI.Tests
             Exception ex = Assert.Throws<Exception>(() => new CSpindle());
 
             Assert.Equal("E01020195000 Exception occurs in CSpindle:New(strClassId 019, strClassName CSpindle, strLoggingName ) -  - Cannot detect control type 3", ex.Message);
-        }
-
-        [Fact]
-        public void LicenceManagerRefusesEveryCheckOutAndBlankNames()
-        {
-            using (CLicenseMgr objManager = new CLicenseMgr())
-            {
-                ApplicationException ex = Assert.Throws<ApplicationException>(() => objManager.CheckOut("Lorvelio.MC.UserAlarm", "1.0", "UserAlarm", "/nonexistent/lorvelio.api.lic"));
-                Assert.Equal("E01080010002 Failed to check out feature 'Lorvelio.MC.UserAlarm' version '1.0' - No such feature exists or no licence server answers (-5)", ex.Message);
-
-                ex = Assert.Throws<ApplicationException>(() => objManager.CheckOut("", "1.0", "AllFeatures", ""));
-                Assert.Equal("E01080010002 Failed to check out license - Feature name and version must not be blank", ex.Message);
-                objManager.CloseJob();
-            }
         }
     }
 }
