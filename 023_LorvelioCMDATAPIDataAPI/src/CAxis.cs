@@ -102,12 +102,7 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		/// </summary>
 		public int GetFeedrateOverride()
 		{
-			return this.GetData("GetFeedrateOverride", "() - ", strMessage =>
-			{
-				int intValue = 0;
-				this.CheckErrorCode(CBase.m_objApi.GetInt(3104, 0, 0, ref intValue, this.m_nSubSystem), strMessage);
-				return intValue;
-			});
+			return this.GetIntData("GetFeedrateOverride", 3104);
 		}
 
 		/// <summary>

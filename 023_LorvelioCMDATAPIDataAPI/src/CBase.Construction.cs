@@ -285,6 +285,32 @@ namespace Lorvelio.CMDATAPI.DataAPI
         }
 
         /// <summary>
+        /// The whole number the controller holds at intDataId, for a getter without parameters.
+        /// </summary>
+        protected int GetIntData(string strSource, int intDataId)
+        {
+            return GetData(strSource, "() - ", strMessage =>
+            {
+                int intValue = 0;
+                CheckErrorCode(m_objApi.GetInt(intDataId, 0, 0, ref intValue, m_nSubSystem), strMessage);
+                return intValue;
+            });
+        }
+
+        /// <summary>
+        /// The text the controller holds at intDataId, trimmed, for a getter without parameters.
+        /// </summary>
+        protected string GetTextData(string strSource, int intDataId)
+        {
+            return GetData(strSource, "() - ", strMessage =>
+            {
+                string strValue = "";
+                CheckErrorCode(m_objApi.GetByString(intDataId, 0, 0, 0, ref strValue, m_nSubSystem), strMessage);
+                return strValue.Trim();
+            });
+        }
+
+        /// <summary>
         /// Maps a 0/1 value read from the controller; any other value is rejected.
         /// </summary>
         protected T ToState<T>(int intValue, T objOff, T objOn, string strMessage)

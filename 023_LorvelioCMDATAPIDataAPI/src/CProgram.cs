@@ -75,27 +75,17 @@ namespace Lorvelio.CMDATAPI.DataAPI
 
 		public string GetActiveProgramName()
 		{
-			return this.GetProgramText("GetActiveProgramName", 5001);
+			return this.GetTextData("GetActiveProgramName", 5001);
 		}
 
 		public string GetActiveProgramFileName()
 		{
-			return this.GetProgramText("GetActiveProgramFileName", 5004);
+			return this.GetTextData("GetActiveProgramFileName", 5004);
 		}
 
 		public string GetDefaultProgramPath()
 		{
-			return this.GetProgramText("GetDefaultProgramPath", 5010);
-		}
-
-		private string GetProgramText(string strSource, int intDataId)
-		{
-			return this.GetData(strSource, "() - ", strMessage =>
-			{
-				string strValue = "";
-				this.CheckErrorCode(CBase.m_objApi.GetByString(intDataId, 0, 0, 0, ref strValue, this.m_nSubSystem), strMessage);
-				return strValue.Trim();
-			});
+			return this.GetTextData("GetDefaultProgramPath", 5010);
 		}
 
 		/// <summary>
@@ -113,12 +103,7 @@ namespace Lorvelio.CMDATAPI.DataAPI
 
 		public int GetCurrentBlockNumber()
 		{
-			return this.GetData("GetCurrentBlockNumber", "() - ", strMessage =>
-			{
-				int intValue = 0;
-				this.CheckErrorCode(CBase.m_objApi.GetInt(5020, 0, 0, ref intValue, this.m_nSubSystem), strMessage);
-				return intValue;
-			});
+			return this.GetIntData("GetCurrentBlockNumber", 5020);
 		}
 	}
 }

@@ -18,22 +18,12 @@ namespace Lorvelio.CMDATAPI.DataAPI
 
 		public string GetMachineName()
 		{
-			return this.GetSpecText("GetMachineName", 6001);
+			return this.GetTextData("GetMachineName", 6001);
 		}
 
 		public string GetMachineSerialNumber()
 		{
-			return this.GetSpecText("GetMachineSerialNumber", 6002);
-		}
-
-		private string GetSpecText(string strSource, int intDataId)
-		{
-			return this.GetData(strSource, "() - ", strMessage =>
-			{
-				string strValue = "";
-				this.CheckErrorCode(CBase.m_objApi.GetByString(intDataId, 0, 0, 0, ref strValue, this.m_nSubSystem), strMessage);
-				return strValue.Trim();
-			});
+			return this.GetTextData("GetMachineSerialNumber", 6002);
 		}
 	}
 }

@@ -14,12 +14,12 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		/// </summary>
 		public int GetActualSpindlerate()
 		{
-			return this.GetSpindleValue("GetActualSpindlerate", 3001);
+			return this.GetIntData("GetActualSpindlerate", 3001);
 		}
 
 		public int GetCommandSpindlerate()
 		{
-			return this.GetSpindleValue("GetCommandSpindlerate", 3002);
+			return this.GetIntData("GetCommandSpindlerate", 3002);
 		}
 
 		/// <summary>
@@ -27,7 +27,7 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		/// </summary>
 		public int GetSpindlerateOverride()
 		{
-			return this.GetSpindleValue("GetSpindlerateOverride", 3003);
+			return this.GetIntData("GetSpindlerateOverride", 3003);
 		}
 
 		/// <summary>
@@ -35,17 +35,7 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		/// </summary>
 		public int GetSpindleLoad()
 		{
-			return this.GetSpindleValue("GetSpindleLoad", 3004);
-		}
-
-		private int GetSpindleValue(string strSource, int intDataId)
-		{
-			return this.GetData(strSource, "() - ", strMessage =>
-			{
-				int intValue = 0;
-				this.CheckErrorCode(CBase.m_objApi.GetInt(intDataId, 0, 0, ref intValue, this.m_nSubSystem), strMessage);
-				return intValue;
-			});
+			return this.GetIntData("GetSpindleLoad", 3004);
 		}
 	}
 }
