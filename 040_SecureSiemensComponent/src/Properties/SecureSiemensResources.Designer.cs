@@ -51,12 +51,11 @@ namespace SecureSiemensComponent.Properties {
         }
         
         /// <summary>
-        ///   Looks up a localized resource of type System.Drawing.Bitmap.
+        ///   The plug-in's 64x64 icon: a blank placeholder (the original art is not in this repository).
         /// </summary>
         internal static System.Drawing.Bitmap Secure_Siemens_MDC_64x64 {
             get {
-                object obj = ResourceManager.GetObject("Secure_Siemens_MDC_64x64", resourceCulture);
-                return ((System.Drawing.Bitmap)(obj));
+                return new System.Drawing.Bitmap(64, 64);
             }
         }
     }
