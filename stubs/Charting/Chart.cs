@@ -155,8 +155,8 @@ namespace System.Windows.Forms.DataVisualization.Charting
 
         private PointF[] ToPixels(Series series)
         {
-            ChartArea area = ChartAreas[0];
-            return series.Points.Select(p => new PointF(area.AxisX.ValueToPixel(p.XValue), area.AxisY.ValueToPixel(p.YValues[0]))).ToArray();
+            Func<double, float> x = ChartAreas[0].AxisX.PixelScale(), y = ChartAreas[0].AxisY.PixelScale();
+            return series.Points.Select(p => new PointF(x(p.XValue), y(p.YValues[0]))).ToArray();
         }
 
         private static bool InRange(Axis axis, double value) => value >= axis.Minimum && value <= axis.Maximum;

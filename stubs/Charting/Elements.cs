@@ -155,13 +155,19 @@ namespace System.Windows.Forms.DataVisualization.Charting
                 : Maximum - (position - plot.Top) / plot.Height * (Maximum - Minimum);
         }
 
-        internal float ValueToPixel(double value)
+        internal float ValueToPixel(double value) => PixelScale()(value);
+
+        /// <summary>Value to pixel with the range read once, as a series' points need it (an unset range scans the data).</summary>
+        internal Func<double, float> PixelScale()
         {
             RectangleF plot = Area.Owner.PlotRectangle;
-            double span = Maximum - Minimum;
-            return IsX
-                ? (float)(plot.Left + (value - Minimum) / span * plot.Width)
-                : (float)(plot.Bottom - (value - Minimum) / span * plot.Height);
+            double min = Minimum, span = Maximum - min;
+            if (IsX)
+            {
+                return value => (float)(plot.Left + (value - min) / span * plot.Width);
+            }
+
+            return value => (float)(plot.Bottom - (value - min) / span * plot.Height);
         }
 
         private Tuple<double, double> DataRange()
