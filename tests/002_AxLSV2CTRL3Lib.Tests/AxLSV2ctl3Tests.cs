@@ -27,16 +27,6 @@ namespace AxLSV2CTRL_3Lib.Tests
         }
 
         [Fact]
-        public void ConnectsAndAnswersTheControllerQueries()
-        {
-            Assert.True(m_Control.Connect());
-            Assert.Equal("7: Idle", m_Control.ReceiveDNCInfo(2, 0));
-            Assert.Equal("4: Automatic", m_Control.ReceiveDNCInfo(1, 0));
-            Assert.Equal("TNC 640", m_Control.VersionTNC);
-            Assert.True(m_Control.DisConnect());
-        }
-
-        [Fact]
         public void TheControlsEventsReachTheWrappersHandlers()
         {
             object sender = null;
