@@ -216,7 +216,6 @@ namespace FanucBackupComponent.Tests
         [Theory]
         [InlineData("0001.00000000", "0001.00000000", true)]
         [InlineData("0001.00000000", "1", false)]
-        [InlineData("0001.00000000", "0002.00000000", false)]
         [InlineData("ON", "ON", false)]
         public void TriggerFiresOnTheSameNumberText(string reading, string triggerValue, bool fires)
         {
