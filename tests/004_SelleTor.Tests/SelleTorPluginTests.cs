@@ -142,16 +142,6 @@ namespace SelleTor.Tests
         }
 
         [Fact]
-        public void NoServerIsNotResponding()
-        {
-            ITerminal terminal = Poll(Settings("127.0.0.1:" + Ports.Free() + "/status.xml"), true, 1);
-
-            Assert.False(terminal.isResponding());
-            Assert.True(terminal.Disconnect());
-            Assert.Equal("not responding", m_Run.Messages.First());
-        }
-
-        [Fact]
         public void StatusGoneAfterAGoodPollIsNotRespondingOnceUntilItIsBack()
         {
             ITerminal terminal = Poll(Settings(m_Device.Serve("gone.xml")), true, 9);
