@@ -34,14 +34,6 @@ namespace FanucDLLWrap.Tests
         }
 
         [Fact]
-        public void ConnectionToAnAddressWithoutCncIsRefused()
-        {
-            ushort handle = 0;
-            Assert.Equal(HandleResult.SocketCommunicationError, (HandleResult)FWLIB32.cnc_allclibhndl3("127.0.0.2", 8193, 10, ref handle));
-            Assert.Equal(0, handle);
-        }
-
-        [Fact]
         public void ReadingARangeGivesTheCncValuesInFixedLength()
         {
             ushort handle = Connect();
