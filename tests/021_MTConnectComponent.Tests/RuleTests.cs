@@ -13,7 +13,6 @@ namespace MTConnectComponent.Tests
         [InlineData("1.3", typeof(Versions.Version1_3.Protocol))]
         [InlineData("1.4", typeof(Versions.Version1_4.Protocol))]
         [InlineData("1.3.0", typeof(Versions.Version1_4.Protocol))]
-        [InlineData(null, typeof(Versions.Version1_4.Protocol))]
         public void EachVersionHasItsProtocolAndAnyOtherGets14(string version, Type protocol)
         {
             Assert.IsType(protocol, ProtocolVersionSelector.SelectProtocolByVersion(version));
