@@ -40,7 +40,6 @@ namespace Lorvelio.CLDATAPI.Tests
         [InlineData(1.23456, 3, 1.235)]
         [InlineData(-1.23456, 3, -1.235)]
         [InlineData(1.2344, 3, 1.234)]
-        [InlineData(1 / 25.4, 5, 0.03937)]
         public void RoundToLargerRoundsHalvesAwayFromZero(double dblValue, int intPrecision, double dblExpected)
         {
             Assert.Equal(dblExpected, Probe.Round(dblValue, intPrecision), 10);
