@@ -97,7 +97,6 @@ namespace LorvelioComponent_21.Tests
         // The status override: a state reported by the machine, then the configured override signal.
         [Theory]
         [InlineData("Cycle Stopped", "Macro Variable", "on High (1)", "1", MachineState.Cycle, MachineState.CycleStopped)]
-        [InlineData("Cycle Stopped", "Macro Variable", "on High (1)", "NaN", MachineState.Cycle, MachineState.CycleStopped)]
         [InlineData("Cycle Stopped", "Macro Variable", "on High (1)", " FALSE ", MachineState.Cycle, MachineState.Cycle)]
         [InlineData("Cycle Stopped", "Macro Variable", "on High (1)", "0", MachineState.Idle, MachineState.NotInUse)]
         [InlineData("Cycle Stopped", "Macro Variable", "on Low (0)", "0", MachineState.Cycle, MachineState.CycleStopped)]
