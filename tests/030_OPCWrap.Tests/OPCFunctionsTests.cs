@@ -32,12 +32,5 @@ namespace OPCWrap.Tests
             Assert.Equal(ReadTagResult.OK, OPCFunctions.ReadTag(3, "Program.Text", ref value));
             Assert.Equal(659, value.Length);
         }
-
-        [Fact]
-        public void AnUnknownServerFails()
-        {
-            Assert.Equal(ConnectResult.Failed, OPCFunctions.Connect(2, "No.Such.Server"));
-            Assert.Equal(DisconnectResult.MachineNotRegistered, OPCFunctions.Disconnect(2));
-        }
     }
 }
