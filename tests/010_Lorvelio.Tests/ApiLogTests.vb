@@ -5,33 +5,15 @@
 Public Class ApiLogTests
 
     Private Shared Function CreateLogDatabase() As String
-        Dim strPassword As String = ""
-        For Each strLine As String In File.ReadAllLines("/etc/firebird/3.0/SYSDBA.password")
-            If strLine.StartsWith("ISC_PASSWORD=") Then strPassword = strLine.Substring(13).Trim(""""c)
-        Next
-        Environment.SetEnvironmentVariable("ISC_USER", "SYSDBA")
-        Environment.SetEnvironmentVariable("ISC_PASSWORD", strPassword)
-
         Dim strFolder As String = Path.Combine(Path.GetTempPath(), "apilog-" & Guid.NewGuid().ToString("N")) & "/"
         Directory.CreateDirectory(strFolder)
-        Dim strConnection As String = ConnectionString(strFolder)
-        FbConnection.CreateDatabase(strConnection)
-        Using objConnection As New FbConnection(strConnection)
-            objConnection.Open()
-            Using objCommand As New FbCommand(File.ReadAllText("logging.sql"), objConnection)
-                objCommand.ExecuteNonQuery()
-            End Using
-        End Using
+        ApiLogDatabase.Create(strFolder)
         ApiLog.flag = False
         Return strFolder
     End Function
 
-    Private Shared Function ConnectionString(ByVal strFolder As String) As String
-        Return String.Format("DataSource=localhost;Database={0}log.fdb;User=SYSDBA;Password={1};Pooling=false", strFolder, Environment.GetEnvironmentVariable("ISC_PASSWORD"))
-    End Function
-
     Private Shared Function Query(ByVal strFolder As String, ByVal strSql As String) As Object
-        Using objConnection As New FbConnection(ConnectionString(strFolder))
+        Using objConnection As New FbConnection(ApiLogDatabase.ConnectionString(strFolder))
             objConnection.Open()
             Using objCommand As New FbCommand(strSql, objConnection)
                 Return objCommand.ExecuteScalar()

@@ -7,16 +7,6 @@ Public Class CBaseConstructionTests
 
     Private Const Refusal As String = "E01080010002 Failed to check out feature 'Lorvelio.CLCMDAPI.All' version '0.0' - No such feature exists or no licence server answers (-5)"
 
-    Private Shared Function ConnectionString(ByVal strFolder As String) As String
-        Dim strPassword As String = ""
-        For Each strLine As String In File.ReadAllLines("/etc/firebird/3.0/SYSDBA.password")
-            If strLine.StartsWith("ISC_PASSWORD=") Then strPassword = strLine.Substring(13).Trim(""""c)
-        Next
-        Environment.SetEnvironmentVariable("ISC_USER", "SYSDBA")
-        Environment.SetEnvironmentVariable("ISC_PASSWORD", strPassword)
-        Return String.Format("DataSource=localhost;Database={0}log.fdb;User=SYSDBA;Password={1};Pooling=false", strFolder, strPassword)
-    End Function
-
     <Fact>
     Public Sub ConstructionChecksTheDependencyFilesAndEndsAtTheLicenceRefusal()
         Dim strRoot As String = Path.Combine(Path.GetTempPath(), "lorvelio-drives-" & Guid.NewGuid().ToString("N"))
@@ -25,14 +15,7 @@ Public Class CBaseConstructionTests
         Dim strSoftswitch As String = Path.Combine(strRoot, "C/OSP-P/VOLANTE/Softswitch.EXE")
         Directory.CreateDirectory(strLogFolder)
         Directory.CreateDirectory(Path.GetDirectoryName(strCommandApi))
-        Dim strConnection As String = ConnectionString(strLogFolder)
-        FbConnection.CreateDatabase(strConnection)
-        Using objConnection As New FbConnection(strConnection)
-            objConnection.Open()
-            Using objCommand As New FbCommand(File.ReadAllText("logging.sql"), objConnection)
-                objCommand.ExecuteNonQuery()
-            End Using
-        End Using
+        Dim strConnection As String = ApiLogDatabase.Create(strLogFolder)
         Environment.SetEnvironmentVariable("LORVELIO_DRIVE_ROOT", strRoot)
 
         ' No LCMDAPI.EXE: function 101 of CMachine (class 011) in library 0101.
