@@ -9,8 +9,8 @@ using System.Threading;
 using System.Windows.Forms;
 using System.Windows.Forms.DataVisualization.Charting;
 using LanleRio;
-using Microsoft.Win32;
 using OfficeOpenXml;
+using TestSupport;
 using Xunit;
 
 namespace LanleRio.Tests
@@ -27,19 +27,14 @@ namespace LanleRio.Tests
         private readonly string work = Path.Combine(Path.GetTempPath(), "lanlerio-" + Guid.NewGuid().ToString("N"));
         private MainForm form;
 
+        static MainFormTests()
+        {
+            LorvelioDrives.Seed("Shareddll/LDATAPI.dll", "8", LorvelioDrives.OacKey);
+        }
+
         public MainFormTests()
         {
             Directory.CreateDirectory(work);
-            string drives = Path.Combine(work, "drives");
-            Directory.CreateDirectory(Path.Combine(drives, "C/OSP-P/Shareddll"));
-            File.Copy(typeof(object).Assembly.Location, Path.Combine(drives, "C/OSP-P/Shareddll/LDATAPI.dll"));
-            Environment.SetEnvironmentVariable("LORVELIO_DRIVE_ROOT", drives);
-            using (RegistryKey key = Registry.CurrentUser.CreateSubKey(@"SOFTWARE\OAC\Thinc-API"))
-            {
-                key.SetValue("OSPCONTROL", "8");
-                key.SetValue("MICRON", "False");
-            }
-
             File.Delete(SettingsFile);
         }
 
