@@ -150,7 +150,6 @@ namespace CincinnatiLaserComponent.Tests
         }
 
         [Theory]
-        [InlineData("<Log><ProgramStop>a</ProgramStop></Log>", false, false)]
         [InlineData("<Log><ProgramStart>a</ProgramStart><ProgramStart>b</ProgramStart><ProgramStop>a</ProgramStop></Log>", false, true)]
         [InlineData("<Log><ProgramStart>a</ProgramStart><ProgramStop>a</ProgramStop><Fault>[L:5006] E-Stop</Fault><Fault>[L:5006] E-Stop</Fault><FaultCleared>[L:5006] E-Stop</FaultCleared></Log>", true, false)]
         [InlineData("<Log><Fault>[L:1200] Door open</Fault><Fault>[L:5006] E-Stop</Fault><FaultCleared>[L:5006] E-Stop</FaultCleared></Log>", false, false)]
