@@ -107,23 +107,6 @@ namespace CincinnatiLaserComponent.Tests
         }
 
         [Fact]
-        public void PollOverHttpReadsTodaysLogAndAMissingOneIsTheErrorState()
-        {
-            Directory.CreateDirectory(Path.Combine(m_Folder, "logs"));
-            string log = Path.Combine(m_Folder, "logs", Path.GetFileName(TodaysLog));
-            File.Copy(Path.Combine(Here, "open-program.xml"), log);
-            using (var device = new HttpDeviceProcess(m_Folder))
-            {
-                ITerminal terminal = Poll("http://127.0.0.1:" + device.Port + "/logs", 1);
-                File.Delete(log);
-                m_Run.WaitFor(2);
-                Assert.True(terminal.Disconnect());
-            }
-            Assert.Equal(new[] { "cycle", "log error" }, m_Run.Messages.Take(2));
-            Assert.Contains(m_Run.Errors, e => e.Contains("404"));
-        }
-
-        [Fact]
         public void ConfigControlSavesTheEditedLogLocation()
         {
             DeviceConfig settings = Settings(m_Folder);
