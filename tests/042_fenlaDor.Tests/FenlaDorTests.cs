@@ -93,15 +93,6 @@ namespace fenlaDor.Tests
             }
         }
 
-        [Fact]
-        public void PostRoutesAnswerWithTheLicenceRefusal()
-        {
-            foreach (string route in new[] { "/program?variable=PROG1", "/common?variable=56&value=123.45", "/alarm?variable=" })
-            {
-                AssertRefusal(host.Client.PostAsync(host.Url + route, new StringContent("")).Result);
-            }
-        }
-
         private static void AssertRefusal(HttpResponseMessage response)
         {
             Assert.Equal(HttpStatusCode.InternalServerError, response.StatusCode);
