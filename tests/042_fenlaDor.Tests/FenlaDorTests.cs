@@ -4,7 +4,6 @@ using System.IO;
 using System.Linq;
 using System.Net;
 using System.Net.Http;
-using Microsoft.Win32;
 using TestSupport;
 using Xunit;
 
@@ -12,7 +11,7 @@ namespace fenlaDor.Tests
 {
     /// <summary>
     /// Starts fenlaDor.exe under Mono on a free port set in its app.config, with 023's dependency file and control
-    /// type seeded, so every request ends at the data API's licence refusal.
+    /// type seeded (the program inherits LORVELIO_DRIVE_ROOT), so every request ends at the data API's licence refusal.
     /// </summary>
     public sealed class FenlaDorHost : IDisposable
     {
@@ -27,15 +26,7 @@ namespace fenlaDor.Tests
         public FenlaDorHost()
         {
             dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "fenlaDor-" + Guid.NewGuid().ToString("N"))).FullName;
-            string dll = Path.Combine(dir, "drives/C/OSP-P/Shareddll/MDATAPI.dll");
-            Directory.CreateDirectory(Path.GetDirectoryName(dll));
-            File.Copy(typeof(object).Assembly.Location, dll);
-            using (RegistryKey key = Registry.CurrentUser.CreateSubKey("SOFTWARE\\VELNENEX\\Thinc-API"))
-            {
-                key.SetValue("OSPCONTROL", "32");
-                key.SetValue("MICRON", "False");
-            }
-
+            LorvelioDrives.Seed("Shareddll/MDATAPI.dll", "32", LorvelioDrives.VelnenexKey);
             foreach (string file in Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory).Where(f => f.EndsWith(".dll") || f.EndsWith("fenlaDor.exe")))
             {
                 File.Copy(file, Path.Combine(dir, Path.GetFileName(file)));
@@ -49,7 +40,6 @@ namespace fenlaDor.Tests
                 UseShellExecute = false, RedirectStandardInput = true, RedirectStandardOutput = true
             };
             start.EnvironmentVariables["MONO_IOMAP"] = "all";
-            start.EnvironmentVariables["LORVELIO_DRIVE_ROOT"] = Path.Combine(dir, "drives");
             Process = Process.Start(start);
             Url = "http://127.0.0.1:" + Port + "/api/cnc";
             string line;
