@@ -65,7 +65,6 @@ namespace Predator.CNCService.Plugins.State_Machines
             InitializeProgramNumber(ref config);
             InitializeProgramName(ref config);
             PartCountState = Value(config.PartCount, string.Empty, config.EnablePartCount, DeltaSupportType.Full);
-            ProgramLineNumberState = Value(config.StartLineNumber, config.EndLineNumber, config.EnableLineNumber, DeltaSupportType.Disabled);
             ToolNumberState = Value(config.StartToolNumber, config.EndToolNumber, config.EnableToolNumber, DeltaSupportType.Disabled);
         }
 
