@@ -167,34 +167,7 @@ namespace Predator.CNCService.Plugins.Standard_Terminals
                 string tag = m_TagConfiguration[(uint)i].Tag;
                 if (string.IsNullOrEmpty(tag) || !m_TagDeviceMachine.TagStates[i].Enabled) { continue; }
 
-                DbDataReader reader = null;
-
-                try
-                {
-                    reader = NewCommand(tag).ExecuteReader();
-
-                    if (!reader.Read())
-                    {
-                        value = string.Empty;
-                    }
-                    else
-                    {
-                        object dbResult = reader.GetValue(0);
-                        value = dbResult == null ? string.Empty : dbResult.ToString();
-                    }
-                }
-                catch (Exception ex)
-                {
-                    OnLogError("Failed to read query: {0}\r\nError:{1}", tag, ex.ToString());
-                    continue;
-                }
-                finally
-                {
-                    if (reader != null)
-                    {
-                        reader.Close();
-                    }
-                }
+                if (!TryQuery(tag, FirstValue, out value)) { continue; }
 
                 OnMessageReceived(m_TagDeviceMachine.ChangeTagStateTo(i, value));
             }
@@ -217,26 +190,7 @@ namespace Predator.CNCService.Plugins.Standard_Terminals
                 string tag = m_ThresholdConfiguration[(uint)i].Tag;
                 if (string.IsNullOrEmpty(tag) || !m_TagDeviceMachine.ThresholdStates[i].Enabled) { continue; }
 
-                DbDataReader reader = null;
-
-                try
-                {
-                    reader = NewCommand(tag).ExecuteReader();
-                    reader.Read();
-                    value = reader.GetString(0);
-                }
-                catch (Exception ex)
-                {
-                    OnLogError("Failed to read query: {0}\r\nError:{1}", tag, ex.ToString());
-                    continue;
-                }
-                finally
-                {
-                    if (reader != null)
-                    {
-                        reader.Close();
-                    }
-                }
+                if (!TryQuery(tag, reader => { reader.Read(); return reader.GetString(0); }, out value)) { continue; }
 
                 /* Parse the value of the tag returned and convert it into a double */
                 double thresholdValue;
@@ -250,11 +204,41 @@ namespace Predator.CNCService.Plugins.Standard_Terminals
             }
         }
 
-        private DbCommand NewCommand(string tag)
+        private static string FirstValue(DbDataReader reader)
         {
-            DbCommand command = m_Connection.CreateCommand();
-            command.CommandText = tag;
-            return command;
+            if (!reader.Read())
+            {
+                return string.Empty;
+            }
+            object dbResult = reader.GetValue(0);
+            return dbResult == null ? string.Empty : dbResult.ToString();
+        }
+
+        /// <summary>Runs the tag's query and reads its value with <paramref name="read"/>; a failure is logged and gives false.</summary>
+        private bool TryQuery(string tag, Func<DbDataReader, string> read, out string value)
+        {
+            DbDataReader reader = null;
+            try
+            {
+                DbCommand command = m_Connection.CreateCommand();
+                command.CommandText = tag;
+                reader = command.ExecuteReader();
+                value = read(reader);
+                return true;
+            }
+            catch (Exception ex)
+            {
+                OnLogError("Failed to read query: {0}\r\nError:{1}", tag, ex.ToString());
+                value = null;
+                return false;
+            }
+            finally
+            {
+                if (reader != null)
+                {
+                    reader.Close();
+                }
+            }
         }
     }
 }
