@@ -57,11 +57,11 @@ namespace Predator.CNCService.Plugins.State_Machines
                 {
                     return string.Empty;
                 }
-                return isMatch ? Fill(StartTemplate, value) : Fill(EndTemplate, oldValue);
+                return isMatch ? StringHandling.Value(StartTemplate, value) : StringHandling.Value(EndTemplate, oldValue);
             }
 
-            string end = (hadValue && oldValue.Length > 0) ? Fill(EndTemplate, oldValue) : string.Empty;
-            return end + Fill(value.Length == 0 ? EmptyOutputTemplate : StartTemplate, value);
+            string end = (hadValue && oldValue.Length > 0) ? StringHandling.Value(EndTemplate, oldValue) : string.Empty;
+            return end + StringHandling.Value(value.Length == 0 ? EmptyOutputTemplate : StartTemplate, value);
         }
 
         /// <summary>Forgets the value, so the next value read is sent as new.</summary>
@@ -69,11 +69,6 @@ namespace Predator.CNCService.Plugins.State_Machines
         {
             m_HasValue = false;
             CurrentValue = null;
-        }
-
-        internal static string Fill(string template, string value)
-        {
-            return string.IsNullOrEmpty(template) ? string.Empty : template.Replace("\\Value", value);
         }
     }
 }
