@@ -206,7 +206,7 @@ namespace Predator.CNCService.Plugins
         /// <summary>The index of the stored bit name, 0 when none is stored.</summary>
         public int GetBitIndexForWord(string key)
         {
-            return Math.Max(0, BitIndexOf(GetBitTextForWord(key, "Bit 0")));
+            return Math.Max(0, BitIndexOf(this[key]));
         }
 
         private static int BitIndexOf(string text)
