@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Drawing;
 using System.Linq;
 using System.Reflection;
+using System.Text.RegularExpressions;
 using System.Windows.Forms;
 using Predator.GUI;
 
@@ -84,6 +85,12 @@ namespace Predator.CNCService.Plugins.Standard_GUI
         {
             PropertyInfo show = GetType().GetProperty("Show" + name);
             return show == null || (bool)show.GetValue(this, null);
+        }
+
+        /// <summary>A row label from a property name: "EmergencyStop" reads "Emergency Stop".</summary>
+        protected static string Label(string name)
+        {
+            return Regex.Replace(name, "(?<=[a-z])(?=[A-Z])", " ");
         }
 
         /// <summary>A panel's own editor for a property (e.g. a list to choose from); null for the standard one.</summary>

@@ -1,4 +1,3 @@
-using System.Text.RegularExpressions;
 using Predator.CNCService.Plugins.Standard_Configurations;
 
 namespace Predator.CNCService.Plugins.Standard_GUI
@@ -60,11 +59,6 @@ namespace Predator.CNCService.Plugins.Standard_GUI
                 AddRow("Counter Name", config, null, "PartCounterName");
             }
             EndRows();
-        }
-
-        private static string Label(string item)
-        {
-            return Regex.Replace(item, "(?<=[a-z])(?=[A-Z])", " ");
         }
     }
 }

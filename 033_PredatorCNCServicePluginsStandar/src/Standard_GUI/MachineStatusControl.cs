@@ -1,7 +1,6 @@
 using System.Collections.Generic;
 using System.Drawing;
 using System.Linq;
-using System.Text.RegularExpressions;
 using System.Windows.Forms;
 using Predator.CNCService.Plugins.Standard_Configurations;
 using Predator.CNCService.Plugins.State_Machines;
@@ -55,7 +54,7 @@ namespace Predator.CNCService.Plugins.Standard_GUI
             BeginRows("Machine state", "Start", "End");
             foreach (string state in MachineStatusConfig.States.Where(Shown))
             {
-                string label = state == "Alarm" ? AlarmText : Regex.Replace(state, "(?<=[a-z])(?=[A-Z])", " ");
+                string label = state == "Alarm" ? AlarmText : Label(state);
                 m_Rows[(MachineState)System.Enum.Parse(typeof(MachineState), state)] = AddRow(label, config, "Enable" + state, "Start" + state, "End" + state);
             }
             EndRows();
