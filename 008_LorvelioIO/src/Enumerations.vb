@@ -18,4 +18,7 @@ Public Enum EnumAPIProblem
     OldAPI
     Exception
     NoError
+    NotInstalled = NoAPI
+    OutOfDate = OldAPI
+    CommunicationError = Exception
 End Enum

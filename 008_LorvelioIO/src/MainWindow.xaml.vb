@@ -48,6 +48,17 @@ Partial Public Class MainWindow
         AddHandler Me.Loaded, AddressOf MainWindow_Loaded
     End Sub
 
+    Private Sub MainWindow_Loaded(sender As Object, e As RoutedEventArgs)
+        InitLorvelio()
+        _IOReader = New LorvelioIOReader
+        _searchList = New List(Of String)
+        SignalCollection = CollectionViewSource.GetDefaultView(_IOReader.GetLorvelioIOList())
+        _ScanThread = New Thread(AddressOf ScanIO)
+        lbIOSets.ItemsSource = IOSetCollection
+        LoadIOSets(_Lorvelio.GetMachineType())
+        DataContext = Me
+    End Sub
+
     Private Sub InitLorvelio()
         Try
             _Lorvelio = LorvelioAPIFactory.GetAPI()
@@ -152,15 +163,15 @@ Partial Public Class MainWindow
         Select Case CurrentSignalType
             Case SignalTypeEnum.All
                 SearchPrefix = "*"
-            Case SignalTypeEnum.Inports
+            Case SignalTypeEnum.Inputs
                 ' Inports are "i" followed by anything but "p"; "ip" and "op" select the IPSON and
                 ' OPSON signals.
                 SearchPrefix = "i[!p]"
-            Case SignalTypeEnum.Outports
+            Case SignalTypeEnum.Outputs
                 SearchPrefix = "o[!p]"
-            Case SignalTypeEnum.Ipson
+            Case SignalTypeEnum.PanelInputs
                 SearchPrefix = "ip"
-            Case SignalTypeEnum.Opsons
+            Case SignalTypeEnum.PanelOutputs
                 SearchPrefix = "op"
         End Select
         _IoTypeSearchPrefix = SearchPrefix
@@ -252,6 +263,7 @@ Partial Public Class MainWindow
 
         ' The signal view is rebuilt from the newly chosen simulation file.
         SignalCollection = CollectionViewSource.GetDefaultView(_IOReader.GetLorvelioIOList())
+        lbIO.ItemsSource = SignalCollection
         ' Sim makes LoadIOSets pick the set file from _SimMachineType, which was set just above.
         LoadIOSets(enumMachineType.Sim)
 

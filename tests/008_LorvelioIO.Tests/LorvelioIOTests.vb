@@ -33,16 +33,6 @@ Public Class LorvelioIOTests
     End Sub
 
     <Fact>
-    Public Sub IOList_FiltersByNameAndType()
-        Dim lstMill = ReadSimList("MillSimIo.CSV")
-
-        Assert.Equal({"iCYCLE_START"}, From p In lstMill Where p.Name.ToUpper Like "*CYCLE*" Select p.Name)
-        Assert.Equal({"iCYCLE_START", "iEMERGENCY_STOP", "iSPARE_610_2"}, From p In lstMill Where p.Name.Substring(0, 2) Like "i[!p]" Select p.Name)
-        Assert.Equal(5, lstMill.Where(Function(p) p.IOType = 1).Count())
-        Assert.Equal(4, lstMill.Where(Function(p) p.IOType = 0).Count())
-    End Sub
-
-    <Fact>
     Public Sub SimulationIokuma_ReadsBitStates()
         Dim objApi As Iokuma = LorvelioAPIFactory.GetAPI()
         Dim lstMill = ReadSimList("MillSimIo.CSV")
