@@ -201,16 +201,34 @@ namespace FanucBackupComponent.Tests
             Assert.Empty(m_Run.Errors);
         }
 
-        [Fact]
-        public void SqlServerBackupLogsTheFailedConnectionAndResetsTheTrigger()
+        /// <summary>Backs up to the SQL Server stand-in (stubs/SqlServer) with <paramref name="password"/>; the BACKUP table's rows afterwards.</summary>
+        private List<string> SqlServerBackup(string password)
         {
             WriteCnc("1");
             DeviceConfig settings = Settings("SQL Server");
-            new SQLServerBackupConfig(ref settings) { ServerName = "127.0.0.1,1", DatabaseName = "backup", UserName = "sa", Password = "secret", SQLBackupCommand = InsertCommand };
+            using (var server = new SqlServerProcess())
+            {
+                server.Run("CREATE TABLE BACKUP (PART REAL, VARIABLE_NUMBER INTEGER, VARIABLE_VALUE REAL)");
+                new SQLServerBackupConfig(ref settings) { ServerName = server.ServerName, DatabaseName = "backup", UserName = SqlServerProcess.User, Password = password, SQLBackupCommand = InsertCommand };
 
-            Poll(settings, TriggerIsReset);
+                Poll(settings, TriggerIsReset);
 
-            Assert.Contains(m_Run.Errors, e => e.StartsWith("SQL Error code") && e.Contains("SqlException"));
+                return server.Run("SELECT PART, VARIABLE_NUMBER, VARIABLE_VALUE FROM BACKUP ORDER BY VARIABLE_NUMBER");
+            }
+        }
+
+        [Fact]
+        public void SqlServerBackupInsertsARowPerVariableWithTheMacroValue()
+        {
+            Assert.Equal(new[] { "42|100|12.5", "42|101|-3", "42|102|", "42|200|42", "42|201|" }, SqlServerBackup(SqlServerProcess.Password));
+            Assert.Empty(m_Run.Errors);
+        }
+
+        [Fact]
+        public void SqlServerBackupWithAWrongPasswordLogsTheRefusedLoginAndResetsTheTrigger()
+        {
+            Assert.Empty(SqlServerBackup("wrong"));
+            Assert.Contains(m_Run.Errors, e => e.StartsWith("SQL Error code") && e.Contains("Login failed for user 'sa'"));
         }
 
         [Theory]

@@ -11,16 +11,18 @@ using static TestSupport.ConfigControlForm;
 
 namespace SQLServerComponent.Tests
 {
-    /// <summary>No SQL Server runs here: the terminal is pointed at a loopback port where nothing listens.</summary>
+    /// <summary>The terminal polls the SQL Server stand-in (stubs/SqlServer), whose database each poll test seeds.</summary>
     public class SQLServerPluginTests
     {
+        private const string Seed = "CREATE TABLE [MACHINE] (ID INTEGER, STATUS TEXT, PARTS INTEGER, SPINDLE_LOAD REAL)";
+
         private readonly IPluginFactory m_Factory = new PluginFactory();
         private readonly TerminalRecorder m_Run = new TerminalRecorder();
 
-        private static DeviceConfig Settings()
+        private static DeviceConfig Settings(string server = "127.0.0.1,1", string password = "monitor")
         {
             var config = new DeviceConfig();
-            var sql = new SQLServerConfig(ref config) { ServerName = "127.0.0.1,1", DatabaseName = "demo", UserName = "monitor", Password = "monitor" };
+            var sql = new SQLServerConfig(ref config) { ServerName = server, DatabaseName = "demo", UserName = "monitor", Password = password };
             sql.PollTimers.PollSpeed = 30;
             sql.ConnectionStatusConfiguration.EnableErrorResponse = true;
             sql.ConnectionStatusConfiguration.StartErrorResponse = "database error";
@@ -38,13 +40,62 @@ namespace SQLServerComponent.Tests
             return m_Run.Messages;
         }
 
-        [Fact]
-        public void PollWhereNothingListensReportsTheConnectErrorState()
+        /// <summary>Settings for <paramref name="server"/> with the tag queries from the second on and a threshold query.</summary>
+        private static DeviceConfig Settings(SqlServerProcess server, string password, params string[] tags)
         {
-            List<string> messages = Poll(Settings());
+            DeviceConfig config = Settings(server.ServerName, password);
+            var sql = new SQLServerConfig(ref config) { UserName = SqlServerProcess.User };
+            for (uint i = 0; i < tags.Length; i++)
+            {
+                sql.TagConfiguration[i + 1].Enabled = true;
+                sql.TagConfiguration[i + 1].Tag = tags[i];
+                sql.TagConfiguration[i + 1].Start = "Tag \\Value";
+            }
+            sql.ThresholdConfiguration[0].Enabled = true;
+            sql.ThresholdConfiguration[0].Tag = "SELECT SPINDLE_LOAD FROM MACHINE WHERE ID = 1";
+            sql.ThresholdConfiguration[0].Output = "Load \\Value";
+            return config;
+        }
 
-            Assert.Equal(new[] { "database error" }, messages);
-            Assert.Contains(m_Run.Errors, e => e.StartsWith("SQL Server Error code:") && e.Contains("SqlException"));
+        [Fact]
+        public void PollGivesTheTagsAndTheNumericThresholdFromTheDatabase()
+        {
+            using (var server = new SqlServerProcess())
+            {
+                server.Run(Seed, "INSERT INTO MACHINE VALUES (1, 'Running', 42, 63.5)");
+                m_Run.Start(m_Factory, Settings(server, SqlServerProcess.Password, "SELECT [PARTS] FROM [MACHINE] WHERE [ID] = 1"), true).WaitFor(3);
+                m_Run.Stop();
+            }
+
+            Assert.Equal(new[] { "Status Running", "Tag 42", "Load 63.5" }, m_Run.Messages);
+            Assert.Empty(m_Run.Errors);
+        }
+
+        [Fact]
+        public void WithoutEnterpriseOnlyTheFirstTenTagsAreReadAndTheEleventhAndThresholdsAreLogged()
+        {
+            using (var server = new SqlServerProcess())
+            {
+                server.Run(Seed, "INSERT INTO MACHINE VALUES (1, 'Running', 42, 63.5)");
+                string[] tags = Enumerable.Range(1, 10).Select(i => "SELECT " + i).ToArray();
+                m_Run.Start(m_Factory, Settings(server, SqlServerProcess.Password, tags), false).WaitFor(10);
+                m_Run.Stop();
+            }
+
+            Assert.Equal(new[] { "Status Running" }.Concat(Enumerable.Range(1, 9).Select(i => "Tag " + i)), m_Run.Messages);
+            Assert.Equal(new[] { "Enterprise feature enabled on non-enterprise install: Tag: '10' - SELECT 10",
+                                 "Enterprise feature enabled on non-enterprise install: Threshold Tag: '0' - SELECT SPINDLE_LOAD FROM MACHINE WHERE ID = 1" }, m_Run.Errors);
+        }
+
+        [Fact]
+        public void AWrongPasswordIsRefusedAndReportsTheConnectErrorState()
+        {
+            using (var server = new SqlServerProcess())
+            {
+                Assert.Equal(new[] { "database error" }, Poll(Settings(server, "wrong")));
+            }
+
+            Assert.Contains(m_Run.Errors, e => e.StartsWith("SQL Server Error code: 18456") && e.Contains("Login failed"));
         }
 
         [Fact]

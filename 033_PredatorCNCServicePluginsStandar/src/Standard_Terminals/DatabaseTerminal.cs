@@ -134,7 +134,7 @@ namespace Predator.CNCService.Plugins.Standard_Terminals
 
             foreach (var tag in m_TagConfiguration.Entries)
             {
-                if (tag.Index >= 11 && tag.Enabled)
+                if (tag.Index >= 10 && tag.Enabled)
                 {
                     OnLogError("Enterprise feature enabled on non-enterprise install: Tag: '{0}' - {1}", tag.Index, tag.Tag);
                 }
@@ -190,7 +190,7 @@ namespace Predator.CNCService.Plugins.Standard_Terminals
                 string tag = m_ThresholdConfiguration[(uint)i].Tag;
                 if (string.IsNullOrEmpty(tag) || !m_TagDeviceMachine.ThresholdStates[i].Enabled) { continue; }
 
-                if (!TryQuery(tag, reader => { reader.Read(); return reader.GetString(0); }, out value)) { continue; }
+                if (!TryQuery(tag, FirstValue, out value)) { continue; }
 
                 /* Parse the value of the tag returned and convert it into a double */
                 double thresholdValue;
