@@ -367,7 +367,7 @@ namespace JSONComponent
             this.XMLTableLayoutPanel.ColumnStyles.Add(new System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 25F));
             this.XMLTableLayoutPanel.ColumnStyles.Add(new System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50F));
             this.XMLTableLayoutPanel.Controls.Add(this.MachineURLLabel, 0, 1);
-            this.XMLTableLayoutPanel.Controls.Add(this.JsonConnectionMachineStatusControl, 1, 4);
+            this.XMLTableLayoutPanel.Controls.Add(this.JsonConnectionMachineStatusControl, 0, 4);
             this.XMLTableLayoutPanel.Controls.Add(this.MachineURLTextBox, 1, 1);
             this.XMLTableLayoutPanel.Controls.Add(this.JSONPollTimersControl, 0, 2);
             this.XMLTableLayoutPanel.Dock = System.Windows.Forms.DockStyle.Fill;

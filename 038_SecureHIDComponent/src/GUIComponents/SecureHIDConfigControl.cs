@@ -413,7 +413,7 @@ namespace SecureHIDComponent.GUIComponents
 			SecureHIDTableLayoutPanel.ColumnStyles.Add(new System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 25f));
 			SecureHIDTableLayoutPanel.ColumnStyles.Add(new System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50f));
 			SecureHIDTableLayoutPanel.Controls.Add(MachineIPLabel, 0, 1);
-			SecureHIDTableLayoutPanel.Controls.Add(HIDConnectionMachineStatusControl, 1, 11);
+			SecureHIDTableLayoutPanel.Controls.Add(HIDConnectionMachineStatusControl, 0, 11);
 			SecureHIDTableLayoutPanel.Controls.Add(MachineURLTextBox, 1, 1);
 			SecureHIDTableLayoutPanel.Controls.Add(HIDInputGroupBox, 0, 3);
 			SecureHIDTableLayoutPanel.Controls.Add(DNCInputGroupBox, 0, 5);
