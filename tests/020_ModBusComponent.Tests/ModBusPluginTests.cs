@@ -160,6 +160,7 @@ inputreg 10 float:DCBA 3.25
                 Find<TabControl>(ui.Control, "ModBusTabControl").SelectedTab = (TabPage)coils.Parent;
                 Find<HighlightTextBox>(coils, "HighTextBox1").Text = "Spindle on";
                 Find<CheckBox>(coils, "EnableCheckBox2").Checked = true;
+                Assert.True(Find<NumericUpDown>(coils, "AddressNumericUpDown2").Enabled);
                 Find<NumericUpDown>(coils, "AddressNumericUpDown2").Value = 7;
                 Assert.True(ui.Config.IsSettingsValid());
             }

@@ -155,6 +155,8 @@ namespace SecureHIDComponent.Tests
                 Button test = Descendants(tabs.SelectedTab).OfType<Button>().Single(b => b.Name == "RegexTestButton1");
                 dialog = AnswerRegexTest(test, @"\Value2 of job \Value1", "JOB 3 OP 4");
                 Assert.Equal(@"\Value2 of job \Value1", Descendants(tabs.SelectedTab).Single(c => c.Name == "OutputTextBox1").Text);
+                ((CheckBox)Descendants(tabs.SelectedTab).Single(c => c.Name == "ItemEnableCheckBox4")).Checked = true;
+                Assert.True(Descendants(tabs.SelectedTab).Single(c => c.Name == "RegexTextBox4").Enabled);
                 // Under Mono the radio's text boxes follow it only at the next load, and the dialog pushes them back: edit it after.
                 ((RadioButton)controls.Single(c => c.Name == "HIDWindowHotKeyRadioButton")).PerformClick();
                 Assert.True(ui.Config.IsSettingsValid());

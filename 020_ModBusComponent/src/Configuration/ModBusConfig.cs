@@ -59,10 +59,12 @@ namespace ModBusComponent.Configuration
 			get { return m_InternalConfig.GetBool("HasOddAddressing", false); }
 			set { m_InternalConfig.SetBool("HasOddAddressing", value); }
 		}
+		// Raised when HasUnitID is set, so that every binding to it follows (Mono refreshes no other binding on a write).
+		public event System.EventHandler HasUnitIDChanged;
 		public bool HasUnitID
 		{
 			get { return m_InternalConfig.GetBool("HasUnitID", false); }
-			set { m_InternalConfig.SetBool("HasUnitID", value); }
+			set { m_InternalConfig.SetBool("HasUnitID", value); HasUnitIDChanged?.Invoke(this, System.EventArgs.Empty); }
 		}
 		public byte UnitID
 		{

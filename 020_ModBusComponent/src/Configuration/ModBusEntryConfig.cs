@@ -55,10 +55,12 @@ namespace ModBusComponent.Configuration
 				m_InternalConfig.SetString(key, ModBusComponent.Configuration.ReadTypeExt.ToString(value));
 			}
 		}
+		// Raised when Enabled is set, so that every binding to it follows (Mono refreshes no other binding on a write).
+		public event EventHandler EnabledChanged;
 		public bool Enabled
 		{
 			get { return m_InternalConfig.GetBool(string.Format(ModBusEntryTemplate.EnabledKeyTemplate, m_TypeText,Index), false); }
-			set { m_InternalConfig.SetBool(string.Format(ModBusEntryTemplate.EnabledKeyTemplate, m_TypeText, Index), value); }
+			set { m_InternalConfig.SetBool(string.Format(ModBusEntryTemplate.EnabledKeyTemplate, m_TypeText, Index), value); EnabledChanged?.Invoke(this, EventArgs.Empty); }
 		}
 
 		public uint Address

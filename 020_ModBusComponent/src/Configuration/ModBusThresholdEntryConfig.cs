@@ -61,10 +61,12 @@ namespace ModBusComponent.Configuration
             }
         }
 
+        // Raised when Enabled is set, so that every binding to it follows (Mono refreshes no other binding on a write).
+        public event System.EventHandler EnabledChanged;
         public bool Enabled
         {
             get { return m_InternalConfig.GetBool(string.Format(ModBusThresholdEntryTemplate.EnabledKeyTemplate, m_TypeText, Index), false); }
-            set { m_InternalConfig.SetBool(string.Format(ModBusThresholdEntryTemplate.EnabledKeyTemplate, m_TypeText, Index), value); }
+            set { m_InternalConfig.SetBool(string.Format(ModBusThresholdEntryTemplate.EnabledKeyTemplate, m_TypeText, Index), value); EnabledChanged?.Invoke(this, System.EventArgs.Empty); }
         }
 
         public uint Address

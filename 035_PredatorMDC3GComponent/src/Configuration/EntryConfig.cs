@@ -77,12 +77,14 @@ namespace PredatorMDC3GComponent.Configuration
 
         public uint Index { get; set; }
 
+        // Raised when Enabled is set, so that every binding to it follows (Mono refreshes no other binding on a write).
+        public event EventHandler EnabledChanged;
         public bool Enabled
         {
             // Each call formats the key from the current Index, so changing Index points the
             // property at a different stored value.
             get { return m_InternalConfig.GetBool(string.Format(MDC3GEntryTemplate.EnabledKeyTemplate, Index), false); }
-            set { m_InternalConfig.SetBool(string.Format(MDC3GEntryTemplate.EnabledKeyTemplate, Index), value); }
+            set { m_InternalConfig.SetBool(string.Format(MDC3GEntryTemplate.EnabledKeyTemplate, Index), value); EnabledChanged?.Invoke(this, EventArgs.Empty); }
         }
 
         public string Start

@@ -54,11 +54,13 @@ namespace SecureHIDComponent.Configuration
 
         private DeviceConfig m_InternalConfig;
 
+        // Raised when Enabled is set, so that every binding to it follows (Mono refreshes no other binding on a write).
+        public event System.EventHandler EnabledChanged;
         public bool Enabled
         {
             // Entries are disabled until explicitly enabled.
             get { return m_InternalConfig.GetBool(string.Format(RegTemplate.EnabledKeyTemplate, Index), false); }
-            set { m_InternalConfig.SetBool(string.Format(RegTemplate.EnabledKeyTemplate, Index), value); }
+            set { m_InternalConfig.SetBool(string.Format(RegTemplate.EnabledKeyTemplate, Index), value); EnabledChanged?.Invoke(this, System.EventArgs.Empty); }
         }
 
         public string Regex
