@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Threading;
 using Predator.CNCService.Plugins;
+using Predator.CNCService.Plugins.Standard_Configurations;
 using Predator.CNCService.Plugins.Standard_Terminals;
 using Xunit;
 
@@ -9,7 +10,7 @@ namespace PredatorCNCServicePluginsStandard.Tests
 {
     public class PollBasedTerminalTests
     {
-        /// <summary>Counts polls; the second poll throws; sends "poll n" and an empty message each poll.</summary>
+        /// <summary>Counts polls; the second poll throws; sends "poll n" and a blank line (040 sends one per unchanged value) each poll.</summary>
         private class CountingTerminal : PollBasedTerminal
         {
             public int Polls;
@@ -22,7 +23,7 @@ namespace PredatorCNCServicePluginsStandard.Tests
                 int poll = Interlocked.Increment(ref Polls);
                 if (poll == 2) throw new InvalidOperationException("boom");
                 OnMessageReceived("poll {0}", poll);
-                OnMessageReceived(string.Empty);
+                OnMessageReceived(" \r\n");
             }
         }
 
@@ -35,7 +36,9 @@ namespace PredatorCNCServicePluginsStandard.Tests
             terminal.MessageReceived += (s, e) => { lock (messages) messages.Add(e.Message); };
             terminal.LogError += (s, e) => errors.Add(e.Message);
 
-            terminal.LoadSettings(new DeviceConfig());
+            var config = new DeviceConfig();
+            Assert.Equal(2000u, new PollSpeedConfig(ref config) { PollSpeed = 2 }.GetPollPreferenceInMilliseconds());
+            terminal.LoadSettings(config);
             terminal.Connect();
             SpinWait.SpinUntil(() => terminal.Polls >= 4, 5000);
             terminal.Disconnect();
@@ -45,7 +48,7 @@ namespace PredatorCNCServicePluginsStandard.Tests
             Assert.Equal(pollsAtStop, terminal.Polls);
             Assert.Contains("poll 1", messages);
             Assert.Contains("poll 3", messages);
-            Assert.DoesNotContain(string.Empty, messages);
+            Assert.DoesNotContain(messages, m => m.Trim().Length == 0);
             Assert.Single(errors);
             Assert.Contains("boom", errors[0]);
         }

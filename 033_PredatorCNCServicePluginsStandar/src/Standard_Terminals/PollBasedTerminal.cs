@@ -111,7 +111,7 @@ namespace Predator.CNCService.Plugins.Standard_Terminals
             while (!stop.WaitOne((int)Math.Min(Math.Max(1u, PollTimeoutInMilliSeconds), int.MaxValue)));
         }
 
-        /// <summary>Sends a message to the host; null or empty messages are skipped.</summary>
+        /// <summary>Sends a message to the host; null, empty or whitespace-only messages are skipped.</summary>
         public void OnMessageReceived(string message, params object[] args)
         {
             Raise(MessageReceived, message, args);
@@ -129,7 +129,7 @@ namespace Predator.CNCService.Plugins.Standard_Terminals
 
         private void Raise(EventHandler<DeviceLogEventArgs> handler, string message, object[] args)
         {
-            if (string.IsNullOrEmpty(message) || handler == null)
+            if (string.IsNullOrWhiteSpace(message) || handler == null)
             {
                 return;
             }
