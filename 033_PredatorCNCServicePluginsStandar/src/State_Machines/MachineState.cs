@@ -178,7 +178,6 @@ namespace Predator.CNCService.Plugins.State_Machines
         PowerMachine,
         PowerOn,
         Productive,
-        Safety,
         SoftwareError,
         SoftwareFault,
         StartUp,
