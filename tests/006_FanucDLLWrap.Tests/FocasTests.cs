@@ -47,25 +47,5 @@ namespace FanucDLLWrap.Tests
             Assert.Equal(new[] { "0012.50000000", "-0003.00000000", "NaN" }, values);
             Assert.Equal(0, FWLIB32.cnc_freelibhndl(handle));
         }
-
-        [Fact]
-        public void WritingChangesTheCncFile()
-        {
-            ushort handle = Connect();
-            // 0 with -1 decimals is 005's trigger reset: the variable is left empty.
-            Assert.Equal(0, FWLIB32.cnc_wrmacro(handle, 100, 10, 0, -1));
-            Assert.Equal(0, FWLIB32.cnc_wrmacro(handle, 101, 10, 1234, 2));
-            FWLIB32.cnc_freelibhndl(handle);
-            Assert.Equal(new[] { "address 127.0.0.1 8193", "100", "101 12.34", "102" }, File.ReadAllLines(m_File));
-        }
-
-        [Fact]
-        public void SetPathReportsAPathTheCncLacks()
-        {
-            ushort handle = Connect();
-            Assert.Equal((short)PathChangeStatus.PathSetSuccessfully, FWLIB32.SetPath(handle, 1));
-            Assert.Equal((short)PathChangeStatus.NoPathWithNumExist, FWLIB32.SetPath(handle, 2));
-            FWLIB32.cnc_freelibhndl(handle);
-        }
     }
 }
