@@ -35,6 +35,13 @@ namespace LanleRio
                         {
                             serialPort.Open();
 
+                            // Mono's SerialPort never raises DataReceived: under Mono the stand-in in
+                            // stubs/GripSensor raises it while the port stays open.
+                            if (Type.GetType("Mono.Runtime") != null)
+                            {
+                                GripSensor.DataReceivedRaiser.Start(serialPort);
+                            }
+
                             //open succes, reset penalty counter
                             connectionCounter = 0;
                             LinkAction = LinkStatus.waitPortOpened;

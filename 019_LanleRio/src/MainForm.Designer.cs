@@ -2200,6 +2200,7 @@ namespace LanleRio
 			// linkOnOffCheckBox
 			// 
 			resources.ApplyResources (this.linkOnOffCheckBox, "linkOnOffCheckBox");
+			this.linkOnOffCheckBox.AutoCheck = false;
 			this.linkOnOffCheckBox.BackColor = System.Drawing.Color.Red;
 			this.linkOnOffCheckBox.FlatAppearance.BorderSize = 0;
 			this.linkOnOffCheckBox.Name = "linkOnOffCheckBox";

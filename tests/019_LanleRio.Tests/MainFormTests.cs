@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Diagnostics;
 using System.Drawing;
+using System.Globalization;
 using System.IO;
 using System.Linq;
 using System.Reflection;
@@ -17,7 +18,8 @@ namespace LanleRio.Tests
 {
     /// <summary>
     /// Each test opens the main window under Xvfb and drives it through its own handlers and methods. The
-    /// lathe API finds its dependency file and control type, so it stops at the licence refusal.
+    /// lathe API finds its dependency file and control type, so it stops at the licence refusal. The sensor is
+    /// stubs/GripSensor's stand-in on a pseudo-terminal, which the test host opens with its modem-line library.
     /// </summary>
     public class MainFormTests : IDisposable
     {
@@ -26,6 +28,7 @@ namespace LanleRio.Tests
         private static readonly string SettingsFile = Path.Combine(BinFolder, "LanleRioSettings.xml");
         private readonly string work = Path.Combine(Path.GetTempPath(), "lanlerio-" + Guid.NewGuid().ToString("N"));
         private MainForm form;
+        private GripSensorProcess sensor;
 
         static MainFormTests()
         {
@@ -42,6 +45,7 @@ namespace LanleRio.Tests
         {
             form?.Close();
             form?.Dispose();
+            sensor?.Dispose();
             Directory.Delete(work, true);
         }
 
@@ -69,6 +73,23 @@ namespace LanleRio.Tests
             typeof(MainForm).GetMethods(Flags).Single(m => m.Name == name && m.GetParameters().Length == args.Length).Invoke(form, args);
 
         private void Click(string handler) => Call(handler, form, EventArgs.Empty);
+
+        /// <summary>A click on the control as a mouse click makes it (a check box toggles first while AutoCheck is on).</summary>
+        private void Press(string control) =>
+            typeof(Control).GetMethod("OnClick", Flags).Invoke(Get<Control>(control), new object[] { EventArgs.Empty });
+
+        /// <summary>
+        /// Starts the sensor with the given force/RPM pairs and opens the window with the settings an earlier
+        /// session left (the sensor's port, the Excel and log folders), then switches the link on.
+        /// </summary>
+        private void Connect(string data)
+        {
+            sensor = new GripSensorProcess(data);
+            File.WriteAllText(SettingsFile, $"<Settings><COMportName>{sensor.PortName}</COMportName><ExcelFilePath>{work}</ExcelFilePath><LogFilePath>{work}</LogFilePath></Settings>");
+            Open();
+            Press("linkOnOffCheckBox");
+            Assert.True(Pump(() => Get<object>("LinkAction").ToString() == "connected"));
+        }
 
         private T Get<T>(string name)
         {
@@ -197,25 +218,6 @@ namespace LanleRio.Tests
         }
 
         [Fact]
-        public void PrepareWritesTheGcodeProgramForTheEnteredRange()
-        {
-            Open();
-            Set("defaultProgramPath", work);
-            Click("StartTestButton_Click");
-            Assert.True(Pump(() => Get<Panel>("automaticTestPanel").Visible && !Get<Thread>("automaticTestThread").IsAlive));
-            Type("automaticTestMaxRpmTextBox", "2000");
-            Type("automaticTestMinRpmTextBox", "500");
-            Type("automaticTestStepsTextBox", "400");
-            Type("automaticTestDwellTextBox", "3");
-            Click("PrepareProgramButton_Click");
-            Assert.True(Pump(() => Get<Button>("startAutomaticTestButton").Enabled));
-            Assert.Equal(
-                new[] { "( MAX RPM: 2000 )", "( MIN RPM: 500 )", "( STEP: 400 )", "G50 S2000", "G97 S500 M03", "G04 F3.0", "S900", "G04 F3.0", "S1300", "G04 F3.0", "S1700", "G04 F3.0", "S2000", "G04 F3.0", "M05", "M02" },
-                File.ReadAllText(Path.Combine(work, "GRIPFORCE.MIN")).Split(new[] { '\n' }, StringSplitOptions.RemoveEmptyEntries));
-            Assert.Equal(Text("Gcode1"), Get<Label>("generatedProgramLabel").Text);
-        }
-
-        [Fact]
         public void GcodeChangesGearsOnTheWayAndWrapsTheSubSpindleSide()
         {
             Open();
@@ -286,77 +288,12 @@ namespace LanleRio.Tests
         }
 
         [Fact]
-        public void ChartPointsDrawZoomAndPan()
-        {
-            Open();
-            Chart chart = Get<Chart>("forceRpmChartControl");
-            chart.Series[0].Points.Clear();
-            for (int rpm = 500; rpm <= 3000; rpm += 250)
-            {
-                Call("AddDataPointToChart", chart, (double)rpm, 2000.0 - rpm / 10.0);
-            }
-
-            Call("FitChartView", chart);
-            using (var bitmap = new Bitmap(chart.Width, chart.Height))
-            {
-                chart.DrawToBitmap(bitmap, new Rectangle(Point.Empty, chart.Size));
-                Assert.Contains(Enumerable.Range(0, bitmap.Width).SelectMany(x => Enumerable.Range(0, bitmap.Height).Select(y => bitmap.GetPixel(x, y).ToArgb())), argb => argb == Color.RoyalBlue.ToArgb());
-            }
-
-            Axis x = chart.ChartAreas[0].AxisX;
-            Assert.Equal(0, x.Minimum);
-            Assert.Equal(3312.5, x.Maximum);
-            Button zoomIn = Get<Button>("chartZoomInButton");
-            Call("ChartViewControls_Click", zoomIn, EventArgs.Empty);
-            Assert.Equal(125, x.Minimum);
-            Assert.Equal(3187.5, x.Maximum);
-            Call("ChartViewControls_Click", Get<Button>("chartRightButton"), EventArgs.Empty);
-            Assert.Equal(0, x.Minimum);
-            Call("ChartViewControls_Click", Get<Button>("chartZoomAllButton"), EventArgs.Empty);
-            Assert.Equal(3312.5, x.Maximum);
-
-            // After a test a click on the curve selects that speed for Set Max RPM.
-            Set("allowCallouts", true);
-            Point onCurve = new Point(Pixel(x, chart.Width, 1500), Pixel(chart.ChartAreas[0].AxisY, chart.Height, 1850));
-            Call("ForceRpmChartControl_MouseClick", chart, new MouseEventArgs(MouseButtons.Left, 1, onCurve.X, onCurve.Y, 0));
-            Assert.InRange(Settings.SelectedRPM, 1480, 1520);
-            Assert.True(Get<CalloutAnnotation>("forceRpmCallout").Visible);
-        }
-    
-        private static int Pixel(Axis axis, int size, double value) =>
-            Enumerable.Range(0, size).OrderBy(p => Math.Abs(axis.PixelPositionToValue(p) - value)).First();
-
-        [Fact]
-        public void ExcelExportWritesTheNextNumberedWorkbook()
-        {
-            Open();
-            Settings.ExcelFilePath = work;
-            Settings.ExcelFileName = "Curve";
-            File.WriteAllText(Path.Combine(work, "Curve-3.xlsx"), string.Empty);
-            Chart chart = Get<Chart>("forceRpmChartControl");
-            chart.Series[0].Points.Clear();
-            Call("AddDataPointToChart", chart, 1000.0, 1500.0);
-            Call("AddDataPointToChart", chart, 2000.0, 1200.0);
-            Call("OutputExcelFile");
-            using (var package = new ExcelPackage(new FileInfo(Path.Combine(work, "Curve-4.xlsx"))))
-            {
-                ExcelWorksheet sheet = package.Workbook.Worksheets["Curve"];
-                Assert.Equal("RPM", sheet.Cells[1, 1].Value);
-                Assert.Equal(2000.0, sheet.Cells[3, 1].Value);
-                Assert.Equal(1200.0, sheet.Cells[3, 2].Value);
-                Assert.Equal(1, sheet.Drawings.Count);
-            }
-
-            Assert.Contains(Text("String45"), Messages);
-        }
-
-        [Fact]
         public void SensorLinkGivesUpOnAnAbsentPortAndTurnsOff()
         {
             Open();
             Settings.ComPortName = "/dev/ttyLanleRioAbsent";
             CheckBox link = Get<CheckBox>("linkOnOffCheckBox");
-            Click("LinkOnOffCheckBox_Click");
+            Press("linkOnOffCheckBox");
             Assert.True(link.Checked);
             Assert.True(Pump(() => Get<object>("LinkAction").ToString() == "notConnected"));
             Assert.Contains(Text("Connection_Canceled"), Messages);
@@ -369,15 +306,192 @@ namespace LanleRio.Tests
             Click("ReadSensorButton_Click");
             Assert.Equal(string.Empty, Get<TextBox>("infoTextBox1").Text);
             Assert.Equal("notConnected", Get<object>("LinkAction").ToString());
+        }
 
-            // Switching a live link off closes it and clears the readings.
-            link.Checked = true;
-            Set("LinkAction", Enum.Parse(Get<object>("LinkAction").GetType(), "connected"));
-            Get<TextBox>("realtimeRPMtextBox").Text = "1200";
-            Click("LinkOnOffCheckBox_Click");
+        [Fact]
+        public void LinkButtonFindsTheSensorAndThePictureSwitchesItOff()
+        {
+            sensor = new GripSensorProcess("1500 0\n");
+            Open();
+
+            // Without a port the link button opens the discovery dialog, which lists the sensor; OK takes it.
+            var answer = new System.Windows.Forms.Timer { Interval = 100 };
+            answer.Tick += (s, e) =>
+            {
+                SensorDiscovery dialog = Application.OpenForms.OfType<SensorDiscovery>().FirstOrDefault(f => f.Visible);
+                if (dialog != null)
+                {
+                    answer.Stop();
+                    dialog.Controls.OfType<ListBox>().Single().SelectedItem = sensor.PortName;
+                    dialog.AcceptButton.PerformClick();
+                }
+            };
+            answer.Start();
+            Press("linkOnOffCheckBox");
+            Assert.Equal(sensor.PortName, Settings.ComPortName);
+
+            CheckBox link = Get<CheckBox>("linkOnOffCheckBox");
+            Assert.True(Pump(() => link.Text == Text("Connected")));
+            Assert.True(link.Checked);
+            Assert.Equal(Color.Green, link.BackColor);
+            Assert.True(Get<Button>("automaticTestButton").Enabled && Get<Button>("manualTestButton").Enabled);
+            Assert.True(Pump(() => Get<TextBox>("realtimeGripForceTextBox").Text == "1500"));
+            Assert.True(Pump(() => Messages.Contains(Text("String55"))));
+
+            Press("bluetoothPictureBox");
             Assert.True(Pump(() => Get<object>("LinkAction").ToString() == "notConnected"));
-            Assert.Equal("****", Get<TextBox>("realtimeRPMtextBox").Text);
-            Assert.Contains(Text("Sensor_Disconnected"), Messages);
+            Assert.False(link.Checked);
+            Assert.Equal(Text("Disconnected"), link.Text);
+            Assert.Equal("****", Get<TextBox>("realtimeGripForceTextBox").Text);
+        }
+
+        [Fact]
+        public void DiagnosticReadsTheSensorInfoAndSendsACommand()
+        {
+            Connect("1500 0\nM00000=00417\nM00002=00250\nM00004=00001\nM00012=02403\nM00014=02409\nM00024=00031\nM00048=00107\nM00050=02501\n");
+            Get<TabControl>("mainTabControl").SelectedIndex = 3;
+            Press("readSensorButton");
+            Assert.True(Pump(() => Get<TextBox>("infoTextBox8").Text != string.Empty));
+            Func<int, string> month = CultureInfo.CurrentCulture.DateTimeFormat.GetMonthName;
+            Assert.Equal(
+                new[] { "417", "00250", Text("RPM_available"), month(3) + " 2024", month(9) + " 2024", "00031", "00107", month(1) + " 2025" },
+                Enumerable.Range(1, 8).Select(i => Get<TextBox>("infoTextBox" + i).Text));
+
+            Type("sendTextBox", "C00026M00024V00000E");
+            Press("sendButton");
+            Assert.True(Pump(() => Get<TextBox>("replyTextBox").Text == "R00026M00024V00031E"));
+        }
+
+        [Fact]
+        public void ZeroSetAndUnitsChangeWhatTheSensorSends()
+        {
+            Connect("1500 0\n");
+            TextBox force = Get<TextBox>("realtimeGripForceTextBox");
+            Assert.True(Pump(() => force.Text == "1500"));
+            Press("zeroSetButton");
+            Assert.True(Pump(() => force.Text == "0"));
+            Assert.True(Pump(() => Messages.Contains(Text("task2"))));
+
+            Get<TabControl>("mainTabControl").SelectedIndex = 2;
+            Press("kiloRadioButton");
+            Press("saveSettingsButton");
+            Assert.Equal("kgf", Get<Label>("unitLabel").Text);
+            Assert.Equal(MainForm.Units.kgf, Settings.SensorUnits);
+
+            // 1000 N above the zero is 102 kgf, which the sensor sends in tens.
+            sensor.Write("2500 0\n");
+            Assert.True(Pump(() => force.Text == "100"));
+        }
+
+        private static double GripForce(double rpm) => 2000 - rpm * rpm / 5000;
+
+        [Fact]
+        public void ManualTestRecordsTheSensorAndExportsTheCurveAndTheLog()
+        {
+            // Each speed is held for five lines (half a second), up to 2500 RPM and down again.
+            int[] speeds = { 0, 500, 1000, 1500, 2000, 2500, 2000, 1500, 1000, 500 };
+            Connect(string.Concat(speeds.SelectMany(rpm => Enumerable.Repeat($"{GripForce(rpm)} {rpm}\n", 5))));
+            File.WriteAllText(Path.Combine(work, "Curve-3.xlsx"), string.Empty);
+            Get<TabControl>("mainTabControl").SelectedIndex = 2;
+            Press("enableDataCollectionCheckBox");
+            Type("excelFileNameTextBox", "Curve");
+            Press("writeLogFileCheckBox");
+            Press("saveSettingsButton");
+
+            Press("manualTestButton");
+            Press("manualTestStartReadyButton");
+            Chart forceTime = Get<Chart>("forceTimeChartControl"), rpmTime = Get<Chart>("rpmTimeChartControl");
+            // Sampling runs through a whole pass and stops once the speed is back at 0.
+            Assert.True(Pump(() => rpmTime.Series[0].Points.Count > 60 && rpmTime.Series[0].Points.Skip(rpmTime.Series[0].Points.Count - 3).All(p => p.YValues[0] == 0)));
+            Press("manualTestStopButton");
+            Assert.True(Pump(() => Get<Button>("manualTestStartReadyButton").Enabled));
+            Assert.Equal(rpmTime.Series[0].Points.Count, forceTime.Series[0].Points.Count);
+            Assert.Equal(speeds.Distinct().OrderBy(r => r).Select(r => (double)r), rpmTime.Series[0].Points.Select(p => p.YValues[0]).Distinct().OrderBy(r => r));
+
+            // Done pairs force and speed into the curve (also written to a CSV file in the working folder) and writes
+            // it to the next numbered workbook.
+            string previous = Directory.GetCurrentDirectory();
+            Directory.SetCurrentDirectory(work);
+            try
+            {
+                Press("manualTestButton");
+            }
+            finally
+            {
+                Directory.SetCurrentDirectory(previous);
+            }
+
+            Assert.Single(Directory.GetFiles(work, "DataPointSeries-*.CSV"));
+            Chart chart = Get<Chart>("forceRpmChartControl");
+            Assert.Equal(new double[] { 0, 500, 1000, 1500, 2000, 2500 }, chart.Series[0].Points.Select(p => p.XValue));
+            // A sample taken as the speed changes may pair the new speed with the force just before.
+            Assert.All(chart.Series[0].Points, p => Assert.Equal(GripForce(p.XValue), p.YValues[0], 50.0));
+            using (var package = new ExcelPackage(new FileInfo(Path.Combine(work, "Curve-4.xlsx"))))
+            {
+                ExcelWorksheet sheet = package.Workbook.Worksheets["Curve"];
+                Assert.Equal("RPM", sheet.Cells[1, 1].Value);
+                Assert.Equal(chart.Series[0].Points.Select(p => new[] { p.XValue, p.YValues[0] }), Enumerable.Range(2, 6).Select(row => new[] { (double)sheet.Cells[row, 1].Value, (double)sheet.Cells[row, 2].Value }));
+                Assert.Null(sheet.Cells[8, 1].Value);
+                Assert.Equal(1, sheet.Drawings.Count);
+            }
+
+            Assert.Contains(Text("String45"), Messages);
+            string log = File.ReadAllText(Path.Combine(work, "LanleRio.txt"));
+            Assert.Contains("] " + Text("Start_Manual_Test"), log);
+            Assert.Contains("] " + Text("String45"), log);
+
+            // The curve is drawn, zooms and pans with the buttons, and a click on it selects that speed.
+            using (var bitmap = new Bitmap(chart.Width, chart.Height))
+            {
+                chart.DrawToBitmap(bitmap, new Rectangle(Point.Empty, chart.Size));
+                Assert.Contains(Enumerable.Range(0, bitmap.Width).SelectMany(x => Enumerable.Range(0, bitmap.Height).Select(y => bitmap.GetPixel(x, y).ToArgb())), argb => argb == Color.RoyalBlue.ToArgb());
+            }
+
+            Axis x = chart.ChartAreas[0].AxisX;
+            double minimum = x.Minimum, maximum = x.Maximum;
+            Press("chartZoomInButton");
+            Assert.Equal(new[] { minimum + 125, maximum - 125 }, new[] { x.Minimum, x.Maximum });
+            Press("chartRightButton");
+            Assert.Equal(new[] { minimum, maximum - 250 }, new[] { x.Minimum, x.Maximum });
+            Press("chartZoomAllButton");
+            Assert.Equal(new[] { minimum, maximum }, new[] { x.Minimum, x.Maximum });
+
+            Point onCurve = new Point(Pixel(x, chart.Width, 1500), Pixel(chart.ChartAreas[0].AxisY, chart.Height, chart.Series[0].Points[3].YValues[0]));
+            typeof(Control).GetMethod("OnMouseClick", Flags).Invoke(chart, new object[] { new MouseEventArgs(MouseButtons.Left, 1, onCurve.X, onCurve.Y, 0) });
+            Assert.InRange(Settings.SelectedRPM, 1480, 1520);
+            Assert.True(Get<CalloutAnnotation>("forceRpmCallout").Visible);
+        }
+
+        private static int Pixel(Axis axis, int size, double value) =>
+            Enumerable.Range(0, size).OrderBy(p => Math.Abs(axis.PixelPositionToValue(p) - value)).First();
+
+        [Fact]
+        public void AutomaticTestPreparesTheProgramAndRecordsTheSensorInPcMode()
+        {
+            Connect("1500 600\n1400 900\n");
+            Set("defaultProgramPath", work);
+            Press("automaticTestButton");
+            Assert.True(Pump(() => Get<Panel>("automaticTestPanel").Visible && !Get<Thread>("automaticTestThread").IsAlive));
+            Type("automaticTestMaxRpmTextBox", "2000");
+            Type("automaticTestMinRpmTextBox", "500");
+            Type("automaticTestStepsTextBox", "400");
+            Type("automaticTestDwellTextBox", "3");
+            Press("prepareProgramButton");
+            Assert.True(Pump(() => Get<Button>("startAutomaticTestButton").Enabled));
+            Assert.Equal(
+                new[] { "( MAX RPM: 2000 )", "( MIN RPM: 500 )", "( STEP: 400 )", "G50 S2000", "G97 S500 M03", "G04 F3.0", "S900", "G04 F3.0", "S1300", "G04 F3.0", "S1700", "G04 F3.0", "S2000", "G04 F3.0", "M05", "M02" },
+                File.ReadAllText(Path.Combine(work, "GRIPFORCE.MIN")).Split(new[] { '\n' }, StringSplitOptions.RemoveEmptyEntries));
+            Assert.Equal(Text("Gcode1"), Get<Label>("generatedProgramLabel").Text);
+
+            // In PC mode the test adds the sensor's speed and force as a point on every pass until it is cancelled.
+            Press("startAutomaticTestButton");
+            Chart chart = Get<Chart>("forceRpmChartControl");
+            Assert.True(Pump(() => chart.Series[0].Points.Count >= 10));
+            Press("automaticTestButton");
+            Assert.True(Pump(() => Get<Panel>("chartPanel").Visible && !Get<Thread>("automaticTestThread").IsAlive));
+            Assert.Equal("Valid Data", chart.Series[0].Tag);
+            Assert.Contains(Text("Test_Canceled"), Messages);
+            Assert.Equal(new[] { "600:1500", "900:1400" }, chart.Series[0].Points.Select(p => p.XValue + ":" + p.YValues[0]).Distinct().OrderBy(p => p));
         }
 
         [Fact]
