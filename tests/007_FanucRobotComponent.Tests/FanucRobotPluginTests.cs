@@ -134,12 +134,19 @@ namespace FanucRobotComponent.Tests
                 CheckBox register1 = Descendants(registers).OfType<CheckBox>().First(c => c.Name == "Register1CheckBox");
                 Assert.True(register1.Checked);
                 register1.Checked = false;
+                Assert.False(Descendants(registers).Single(c => c.Name == "Output1RichTextBox").Enabled);
+                Descendants(registers).OfType<CheckBox>().Single(c => c.Name == "Register3CheckBox").Checked = true;
+                Control output3 = Descendants(registers).Single(c => c.Name == "Output3RichTextBox");
+                Assert.True(output3.Enabled);
+                output3.Text = "R5 \\Value";
                 Assert.True(ui.Config.IsSettingsValid());
             }
             DeviceConfig reloaded = ui.Saved(settings);
             Assert.Equal("127.0.0.1:8707", reloaded.GetString("RobotHost", null));
             Assert.False(reloaded.GetBool("RegisterEnabled1", true));
             Assert.Equal("R2 \\Value", reloaded.GetString("RegisterOutput1", null));
+            Assert.True(reloaded.GetBool("RegisterEnabled3", false));
+            Assert.Equal("R5 \\Value", reloaded.GetString("RegisterOutput3", null));
         }
 
         [Fact]

@@ -20,6 +20,8 @@ namespace FanucRobotComponent.Configuration
             Index = index;
         }
 
+        // Raised when Enabled is set, so that every binding to it follows (Mono refreshes no other binding on a write).
+        public event EventHandler EnabledChanged;
         public Boolean Enabled
         {
             get
@@ -29,6 +31,7 @@ namespace FanucRobotComponent.Configuration
             set
             {
                 m_InternalConfig.SetBool( String.Format( RegisterTemplate.EnabledKeyTemplate, Index ), value );
+                EnabledChanged?.Invoke( this, EventArgs.Empty );
             }
         }
 
