@@ -655,10 +655,10 @@ namespace LanleRio
 
                                 // Apply smooth filter because after sorting data by rpm some outliers can remain
 
-                                if (forceRpmChartControl.Series[0].Points.Count > 3)
+                                if (forceRpmChartControl.Series[0].Points.Count > 5)
                                 {
-                                    // Smoothing runs only with more than 3 points, using a window
-                                    // of 5. The smoothed list is dumped to a file first. Both
+                                    // Smoothing runs only with six points or more, for the
+                                    // degree-5 fit. The smoothed list is dumped to a file first. Both
                                     // series are then cleared, so the chart holds only smoothed
                                     // values.
                                     List<DataPoint> dataPointResult = SmoothSeries(forceRpmChartControl.Series[0].Points.ToList(), 5);

@@ -400,9 +400,9 @@ namespace LanleRio
             }
             List<DataPoint> orderedPoints = combinedPoints.OrderBy(p => p.XValue).ToList();
 
-            // More than three points get the degree-5 fit and are written to a CSV file. Fewer
-            // points are drawn as averaged, without smoothing.
-            if (orderedPoints.Count > 3)
+            // Six points or more (degree + 1) get the degree-5 fit and are written to a CSV file.
+            // Fewer points are drawn as averaged, without smoothing.
+            if (orderedPoints.Count > 5)
             {
                 // SmoothSeries removes entries from the list it is given, so it gets a copy and
                 // orderedPoints stays whole.

@@ -462,6 +462,30 @@ namespace LanleRio.Tests
             Assert.True(Get<CalloutAnnotation>("forceRpmCallout").Visible);
         }
 
+        [Fact]
+        public void ManualTestWithFourSpeedsExportsThemUnsmoothed()
+        {
+            // Four speeds are too few for the degree-5 fit, which needs six.
+            Connect(string.Concat(new[] { 0, 1000, 2000, 3000 }.SelectMany(rpm => Enumerable.Repeat($"{GripForce(rpm)} {rpm}\n", 5))));
+            Settings.EnableDataCollection = true;
+            Press("manualTestButton");
+            Press("manualTestStartReadyButton");
+            Chart rpmTime = Get<Chart>("rpmTimeChartControl");
+            Assert.True(Pump(() => rpmTime.Series[0].Points.Select(p => p.YValues[0]).Distinct().Count() == 4));
+            Press("manualTestStopButton");
+            Assert.True(Pump(() => Get<Button>("manualTestStartReadyButton").Enabled));
+            Press("manualTestButton");
+
+            Chart chart = Get<Chart>("forceRpmChartControl");
+            Assert.Equal(new double[] { 0, 1000, 2000, 3000 }, chart.Series[0].Points.Select(p => p.XValue));
+            using (var package = new ExcelPackage(new FileInfo(Path.Combine(work, "GripForce-1.xlsx"))))
+            {
+                ExcelWorksheet sheet = package.Workbook.Worksheets["GripForce"];
+                Assert.Equal(chart.Series[0].Points.Select(p => new[] { p.XValue, p.YValues[0] }), Enumerable.Range(2, 4).Select(row => new[] { (double)sheet.Cells[row, 1].Value, (double)sheet.Cells[row, 2].Value }));
+                Assert.Null(sheet.Cells[6, 1].Value);
+            }
+        }
+
         private static int Pixel(Axis axis, int size, double value) =>
             Enumerable.Range(0, size).OrderBy(p => Math.Abs(axis.PixelPositionToValue(p) - value)).First();
 
