@@ -157,10 +157,22 @@ namespace TextFileComponent.Tests
                 var address = Descendants(tabs.TabPages[0]).OfType<TextBox>().Single(t => t.Text == log);
                 address.Text = "/tmp/other.log";
 
+                Func<string, Control> shown = name => Descendants(tabs.SelectedTab).Single(c => c.Name == name);
+                tabs.SelectedIndex = 6;
+                Application.DoEvents();
+                ((CheckBox)shown("ThresholdItemEnableCheckBox2")).Checked = true;
+                Assert.True(shown("ThresholdNumericUpDown2").Enabled);
                 tabs.SelectedIndex = 1;
                 Application.DoEvents();
+                ((CheckBox)shown("ItemEnableCheckBox3")).Checked = true;
+                Assert.True(shown("RegexTextBox3").Enabled);
+                ((CheckBox)shown("ItemEnableCheckBox2")).Checked = false;
+                Assert.False(shown("OutputTextBox2").Enabled);
                 Button test = Descendants(tabs.SelectedTab).OfType<Button>().First(b => b.Name == "RegexTestButton1");
                 dialogResult = AnswerRegexTest(test, @"\Value1 of \Value2", "PROGRAM END O2");
+                // The dialog disables the window under Mono; that must not untick or lock a row.
+                Assert.True(((CheckBox)shown("ItemEnableCheckBox1")).Checked);
+                Assert.True(shown("RegexTextBox3").Enabled);
 
                 Assert.True(ui.Config.IsSettingsValid());
                 ui.Config.LoadConfiguration(settings, false);
@@ -171,6 +183,7 @@ namespace TextFileComponent.Tests
             Assert.Equal("/tmp/other.log", saved.GetString("IPAddress", null));
             Assert.Equal(@"\Value1 of \Value2", saved.GetString("Output0", null));
             Assert.Equal("PROGRAM END O2", saved.GetString("Sample0", null));
+            Assert.Equal(new[] { true, false, true, true }, new[] { "ItemEnable0", "ItemEnable1", "ItemEnable2", "ThresholdTagEnable1" }.Select(k => saved.GetBool(k, false)));
             Assert.True(ui.Changes > 0);
         }
 

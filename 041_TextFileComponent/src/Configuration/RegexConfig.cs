@@ -78,6 +78,8 @@ namespace TextFileComponent.Configuration {
          TagTemplate = tagTemplate;
       }
 
+      // Raised when Enabled is set, so that every binding to it follows (Mono refreshes no other binding on a write).
+      public event EventHandler EnabledChanged;
       public bool Enabled {
          get {
             // An entry with no stored value reads as disabled.
@@ -85,6 +87,7 @@ namespace TextFileComponent.Configuration {
          }
          set {
             m_InternalConfig.SetBool( string.Format( TagTemplate.EnabledKeyTemplate, Index ), value );
+            EnabledChanged?.Invoke( this, EventArgs.Empty );
          }
       }
 

@@ -77,6 +77,8 @@ namespace TextFileComponent.Configuration {
          Template = tagTemplate;
       }
 
+      // Raised when Enabled is set, so that every binding to it follows (Mono refreshes no other binding on a write).
+      public event EventHandler EnabledChanged;
       public bool Enabled {
          get {
             // Missing values read as disabled, and missing strings as empty.
@@ -84,6 +86,7 @@ namespace TextFileComponent.Configuration {
          }
          set {
             m_InternalConfig.SetBool( string.Format( Template.EnabledKeyTemplate, Index ), value );
+            EnabledChanged?.Invoke( this, EventArgs.Empty );
          }
       }
 

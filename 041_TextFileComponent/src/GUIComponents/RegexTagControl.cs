@@ -175,6 +175,12 @@ namespace TextFileComponent.GUIComponents
             BindRegexEntries(ref config, index);
             BindOutputEntries(ref config, index);
             BindBrowseEntries(ref config, index);
+            // The editors' Enabled only follows the entry: under Mono the regex test dialog disables
+            // the window, and a two-way binding would write that False back to the entry.
+            foreach (Control control in TagTableLayoutPanel.Controls)
+                foreach (Binding binding in control.DataBindings)
+                    if (binding.PropertyName == "Enabled")
+                        binding.DataSourceUpdateMode = DataSourceUpdateMode.Never;
             // From here on, edits in the rows reach SettingsChanged listeners.
             m_SettingsChangeEventEnabledFlag = true;
         }

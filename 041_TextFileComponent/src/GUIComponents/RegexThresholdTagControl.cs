@@ -143,6 +143,12 @@ namespace TextFileComponent.GUIComponents
             BindThresholdRegex(ref config, index);
             BindThresholdOutput(ref config, index);
             BindThresholdNumeric(ref config, index);
+            // The editors' Enabled only follows the item: under Mono the regex test dialog disables
+            // the window, and a two-way binding would write that False back to the item.
+            foreach (Control control in TagTableLayoutPanel.Controls)
+                foreach (Binding binding in control.DataBindings)
+                    if (binding.PropertyName == "Enabled")
+                        binding.DataSourceUpdateMode = DataSourceUpdateMode.Never;
             // Only now can OnSettingsChanged reach subscribers. The flag defaults to false, so
             // nothing is raised before the first Bind.
             m_SettingsChangeEventEnabledFlag = true;
