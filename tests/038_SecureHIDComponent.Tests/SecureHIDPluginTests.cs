@@ -149,22 +149,29 @@ namespace SecureHIDComponent.Tests
                 Assert.Equal("127.0.0.1:8194", controls.Single(c => c.Name == "MachineURLTextBox").Text);
                 Assert.Equal("Operator Input", controls.Single(c => c.Name == "HIDWindowTitleTextBox").Text);
                 controls.Single(c => c.Name == "MachineURLTextBox").Text = "127.0.0.1:8200";
+                // A chosen radio and a ticked folder unlock their boxes, and the regex test dialog below (over ticked row 1) changes no row.
+                ((RadioButton)controls.Single(c => c.Name == "HIDWindowHotKeyRadioButton")).PerformClick();
+                ((CheckBox)controls.Single(c => c.Name == "WatchFolderCheckBox")).Checked = true;
+                Func<bool> unlocked = () => new[] { "HIDHotKeyTextBox", "WatchFolderTextBox", "RegexTextBox1" }.All(n => controls.Single(c => c.Name == n).Enabled)
+                    && !controls.Single(c => c.Name == "HIDWindowTitleTextBox").Enabled;
+                Assert.True(unlocked());
 
                 tabs.SelectedIndex = 1;
                 Application.DoEvents();
                 Button test = Descendants(tabs.SelectedTab).OfType<Button>().Single(b => b.Name == "RegexTestButton1");
                 dialog = AnswerRegexTest(test, @"\Value2 of job \Value1", "JOB 3 OP 4");
                 Assert.Equal(@"\Value2 of job \Value1", Descendants(tabs.SelectedTab).Single(c => c.Name == "OutputTextBox1").Text);
+                Assert.True(unlocked());
                 ((CheckBox)Descendants(tabs.SelectedTab).Single(c => c.Name == "ItemEnableCheckBox4")).Checked = true;
                 Assert.True(Descendants(tabs.SelectedTab).Single(c => c.Name == "RegexTextBox4").Enabled);
-                // Under Mono the radio's text boxes follow it only at the next load, and the dialog pushes them back: edit it after.
-                ((RadioButton)controls.Single(c => c.Name == "HIDWindowHotKeyRadioButton")).PerformClick();
                 Assert.True(ui.Config.IsSettingsValid());
             }
             Assert.Equal(@"^JOB (\d+) OP (\d+)$|Job \Value1 op \Value2|JOB 1 OP 2", dialog);
             DeviceConfig saved = ui.Saved(settings);
             Assert.Equal("127.0.0.1:8200", saved.GetString("IPAddress", null));
             Assert.Equal("True", saved.GetString("HIDWindowUseHotKey", null));
+            Assert.Equal("True", saved.GetString("WatchFolderEnable", null));
+            Assert.Equal("True", saved.GetString("ItemEnable0", null));
             Assert.Equal(@"\Value2 of job \Value1", saved.GetString("Output0", null));
             Assert.Equal("JOB 3 OP 4", saved.GetString("Sample0", null));
             Assert.True(ui.Changes > 0);

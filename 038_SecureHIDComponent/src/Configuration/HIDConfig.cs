@@ -136,19 +136,21 @@ namespace SecureHIDComponent.Configuration
             set { m_InternalConfig.SetString(HIDTemplate.HIDWindowTitleKeyTemplate, value); }
         }
 
+        // Raised when HIDWindowUseHotKey or HIDUseWindowTitle is set (one key), so that every binding to either follows (Mono refreshes no other binding on a write).
+        public event System.EventHandler HIDWindowUseHotKeyChanged, HIDUseWindowTitleChanged;
         public bool HIDWindowUseHotKey
         {
             // This and HIDUseWindowTitle read the same key with different defaults; when the key
             // is absent, both return true.
             get { return m_InternalConfig.GetBool(HIDTemplate.HIDWindowUseHotKeyKeyTemplate, true); }
-            set { m_InternalConfig.SetBool(HIDTemplate.HIDWindowUseHotKeyKeyTemplate, value); }
+            set { m_InternalConfig.SetBool(HIDTemplate.HIDWindowUseHotKeyKeyTemplate, value); HIDWindowUseHotKeyChanged?.Invoke(this, System.EventArgs.Empty); HIDUseWindowTitleChanged?.Invoke(this, System.EventArgs.Empty); }
         }
 
         public bool HIDUseWindowTitle
         {
             // Stored inverted: setting this true writes false to HIDWindowUseHotKey.
             get { return (!m_InternalConfig.GetBool(HIDTemplate.HIDWindowUseHotKeyKeyTemplate, false)); }
-            set { m_InternalConfig.SetBool(HIDTemplate.HIDWindowUseHotKeyKeyTemplate, ! value); }
+            set { m_InternalConfig.SetBool(HIDTemplate.HIDWindowUseHotKeyKeyTemplate, ! value); HIDWindowUseHotKeyChanged?.Invoke(this, System.EventArgs.Empty); HIDUseWindowTitleChanged?.Invoke(this, System.EventArgs.Empty); }
         }
 
         public string HIDHotKey
@@ -163,19 +165,21 @@ namespace SecureHIDComponent.Configuration
             set { m_InternalConfig.SetString(HIDTemplate.DNCWindowTitleKeyTemplate, value); }
         }
 
+        // Raised when DNCWindowUseHotKey or DNCUseWindowTitle is set (one key), so that every binding to either follows (Mono refreshes no other binding on a write).
+        public event System.EventHandler DNCWindowUseHotKeyChanged, DNCUseWindowTitleChanged;
         public bool DNCWindowUseHotKey
         {
             // Like the HID pair, an absent key makes both DNCWindowUseHotKey and DNCUseWindowTitle
             // read true.
             get { return m_InternalConfig.GetBool(HIDTemplate.DNCWindowUseHotKeyKeyTemplate, true); }
-            set { m_InternalConfig.SetBool(HIDTemplate.DNCWindowUseHotKeyKeyTemplate, value); }
+            set { m_InternalConfig.SetBool(HIDTemplate.DNCWindowUseHotKeyKeyTemplate, value); DNCWindowUseHotKeyChanged?.Invoke(this, System.EventArgs.Empty); DNCUseWindowTitleChanged?.Invoke(this, System.EventArgs.Empty); }
         }
 
         public bool DNCUseWindowTitle
         {
             // Stored as the inverse of DNCWindowUseHotKey; there is no separate key.
             get { return (!m_InternalConfig.GetBool(HIDTemplate.DNCWindowUseHotKeyKeyTemplate, false)); }
-            set { m_InternalConfig.SetBool(HIDTemplate.DNCWindowUseHotKeyKeyTemplate, !value); }
+            set { m_InternalConfig.SetBool(HIDTemplate.DNCWindowUseHotKeyKeyTemplate, !value); DNCWindowUseHotKeyChanged?.Invoke(this, System.EventArgs.Empty); DNCUseWindowTitleChanged?.Invoke(this, System.EventArgs.Empty); }
         }
 
         public string DNCHotKey
@@ -196,16 +200,20 @@ namespace SecureHIDComponent.Configuration
             set { m_InternalConfig.SetString(HIDTemplate.SelectFolderKeyTemplate, value); }
         }
         // HID > DNC Settings
+        // Raised when WatchFolderEnable is set, so that every binding to it follows (Mono refreshes no other binding on a write).
+        public event System.EventHandler WatchFolderEnableChanged;
         public bool WatchFolderEnable
         {
             get { return m_InternalConfig.GetBool(HIDTemplate.WatchFolderEnableKeyTemplate, false); }
-            set { m_InternalConfig.SetBool(HIDTemplate.WatchFolderEnableKeyTemplate, value); }
+            set { m_InternalConfig.SetBool(HIDTemplate.WatchFolderEnableKeyTemplate, value); WatchFolderEnableChanged?.Invoke(this, System.EventArgs.Empty); }
         }
 
+        // Raised when SelectFolderEnable is set, so that every binding to it follows (Mono refreshes no other binding on a write).
+        public event System.EventHandler SelectFolderEnableChanged;
         public bool SelectFolderEnable
         {
             get { return m_InternalConfig.GetBool(HIDTemplate.SelectFolderEnableKeyTemplate, false); }
-            set { m_InternalConfig.SetBool(HIDTemplate.SelectFolderEnableKeyTemplate, value); }
+            set { m_InternalConfig.SetBool(HIDTemplate.SelectFolderEnableKeyTemplate, value); SelectFolderEnableChanged?.Invoke(this, System.EventArgs.Empty); }
         }
         public string Address
         {

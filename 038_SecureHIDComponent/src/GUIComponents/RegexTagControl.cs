@@ -428,6 +428,12 @@ namespace SecureHIDComponent.GUIComponents
 			this.ItemEnableCheckBox9.DataBindings.Add("Checked",config[index+8],"Enabled",true,DataSourceUpdateMode.OnPropertyChanged);
 			this.ItemEnableCheckBox10.DataBindings.Add("Checked",config[index+9],"Enabled",true,DataSourceUpdateMode.OnPropertyChanged);
 
+			// The Enabled bindings only read: under Mono ShowDialog (the regex test) disables this
+			// window, and a two-way binding would write that False into the entries.
+			foreach (Control control in this.RegexTableLayoutPanel.Controls)
+				foreach (Binding binding in control.DataBindings)
+					if (binding.PropertyName == "Enabled") binding.DataSourceUpdateMode = DataSourceUpdateMode.Never;
+
 			// set the flag to on
 			this.m_SettingsChangeEventEnabledFlag = true;
 		}

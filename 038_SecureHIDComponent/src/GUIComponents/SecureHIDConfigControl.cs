@@ -138,22 +138,24 @@ namespace SecureHIDComponent.GUIComponents
 				((this.MachineURLTextBox)).DataBindings.Add ("Text", m_Config, "Address", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));
 				WatchFolderTextBox.DataBindings.Add ("Text", m_Config, "WatchFolder", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));
 				SelectFolderTextBox.DataBindings.Add ("Text", m_Config, "SelectFolder", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));
-				WatchFolderTextBox.DataBindings.Add ("Enabled", m_Config, "WatchFolderEnable", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));
-				SelectFolderTextBox.DataBindings.Add ("Enabled", m_Config, "SelectFolderEnable", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));
+				// The Enabled bindings only read: under Mono ShowDialog (the regex test) disables this window, and a two-way
+				// binding would write that False into the settings.
+				WatchFolderTextBox.DataBindings.Add ("Enabled", m_Config, "WatchFolderEnable", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.Never)));
+				SelectFolderTextBox.DataBindings.Add ("Enabled", m_Config, "SelectFolderEnable", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.Never)));
 				WatchFolderCheckBox.DataBindings.Add("Checked", m_Config, "WatchFolderEnable", true, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged);
 				SelectFolderCheckBox.DataBindings.Add("Checked", m_Config, "SelectFolderEnable", true, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged);
 
 				((this.HIDWindowHotKeyRadioButton)).DataBindings.Add ("Checked", m_Config, "HIDWindowUseHotKey", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));
 				((this.HIDWindowTitleRadioButton)).DataBindings.Add ("Checked", m_Config, "HIDUseWindowTitle", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));
-				((this.HIDHotKeyTextBox)).DataBindings.Add ("Enabled", m_Config, "HIDWindowUseHotKey", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));
-				((this.HIDWindowTitleTextBox)).DataBindings.Add ("Enabled", m_Config, "HIDUseWindowTitle", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));
+				((this.HIDHotKeyTextBox)).DataBindings.Add ("Enabled", m_Config, "HIDWindowUseHotKey", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.Never)));
+				((this.HIDWindowTitleTextBox)).DataBindings.Add ("Enabled", m_Config, "HIDUseWindowTitle", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.Never)));
 				((this.HIDHotKeyTextBox)).DataBindings.Add ("Text", m_Config, "HIDHotKey", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));
 				((this.HIDWindowTitleTextBox)).DataBindings.Add ("Text", m_Config, "HIDWindowTitle", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));
 				
 				((this.DNCWindowHotKeyRadioButton)).DataBindings.Add ("Checked", m_Config, "DNCWindowUseHotKey", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));
 				((this.DNCWindowTitleRadioButton)).DataBindings.Add ("Checked", m_Config, "DNCUseWindowTitle", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));
-				((this.DNCHotKeyTextBox)).DataBindings.Add ("Enabled", m_Config, "DNCWindowUseHotKey", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));			
-				((this.DNCWindowTitleTextBox)).DataBindings.Add ("Enabled", m_Config, "DNCUseWindowTitle", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));
+				((this.DNCHotKeyTextBox)).DataBindings.Add ("Enabled", m_Config, "DNCWindowUseHotKey", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.Never)));			
+				((this.DNCWindowTitleTextBox)).DataBindings.Add ("Enabled", m_Config, "DNCUseWindowTitle", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.Never)));
 				((this.DNCHotKeyTextBox)).DataBindings.Add ("Text", m_Config, "DNCHotKey", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));
 				((this.DNCWindowTitleTextBox)).DataBindings.Add ("Text", m_Config, "DNCWindowTitle", true, ((System.Windows.Forms.DataSourceUpdateMode)(System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged)));
 
