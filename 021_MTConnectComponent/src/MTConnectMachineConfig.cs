@@ -26,7 +26,9 @@ namespace MTConnectComponent
     {
         private readonly DeviceConfig m_InternalConfig;
 
-        public bool ControllerModeMissingEnabled { get { return m_InternalConfig.GetBool(Keys.ControllerModeMissingEnabled, false); } set { m_InternalConfig.SetBool(Keys.ControllerModeMissingEnabled, value); } }
+        // Raised when ControllerModeMissingEnabled is set, so that every binding to it follows (Mono refreshes no other binding on a write).
+        public event EventHandler ControllerModeMissingEnabledChanged;
+        public bool ControllerModeMissingEnabled { get { return m_InternalConfig.GetBool(Keys.ControllerModeMissingEnabled, false); } set { m_InternalConfig.SetBool(Keys.ControllerModeMissingEnabled, value); ControllerModeMissingEnabledChanged?.Invoke(this, EventArgs.Empty); } }
         public CountersConfig Counters;
         public string Address { get { return m_InternalConfig.GetString(Keys.Address, "127.0.0.1"); } set { m_InternalConfig.SetString(Keys.Address, value); } }
         public string Protocol { get { return m_InternalConfig.GetString(Keys.Protocol, Resources.ProtocolName); } set { m_InternalConfig.SetString(Keys.Protocol, value); } }

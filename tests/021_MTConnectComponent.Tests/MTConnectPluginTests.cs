@@ -179,24 +179,39 @@ namespace MTConnectComponent.Tests
         [Fact]
         public void SetupControlEditsTheSettingsAndSwitchesVersion()
         {
-            DeviceConfig settings = Settings("127.0.0.1:5000", "1.4");
+            DeviceConfig settings = Settings("localhost:" + m_Agent.Port, "1.4");
             var ui = new ConfigControlForm(m_Factory);
             Control control = ui.Control;
             using (ui.Form)
             {
                 Assert.True(ui.Config.LoadConfiguration(settings, true));
-                control.Controls.Find("MachineURLAddressTextBox", true).Single().Text = "agent:7878";
                 var versions = (ComboBox)control.Controls.Find("VersionSelectComboBox", true).Single();
                 Assert.Equal("Version 1.4", versions.SelectedItem);
-                ((TabControl)control.Controls.Find("ConfigTabControl", true).Single()).SelectedTab = (TabPage)control.Controls.Find("MachineStatusTabPage", true).Single();
+                var tabs = (TabControl)control.Controls.Find("ConfigTabControl", true).Single();
+                tabs.SelectedTab = (TabPage)control.Controls.Find("MachineStatusTabPage", true).Single();
                 versions.SelectedItem = "Version 1.2";
-                control.Controls.Find("FeedHoldActive1_2TextBox", true).Single().Text = "HOLD";
+                var missing = (CheckBox)control.Controls.Find("ControllerModeMissingEnabledCheckBox", true).Single();
+                Control hold = control.Controls.Find("FeedHoldActive1_2TextBox", true).Single();
+                missing.Checked = true;
+                Assert.False(hold.Enabled);
+                missing.Checked = false;
+                // The browser disables the window while it is open; cancelled, it leaves the box unticked and the row open.
+                var timer = new System.Windows.Forms.Timer { Interval = 500 };
+                timer.Tick += (s, e) => { timer.Stop(); ((Button)Application.OpenForms.OfType<MTConnectBrowser>().Single().Controls.Find("CancelButton", true).Single()).PerformClick(); };
+                timer.Start();
+                tabs.SelectedTab = (TabPage)control.Controls.Find("MachineConnectionTabPage", true).Single();
+                ((Button)control.Controls.Find("BrowseMachineButton", true).Single()).PerformClick();
+                Assert.True(hold.Enabled);
+                hold.Text = "HOLD";
+                missing.Checked = true;
+                control.Controls.Find("MachineURLAddressTextBox", true).Single().Text = "agent:7878";
                 Assert.True(ui.Config.IsSettingsValid());
             }
             DeviceConfig saved = ui.Saved(settings);
             Assert.Equal("agent:7878", saved.GetString("Address", null));
             Assert.Equal("1.2", saved.GetString("ProtocolVersion", null));
             Assert.Equal("HOLD", saved.GetString("FeedHoldActive", null));
+            Assert.Equal("True", saved.GetString("ControllerModeMissingEnabled", null));
         }
     }
 }
