@@ -48,6 +48,27 @@ namespace PredatorCNCServicePluginsStandard.Tests
             Assert.Equal(3, changes);
         }
 
+        [Fact]
+        public void TickingACommentRowUnlocksItsEditors()
+        {
+            var device = new DeviceConfig();
+            var config = new CommentConfig(ref device);
+            var panel = new CommentsControl();
+            using (var form = new Form())
+            {
+                form.Controls.Add(panel);
+                form.Show();
+                panel.Bind(ref config);
+                ((CheckBox)Descendants(panel).Single(c => c.Name == "CommentEnableCheckBox2")).Checked = true;
+                ((CheckBox)Descendants(panel).Single(c => c.Name == "ProgramNumberEnableCheckBox")).Checked = true;
+                Assert.True(Descendants(panel).Single(c => c.Name == "CommentStartTextBox2").Enabled);
+                Assert.True(Descendants(panel).Single(c => c.Name == "CommentEndTextBox2").Enabled);
+                Assert.True(Descendants(panel).Single(c => c.Name == "ProgramNumberNumericUpDown").Enabled);
+                Assert.False(Descendants(panel).Single(c => c.Name == "CommentStartTextBox1").Enabled);
+            }
+            Assert.True(config.Entries[1].Enabled);
+        }
+
         private static System.Collections.Generic.IEnumerable<Control> Descendants(Control control)
         {
             return control.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Descendants(c)));

@@ -19,7 +19,9 @@ namespace Predator.CNCService.Plugins.Standard_Configurations
             }
         }
 
-        public bool EnabledCommentProgramNumber { get { return GetBool("EnableCommentProgramNumber"); } set { SetBool("EnableCommentProgramNumber", value); } }
+        // Raised when EnabledCommentProgramNumber is set, so that every binding to it follows (Mono refreshes no other binding on a write).
+        public event System.EventHandler EnabledCommentProgramNumberChanged;
+        public bool EnabledCommentProgramNumber { get { return GetBool("EnableCommentProgramNumber"); } set { SetBool("EnableCommentProgramNumber", value); EnabledCommentProgramNumberChanged?.Invoke(this, System.EventArgs.Empty); } }
         public uint CommentProgramNumber { get { return GetUInt("CommentProgramNumber", 0, 9999); } set { SetUInt("CommentProgramNumber", value); } }
     }
 
@@ -33,7 +35,9 @@ namespace Predator.CNCService.Plugins.Standard_Configurations
             m_Index = index;
         }
 
-        public bool Enabled { get { return GetBool("CommentEnable" + m_Index); } set { SetBool("CommentEnable" + m_Index, value); } }
+        // Raised when Enabled is set, so that every binding to it follows (Mono refreshes no other binding on a write).
+        public event System.EventHandler EnabledChanged;
+        public bool Enabled { get { return GetBool("CommentEnable" + m_Index); } set { SetBool("CommentEnable" + m_Index, value); EnabledChanged?.Invoke(this, System.EventArgs.Empty); } }
         public string Start { get { return GetString("CommentStart" + m_Index); } set { SetString("CommentStart" + m_Index, value); } }
         public string End { get { return GetString("CommentEnd" + m_Index); } set { SetString("CommentEnd" + m_Index, value); } }
     }
