@@ -283,14 +283,11 @@ namespace MTConnectComponent.GUIComponents
                 // This sets the inverted state at once, so the control looks right even before the
                 // binding first formats.
                 controlToBind.Enabled = !m_Config.ControllerModeMissingEnabled;
-                // formattingEnabled must be true, or the Format and Parse handlers below are never
-                // raised and Enabled would follow the flag uninverted.
+                // formattingEnabled must be true, or the Format handler below is never raised and
+                // Enabled would follow the flag uninverted.
                 // One-way: only the check box writes ControllerModeMissingEnabled. A dialog that
                 // disables the window (the browser) would otherwise write it through these boxes.
                 Binding ControllerModeMissingEnabledToControlsBinding = new Binding("Enabled", m_Config, "ControllerModeMissingEnabled", true, DataSourceUpdateMode.Never);
-                // Parse would invert the control's Enabled on its way back to the config; with
-                // DataSourceUpdateMode.Never it is not called.
-                ControllerModeMissingEnabledToControlsBinding.Parse +=new ConvertEventHandler(SwitchBool);
                 // Format inverts the config value on its way to the control. A box is enabled only
                 // while ControllerModeMissingEnabled is false.
                 ControllerModeMissingEnabledToControlsBinding.Format +=new ConvertEventHandler(SwitchBool);
