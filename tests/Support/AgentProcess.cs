@@ -39,9 +39,11 @@ namespace TestSupport
             Assert.True(SpinWait.SpinUntil(() => { lock (Output) return Output.Count > 0; }, 10000), "the agent did not start");
         }
 
+        /// <summary>Replaces the data file in one step, so the agent never reads it empty or cut short.</summary>
         public void Write(params string[] data)
         {
-            File.WriteAllLines(m_DataFile, data);
+            File.WriteAllLines(m_DataFile + ".new", data);
+            File.Replace(m_DataFile + ".new", m_DataFile, null);
         }
 
         public void Append(params string[] data)
