@@ -68,6 +68,8 @@ namespace SecureGerberComponent.Tests
                 WaitFor("cycle", "program 4711", "cycle end;paused");
                 agent.Write(Flags("true", "true", "true", "4711"));
                 WaitFor("cycle", "program 4711", "cycle end;paused", "resumed;e-stop");
+                agent.Write(Flags("false", "false", "false", "4711"));
+                WaitFor("cycle", "program 4711", "cycle end;paused", "resumed;e-stop", "e-stop end;");
                 agent.Write(Flags("false", "false", "false", ""));
                 WaitFor("cycle", "program 4711", "cycle end;paused", "resumed;e-stop", "e-stop end;", "program end");
                 Assert.True(m_Run.Terminal.isResponding());
