@@ -54,7 +54,7 @@ namespace CincinnatiLaserComponent
                 return false;
             }
 
-            return true;
+            return LoadNameManager() && LoadNameSpace();
         }
 
         /// <summary>
