@@ -245,7 +245,7 @@ namespace SelleTor
 
                 // Leaving an override must be announced before the new status transition, so the
                 // messages come out in the right order.
-                if (m_StateMachine.StatusState.PreviousState == MachineState.State_Program_Override &&
+                if (m_StateMachine.StatusState.CurrentState == MachineState.State_Program_Override &&
                     machineState != MachineState.State_Program_Override)
                 {
                     var message = m_StateMachine.ProgramOverrideState.ChangeStateToNoLongerOverride();

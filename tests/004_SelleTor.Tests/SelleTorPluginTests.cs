@@ -172,6 +172,18 @@ namespace SelleTor.Tests
         }
 
         [Fact]
+        public void OverrideOfOnePollEndsBeforeTheNextState()
+        {
+            DeviceConfig settings = Settings(m_Device.Serve("brief.xml", "BRACKET.NC", "WARMUP.NC"));
+            new TeldazoMachineConfig(settings).ProgramOverride.Entries[0].End = "warm-up done";
+            ITerminal terminal = Poll(settings, true, 3);
+            m_Device.Serve("brief.xml");
+            m_Run.WaitFor(5);
+            Assert.True(terminal.Disconnect());
+            Assert.Equal(new[] { "warm-up done", "cycle BRACKET.NC" }, m_Run.Messages.Skip(3).Take(2));
+        }
+
+        [Fact]
         public void ConfigControlEditsAndSavesTheSettings()
         {
             DeviceConfig settings = Settings("127.0.0.1/status.xml");
