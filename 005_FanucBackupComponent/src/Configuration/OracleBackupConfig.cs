@@ -27,12 +27,19 @@ namespace FanucBackupComponent.Configuration
                 if (string.IsNullOrWhiteSpace(UserName)) { return string.Empty; }
                 if (string.IsNullOrWhiteSpace(Password)) { return string.Empty; }
 
-                // Values are inserted verbatim; a semicolon or equals sign inside a value would
-                // split or change the resulting key/value pairs.
+                // Values containing separators, quotes or edge whitespace are quoted so they
+                // cannot split or change the resulting key/value pairs.
                 access =
-                    string.Format("Data Source={0};Initial Catalog={1};User ID={2};Password={3}", ServerName, DatabaseName, UserName, Password);
+                    string.Format("Data Source={0};Initial Catalog={1};User ID={2};Password={3}", QuoteValue(ServerName), QuoteValue(DatabaseName), QuoteValue(UserName), QuoteValue(Password));
                 return access;
             }
+        }
+
+        private static string QuoteValue(string value)
+        {
+            if (value.IndexOfAny(new[] { ';', '=', '"', '\'' }) < 0 && value.Trim() == value) { return value; }
+            if (value.IndexOf('"') >= 0 && value.IndexOf('\'') < 0) { return "'" + value + "'"; }
+            return "\"" + value.Replace("\"", "\"\"") + "\"";
         }
 
         public string ServerName
