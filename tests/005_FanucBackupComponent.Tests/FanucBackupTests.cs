@@ -126,6 +126,16 @@ namespace FanucBackupComponent.Tests
         }
 
         [Fact]
+        public void CsvPathTakesEachMacroNumberWhole()
+        {
+            DeviceConfig settings = Settings("CSV");
+            var config = new CSVBackupConfig(ref settings) { SaveLocation = "part-\\MacroValue1-\\MacroValue10.csv" };
+            var backup = new OutputStyles.CSVBackup(ref config);
+            backup.SetMacroReplace(new Dictionary<int, string> { { 1, "A" }, { 10, "B" } });
+            Assert.Equal("part-A-B.csv", backup.Path);
+        }
+
+        [Fact]
         public void CsvAppendAddsABlockPerBackup()
         {
             WriteCnc("1");

@@ -3,6 +3,7 @@ using System;
 using System.Collections.Generic;
 using System.Data;
 using System.Data.Odbc;
+using System.Linq;
 using Predator.Strings;
 
 namespace FanucBackupComponent.OutputStyles
@@ -126,7 +127,7 @@ namespace FanucBackupComponent.OutputStyles
                 }
                 string SqlCommandString = m_SQLCommand;
                 string Value;
-                foreach (var entry in m_MacroReplace)
+                foreach (var entry in m_MacroReplace.OrderByDescending(e => e.Key.ToString().Length))
                 {
                     Value = entry.Value;
                     if (Value == "NaN")

@@ -4,6 +4,7 @@ using Predator.Strings;
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
 using System.Text;
 
 namespace FanucBackupComponent.OutputStyles
@@ -80,7 +81,7 @@ namespace FanucBackupComponent.OutputStyles
         public void SetMacroReplace(Dictionary<int, string> macroReplace)
         {
             m_Path = m_CSVConfig.SaveLocation;
-            foreach (var macroKey in macroReplace)
+            foreach (var macroKey in macroReplace.OrderByDescending(e => e.Key.ToString().Length))
             {
                 // The leading backslash of "\MacroValueN" is removed along with the placeholder.
                 m_Path = m_Path.Replace(
