@@ -57,7 +57,7 @@ namespace FanucBackupComponent.TriggerStyle
         public void ResetTrigger()
         {
             // Invoke our lambda
-            m_ResetLambda();
+            m_ResetLambda?.Invoke();
         }
 
         /// <summary>
