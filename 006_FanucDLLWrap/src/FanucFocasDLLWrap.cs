@@ -777,6 +777,7 @@ namespace FanucDLLWrap
         /// Returns null for a zero handle, a bit index outside 0..7, or any failed read. Without
         /// isSeries15, true means the bit is set.
         /// </summary>
+        [HandleProcessCorruptedStateExceptions]
         public static bool? GetPMCBit(ushort flibHndl, string addressType, ushort address, byte bitIndex, bool isSeries15)
         {
             // A handle of 0 is treated as not connected, and no native call is made.
@@ -861,32 +862,27 @@ namespace FanucDLLWrap
             }
 
             var rawValue = pmcData.cdata;
-            var isSeries15Offset = 0;
-            if (isSeries15)
-            {
-                isSeries15Offset = 1;
-            }
 
             switch(bitIndex)
             {
                 case 0:
-                    // The mask leaves either 0 or the bit's own weight. Without the Series 15
-                    // flag, that value is compared against 0.
-                    return (rawValue & 0x01) != isSeries15Offset;
+                    // The mask leaves either 0 or the bit's own weight, which is compared against 0.
+                    // The Series 15 flag inverts the result.
+                    return ((rawValue & 0x01) != 0) != isSeries15;
                 case 1:
-                    return (rawValue & 0x02) != isSeries15Offset;
+                    return ((rawValue & 0x02) != 0) != isSeries15;
                 case 2:
-                    return (rawValue & 0x04) != isSeries15Offset;
+                    return ((rawValue & 0x04) != 0) != isSeries15;
                 case 3:
-                    return (rawValue & 0x08) != isSeries15Offset;
+                    return ((rawValue & 0x08) != 0) != isSeries15;
                 case 4:
-                    return (rawValue & 0x10) != isSeries15Offset;
+                    return ((rawValue & 0x10) != 0) != isSeries15;
                 case 5:
-                    return (rawValue & 0x20) != isSeries15Offset;
+                    return ((rawValue & 0x20) != 0) != isSeries15;
                 case 6:
-                    return (rawValue & 0x40) != isSeries15Offset;
+                    return ((rawValue & 0x40) != 0) != isSeries15;
                 case 7:
-                    return (rawValue & 0x80) != isSeries15Offset;
+                    return ((rawValue & 0x80) != 0) != isSeries15;
                 default:
                     return null;
             }
