@@ -202,7 +202,7 @@ namespace FanucRobotComponent
 				{
 					status.PortSetupInformationSection = preNode.InnerHtml;
 				}
-				else if (preNode.InnerHtml.Contains("MACRO DEFINIIION::"))
+				else if (preNode.InnerHtml.Contains("MACRO DEFINITION::") || preNode.InnerHtml.Contains("MACRO DEFINIIION::"))
 				{
 					status.MacroSetupInformationSection = preNode.InnerHtml;
 				}
