@@ -157,7 +157,7 @@ namespace Predator.CNCService.Plugins.Standard_GUI
       // checked.
       ProgramNumberNumericUpDown.Enabled = config.EnabledCommentProgramNumber;
       ProgramNumberNumericUpDown.Value = config.CommentProgramNumber;
-      ProgramNumberNumericUpDown.DataBindings.Add("Enabled", config, "EnabledCommentProgramNumber", false, DataSourceUpdateMode.OnPropertyChanged);
+      ProgramNumberNumericUpDown.DataBindings.Add("Enabled", config, "EnabledCommentProgramNumber", false, DataSourceUpdateMode.Never);
       ProgramNumberNumericUpDown.DataBindings.Add("Value", config, "CommentProgramNumber", false, DataSourceUpdateMode.OnPropertyChanged);
 
       // config.Entries must hold at least as many entries as there are rows, ten, or indexing
@@ -172,12 +172,12 @@ namespace Predator.CNCService.Plugins.Standard_GUI
         // start and end.
         m_GridControls[i][1].Enabled = config.Entries[i].Enabled;
         m_GridControls[i][1].Text = config.Entries[i].Start;
-        m_GridControls[i][1].DataBindings.Add("Enabled", config.Entries[i], "Enabled", false, DataSourceUpdateMode.OnPropertyChanged);
+        m_GridControls[i][1].DataBindings.Add("Enabled", config.Entries[i], "Enabled", false, DataSourceUpdateMode.Never);
         m_GridControls[i][1].DataBindings.Add("Text", config.Entries[i], "Start", false, DataSourceUpdateMode.OnPropertyChanged);
 
         m_GridControls[i][2].Enabled = config.Entries[i].Enabled;
         m_GridControls[i][2].Text = config.Entries[i].End;
-        m_GridControls[i][2].DataBindings.Add("Enabled", config.Entries[i], "Enabled", false, DataSourceUpdateMode.OnPropertyChanged);
+        m_GridControls[i][2].DataBindings.Add("Enabled", config.Entries[i], "Enabled", false, DataSourceUpdateMode.Never);
         m_GridControls[i][2].DataBindings.Add("Text", config.Entries[i], "End", false, DataSourceUpdateMode.OnPropertyChanged);
       }
 

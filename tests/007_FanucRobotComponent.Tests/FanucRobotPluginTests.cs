@@ -150,6 +150,21 @@ namespace FanucRobotComponent.Tests
         }
 
         [Fact]
+        public void DisablingTheControlKeepsTheRegistersEnabled()
+        {
+            DeviceConfig settings = Settings();
+            var ui = new ConfigControlForm(m_Factory);
+            using (ui.Form)
+            {
+                Assert.True(ui.Config.LoadConfiguration(settings, false));
+                RegisterControl registers = Descendants(ui.Control).OfType<RegisterControl>().Single();
+                Descendants(ui.Control).OfType<TabControl>().First().SelectedTab = (TabPage)registers.Parent;
+                ui.Control.Enabled = false;
+            }
+            Assert.True(ui.Saved(settings).GetBool("RegisterEnabled1", false));
+        }
+
+        [Fact]
         public void FactoryDescribesThePlugin()
         {
             PluginInformation info = m_Factory.GetProtocolInformation();

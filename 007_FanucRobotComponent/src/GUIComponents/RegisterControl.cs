@@ -197,27 +197,27 @@ namespace FanucRobotComponent.GUIComponents
       // Binding Enabled to the slot's Enabled lets a row's address and output follow its checkbox.
       // The checkbox writes to the slot, and the slot must report the change for these controls to
       // update.
-      RegisterAddress1NumericUpDown.DataBindings.Add("Enabled", config[0], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      RegisterAddress2NumericUpDown.DataBindings.Add("Enabled", config[1], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      RegisterAddress3NumericUpDown.DataBindings.Add("Enabled", config[2], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      RegisterAddress4NumericUpDown.DataBindings.Add("Enabled", config[3], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      RegisterAddress5NumericUpDown.DataBindings.Add("Enabled", config[4], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      RegisterAddress6NumericUpDown.DataBindings.Add("Enabled", config[5], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      RegisterAddress7NumericUpDown.DataBindings.Add("Enabled", config[6], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      RegisterAddress8NumericUpDown.DataBindings.Add("Enabled", config[7], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      RegisterAddress9NumericUpDown.DataBindings.Add("Enabled", config[8], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      RegisterAddress10NumericUpDown.DataBindings.Add("Enabled", config[9], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
+      RegisterAddress1NumericUpDown.DataBindings.Add("Enabled", config[0], "Enabled", true, DataSourceUpdateMode.Never);
+      RegisterAddress2NumericUpDown.DataBindings.Add("Enabled", config[1], "Enabled", true, DataSourceUpdateMode.Never);
+      RegisterAddress3NumericUpDown.DataBindings.Add("Enabled", config[2], "Enabled", true, DataSourceUpdateMode.Never);
+      RegisterAddress4NumericUpDown.DataBindings.Add("Enabled", config[3], "Enabled", true, DataSourceUpdateMode.Never);
+      RegisterAddress5NumericUpDown.DataBindings.Add("Enabled", config[4], "Enabled", true, DataSourceUpdateMode.Never);
+      RegisterAddress6NumericUpDown.DataBindings.Add("Enabled", config[5], "Enabled", true, DataSourceUpdateMode.Never);
+      RegisterAddress7NumericUpDown.DataBindings.Add("Enabled", config[6], "Enabled", true, DataSourceUpdateMode.Never);
+      RegisterAddress8NumericUpDown.DataBindings.Add("Enabled", config[7], "Enabled", true, DataSourceUpdateMode.Never);
+      RegisterAddress9NumericUpDown.DataBindings.Add("Enabled", config[8], "Enabled", true, DataSourceUpdateMode.Never);
+      RegisterAddress10NumericUpDown.DataBindings.Add("Enabled", config[9], "Enabled", true, DataSourceUpdateMode.Never);
 
-      Output1RichTextBox.DataBindings.Add("Enabled", config[0], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      Output2RichTextBox.DataBindings.Add("Enabled", config[1], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      Output3RichTextBox.DataBindings.Add("Enabled", config[2], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      Output4RichTextBox.DataBindings.Add("Enabled", config[3], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      Output5RichTextBox.DataBindings.Add("Enabled", config[4], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      Output6RichTextBox.DataBindings.Add("Enabled", config[5], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      Output7RichTextBox.DataBindings.Add("Enabled", config[6], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      Output8RichTextBox.DataBindings.Add("Enabled", config[7], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      Output9RichTextBox.DataBindings.Add("Enabled", config[8], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
-      Output10RichTextBox.DataBindings.Add("Enabled", config[9], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
+      Output1RichTextBox.DataBindings.Add("Enabled", config[0], "Enabled", true, DataSourceUpdateMode.Never);
+      Output2RichTextBox.DataBindings.Add("Enabled", config[1], "Enabled", true, DataSourceUpdateMode.Never);
+      Output3RichTextBox.DataBindings.Add("Enabled", config[2], "Enabled", true, DataSourceUpdateMode.Never);
+      Output4RichTextBox.DataBindings.Add("Enabled", config[3], "Enabled", true, DataSourceUpdateMode.Never);
+      Output5RichTextBox.DataBindings.Add("Enabled", config[4], "Enabled", true, DataSourceUpdateMode.Never);
+      Output6RichTextBox.DataBindings.Add("Enabled", config[5], "Enabled", true, DataSourceUpdateMode.Never);
+      Output7RichTextBox.DataBindings.Add("Enabled", config[6], "Enabled", true, DataSourceUpdateMode.Never);
+      Output8RichTextBox.DataBindings.Add("Enabled", config[7], "Enabled", true, DataSourceUpdateMode.Never);
+      Output9RichTextBox.DataBindings.Add("Enabled", config[8], "Enabled", true, DataSourceUpdateMode.Never);
+      Output10RichTextBox.DataBindings.Add("Enabled", config[9], "Enabled", true, DataSourceUpdateMode.Never);
     }
   }
 }

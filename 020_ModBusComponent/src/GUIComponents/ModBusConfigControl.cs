@@ -202,7 +202,7 @@ namespace ModBusComponent.GUIComponents
         UnitIDNumericUpDown.DataBindings.Add( "Value", config, "UnitID", true, DataSourceUpdateMode.OnPropertyChanged );
         // The unit id box is enabled only while HasUnitID is true, following the checkbox through
         // this binding.
-        UnitIDNumericUpDown.DataBindings.Add( "Enabled", config, "HasUnitID", true, DataSourceUpdateMode.OnPropertyChanged );
+        UnitIDNumericUpDown.DataBindings.Add( "Enabled", config, "HasUnitID", true, DataSourceUpdateMode.Never );
       }
 
       // This must stay after the clamp above.

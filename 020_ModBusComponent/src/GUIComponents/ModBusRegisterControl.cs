@@ -310,7 +310,7 @@ namespace ModBusComponent.GUIComponents
                 // checkbox. Ticking the box is meant to unlock the row through the data source.
                 control.Enabled = config[index + counter].Enabled;
                 control.Value = config[index + counter].Address;
-                control.DataBindings.Add("Enabled", config[index + counter], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
+                control.DataBindings.Add("Enabled", config[index + counter], "Enabled", true, DataSourceUpdateMode.Never);
                 control.DataBindings.Add("Value", config[index + counter], "Address", true, DataSourceUpdateMode.OnPropertyChanged);
                 ++counter;
             }
@@ -323,7 +323,7 @@ namespace ModBusComponent.GUIComponents
             {
                 control.Enabled = config[index + counter].Enabled;
                 control.SelectedItem = config[index + counter].ReadTypeAsString;
-                control.DataBindings.Add("Enabled", config[index + counter], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
+                control.DataBindings.Add("Enabled", config[index + counter], "Enabled", true, DataSourceUpdateMode.Never);
                 control.DataBindings.Add("SelectedItem", config[index + counter], "ReadTypeAsString", true, DataSourceUpdateMode.OnPropertyChanged);
                 ++counter;
             }
@@ -336,7 +336,7 @@ namespace ModBusComponent.GUIComponents
             {
                 control.Enabled = config[index + counter].Enabled;
                 control.Text = config[index + counter].Start;
-                control.DataBindings.Add("Enabled", config[index + counter], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
+                control.DataBindings.Add("Enabled", config[index + counter], "Enabled", true, DataSourceUpdateMode.Never);
                 // The binding names its data member through m_DefaultStartColumTitle, so the text
                 // "Start" doubles as the bound property name. Changing that constant to retitle
                 // the column also changes which property is bound.
@@ -352,7 +352,7 @@ namespace ModBusComponent.GUIComponents
             {
                 control.Enabled = config[index + counter].Enabled;
                 control.Text = config[index + counter].Start;
-                control.DataBindings.Add("Enabled", config[index + counter], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
+                control.DataBindings.Add("Enabled", config[index + counter], "Enabled", true, DataSourceUpdateMode.Never);
                 // The data member is taken from m_DefaultEndColumTitle, so the text "End" must
                 // also stay a valid property name on the entry.
                 control.DataBindings.Add("Text", config[index + counter], m_DefaultEndColumTitle, true, DataSourceUpdateMode.OnPropertyChanged);

@@ -303,7 +303,7 @@ namespace ModBusComponent.GUIComponents
 				control.Enabled = config[index + i].Enabled;
 				// Value throws if Address is outside the designer range of 0 to 99999.
 				control.Value = config[index + i].Address;
-				control.DataBindings.Add(nameof(NumericUpDown.Enabled), config[index + i], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
+				control.DataBindings.Add(nameof(NumericUpDown.Enabled), config[index + i], "Enabled", true, DataSourceUpdateMode.Never);
 				control.DataBindings.Add(nameof(NumericUpDown.Value), config[index + i], "Address", true, DataSourceUpdateMode.OnPropertyChanged);
 				i++;
 			}
@@ -321,7 +321,7 @@ namespace ModBusComponent.GUIComponents
 			{
 				control.Enabled = config[index + i].Enabled;
 				control.SelectedItem = config[index + i].ReadTypeAsString;
-				control.DataBindings.Add(nameof(ComboBox.Enabled), config[index + i], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
+				control.DataBindings.Add(nameof(ComboBox.Enabled), config[index + i], "Enabled", true, DataSourceUpdateMode.Never);
 				control.DataBindings.Add(nameof(ComboBox.SelectedItem), config[index + i], "ReadTypeAsString", true, DataSourceUpdateMode.OnPropertyChanged);
 				i++;
 			}
@@ -339,7 +339,7 @@ namespace ModBusComponent.GUIComponents
 			{
 				control.Enabled = config[index + i].Enabled;
 				control.Text = config[index + i].Output;
-				control.DataBindings.Add(nameof(Control.Enabled), config[index + i], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
+				control.DataBindings.Add(nameof(Control.Enabled), config[index + i], "Enabled", true, DataSourceUpdateMode.Never);
 				// The data member name comes from m_DefaultOutputColumTitle, whose text "Output"
 				// matches the Output property read above. Changing that title text also changes
 				// which property is bound.
@@ -362,7 +362,7 @@ namespace ModBusComponent.GUIComponents
 				// These controls keep the NumericUpDown default range of 0 to 100, and a Threshold
 				// outside it throws here.
 				control.Value = config[index + i].Threshold;
-				control.DataBindings.Add(nameof(NumericUpDown.Enabled), config[index + i], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
+				control.DataBindings.Add(nameof(NumericUpDown.Enabled), config[index + i], "Enabled", true, DataSourceUpdateMode.Never);
 				control.DataBindings.Add(nameof(NumericUpDown.Value), config[index + i], "Threshold", true, DataSourceUpdateMode.OnPropertyChanged);
 				i++;
 			}

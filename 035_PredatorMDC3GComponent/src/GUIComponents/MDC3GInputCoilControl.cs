@@ -168,7 +168,7 @@ namespace PredatorMDC3GComponent.GUIComponents
                 // follows later changes of that flag through the binding below.
                 highTextBox.Enabled = config.InputCoilConfig[configIndex].Enabled;
                 highTextBox.Text = config.InputCoilConfig[configIndex].Start;
-                highTextBox.DataBindings.Add("Enabled", config.InputCoilConfig[configIndex], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
+                highTextBox.DataBindings.Add("Enabled", config.InputCoilConfig[configIndex], "Enabled", true, DataSourceUpdateMode.Never);
                 // The constant's value doubles as the name of the bound property on each
                 // InputCoilConfig entry, so changing the default column title also changes which
                 // property this box binds to.
@@ -185,7 +185,7 @@ namespace PredatorMDC3GComponent.GUIComponents
                 int configIndex = (int) (index+i);
                 lowTextBox.Enabled = config.InputCoilConfig[configIndex].Enabled;
                 lowTextBox.Text = config.InputCoilConfig[configIndex].Start;
-                lowTextBox.DataBindings.Add("Enabled", config.InputCoilConfig[configIndex], "Enabled", true, DataSourceUpdateMode.OnPropertyChanged);
+                lowTextBox.DataBindings.Add("Enabled", config.InputCoilConfig[configIndex], "Enabled", true, DataSourceUpdateMode.Never);
                 lowTextBox.DataBindings.Add("Text", config.InputCoilConfig[configIndex], m_DefaultEndColumTitle, true, DataSourceUpdateMode.OnPropertyChanged);
                 ++i;
             }
