@@ -194,10 +194,6 @@ namespace JSONComponent
             OnSettingsChanged();
         }
 
-        /// <summary>
-        /// KeyPress is raised before the typed character reaches the text. Keys that produce no
-        /// character, such as Delete, do not raise it.
-        /// </summary>
         private void AnyTextBox_KeyPress(object sender, KeyPressEventArgs e)
         {
             OnSettingsChanged();
@@ -414,7 +410,7 @@ namespace JSONComponent
             this.MachineURLTextBox.Size = new System.Drawing.Size(381, 20);
             this.MachineURLTextBox.TabIndex = 1;
             this.XMLTableLayoutPanel.SetColumnSpan(this.MachineURLTextBox, 3);
-            this.MachineURLTextBox.KeyPress += new System.Windows.Forms.KeyPressEventHandler(this.AnyTextBox_KeyPress);
+            this.MachineURLTextBox.TextChanged += new System.EventHandler(this.AnyTextBox_TextChanged);
             // 
             // JSONPollTimersControl
             // 
