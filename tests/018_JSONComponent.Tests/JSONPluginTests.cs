@@ -119,6 +119,19 @@ namespace JSONComponent.Tests
         }
 
         [Fact]
+        public void ASourceThatNeverAnswersIsAReadError()
+        {
+            var silent = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
+            silent.Start();
+            DeviceConfig settings = Settings("http://127.0.0.1:" + ((System.Net.IPEndPoint)silent.LocalEndpoint).Port + "/machine.json");
+            new JSONConfiguration(ref settings).PollTimers.Timeout = 1;
+            m_Run.Start(m_Factory, settings, true).WaitFor(1, 10000);
+            Assert.True(m_Run.Terminal.Disconnect());
+            silent.Stop();
+            Assert.Equal(new[] { "read error" }, m_Run.Messages);
+        }
+
+        [Fact]
         public void ConfigControlSavesTheAddressAndShowsTwoPagesWithoutEnterprise()
         {
             DeviceConfig settings = Settings("http://127.0.0.1/old.json");

@@ -255,7 +255,7 @@ namespace JSONComponent.JSONVersion
                 }
             }
 
-            // Counts failures other than timeouts; a timeout only moves on to the next try.
+            // Counts failed tries, timeouts included; a timeout moves on to the next try without logging.
             int errorCount = 0;
             for (int i = 0; i < 3; i++)
             {
@@ -286,6 +286,7 @@ namespace JSONComponent.JSONVersion
                     if (ex.Status == WebExceptionStatus.Timeout)
                     {
                         // This is when a request took too long, however they are pretty rare.
+                        errorCount++;
                         continue;
                     }
                     m_ParentTerminal.OnLogError(ex.Message);
