@@ -73,7 +73,7 @@ namespace LanleRio
                 Thread.Sleep(1000);
             }
 
-            if (lorvelioLatheMachine == null)
+            if (lorvelioLatheMachine == null && objMillMachine == null)
             {
                 return false;
             }
@@ -488,6 +488,22 @@ namespace LanleRio
             }
             catch
             {
+                try { if (streamWriter != null) streamWriter.Close(); } catch { }
+                try { if (fileStream2 != null) fileStream2.Close(); } catch { }
+                if (streamReader != null) streamReader.Close();
+                if (fileStream != null) fileStream.Close();
+
+                // The original program is put back from the PRV copy.
+                try
+                {
+                    if (text4 != string.Empty && System.IO.File.Exists(text4))
+                    {
+                        System.IO.File.Copy(text4, text2, true);
+                        System.IO.File.Delete(text4);
+                    }
+                }
+                catch { }
+
                 LogLineFromThread(rm.GetString("String25"));
                 return false;
             }
@@ -1002,7 +1018,10 @@ namespace LanleRio
             // own insertion is suppressed.
             if (flag)
             {
-                textBox.Text += e.KeyChar.ToString();
+                if (!e.Handled)
+                {
+                    textBox.Text += e.KeyChar.ToString();
+                }
                 e.Handled = true;
             }
         }

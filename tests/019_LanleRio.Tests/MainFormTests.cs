@@ -266,6 +266,25 @@ namespace LanleRio.Tests
         }
 
         [Fact]
+        public void G50RewriteThatFailsPutsTheProgramBack()
+        {
+            Open();
+            string previous = Directory.GetCurrentDirectory();
+            Directory.SetCurrentDirectory(work);
+            try
+            {
+                File.WriteAllText("TURNING.MIN", "G50 S4000\nG50 S3000 M03\nM02\n");
+                Assert.False((bool)Call("SetG50", "2500"));
+                Assert.Equal("G50 S4000\nG50 S3000 M03\nM02\n", File.ReadAllText("TURNING.MIN"));
+                Assert.False(File.Exists("TURNING.PRV"));
+            }
+            finally
+            {
+                Directory.SetCurrentDirectory(previous);
+            }
+        }
+
+        [Fact]
         public void G50RewriteOnATwoSpindleLatheFollowsTheSpindleMarkers()
         {
             Open();
