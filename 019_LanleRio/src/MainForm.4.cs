@@ -474,7 +474,7 @@ namespace LanleRio
 
                 else if (leftMainGear1radioButton.Checked == false && rightSubGear1radioButton.Checked == true)
                 {
-                    if (leftRpmCorrect && leftGearsCorrect)
+                    if (leftRpmCorrect && leftGearsCorrect && rightConfigOk)
                     {
                         configOk = true;
                     }
@@ -500,13 +500,32 @@ namespace LanleRio
                             machineMessageLabel.Text = rm.GetString("RPM_error21");
                         }
                     }
+                    else if (Machine == MachineType.lathe2SP)
+                    {
+                        machineMessageLabel.Text = rm.GetString("RPM_error14");
+                    }
+                    else
+                    {
+                        machineMessageLabel.Text = rm.GetString("RPM_error12");
+                    }
                 }
 
                 else if (leftMainGear1radioButton.Checked == true && rightSubGear1radioButton.Checked == false)
                 {
-                    if (rightRpmCorrect && rightGearsCorrect)
+                    if (leftConfigOK && rightRpmCorrect && rightGearsCorrect)
                     {
                         configOk = true;
+                    }
+                    else if (!leftConfigOK)
+                    {
+                        if (Machine == MachineType.lathe2SP)
+                        {
+                            machineMessageLabel.Text = rm.GetString("RPM_error13");
+                        }
+                        else
+                        {
+                            machineMessageLabel.Text = rm.GetString("RPM_error11");
+                        }
                     }
                     else if (!rightGearsCorrect)
                     {
