@@ -127,10 +127,10 @@ namespace LanleRio
             {
                 settings.LeftSpindleSelected = true;
 
-                // Convert.ToInt32 throws on empty or non-numeric text and on values outside Int32.
+                // Empty or non-numeric text and values outside Int32 are left as they are.
                 // When the current maximum exceeds the chosen spindle's limit it is clamped. For
                 // example, 6000 against a limit of 4500 becomes "4500".
-                if (Convert.ToInt32(automaticTestMaxRpmTextBox.Text) > settings.LeftMainSpindleMaxRPM)
+                if (int.TryParse(automaticTestMaxRpmTextBox.Text, out var maxRpm) && maxRpm > settings.LeftMainSpindleMaxRPM)
                 {
                     automaticTestMaxRpmTextBox.Text = settings.LeftMainSpindleMaxRPM.ToString();
                 }
@@ -143,7 +143,7 @@ namespace LanleRio
             {
                 settings.LeftSpindleSelected = false;
 
-                if (Convert.ToInt32(automaticTestMaxRpmTextBox.Text) > settings.RightSubSpindleMaxRPM)
+                if (int.TryParse(automaticTestMaxRpmTextBox.Text, out var maxRpm) && maxRpm > settings.RightSubSpindleMaxRPM)
                 {
                     automaticTestMaxRpmTextBox.Text = settings.RightSubSpindleMaxRPM.ToString();
                 }
@@ -443,11 +443,11 @@ namespace LanleRio
             }
 
             //Process Logfile data collection
-            if (excelFileNameOk && excelPathOk && writeLogFileCheckBox.Checked)
+            if (writeLogFileCheckBox.Checked)
             {
-                // This block runs only when both Excel fields passed. With data collection off,
-                // the log name and path are therefore neither checked nor stored, yet WriteLogFile
-                // is still saved below.
+                // This block runs whenever log file writing is checked, independent of the Excel
+                // fields, so the log name and path are checked and stored before WriteLogFile
+                // is saved below.
                 if (string.IsNullOrEmpty(logFileNameTextBox.Text))
                 {
                     logFileNameTextBox.Focus();
