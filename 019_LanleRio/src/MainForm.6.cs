@@ -239,7 +239,11 @@ namespace LanleRio
 
                 settings.StartSamplingAutomatically = autoStartSamplingCheckBox.Checked;
                 settings.StopSamplingAutomatically = autoStopSamplingCheckBox.Checked;
-                settings.SamplingInterval = Convert.ToDouble(samplingIntervaltextBox.Text);
+                double samplingInterval;
+                if (double.TryParse(samplingIntervaltextBox.Text, out samplingInterval))
+                {
+                    settings.SamplingInterval = samplingInterval;
+                }
 
                 settings.SaveSettings();
             }
@@ -1016,6 +1020,7 @@ namespace LanleRio
                                 manualTestBackCancelButton.Image = Properties.Resources.Media_Back;
                                 manualTestBackCancelButton.Enabled = false;
                             });
+                            ManualTestAction = ManualTestStatus.starting;
                             break;
                         }
                 }
@@ -1051,7 +1056,7 @@ namespace LanleRio
                     break;
                 }
 
-                Thread.Sleep(100);
+                Thread.Sleep(ManualTestAction == ManualTestStatus.collectingData ? (int)settings.SamplingInterval : 100);
             }
 
             // All that follows is done anyway if manualTestMethod() finishes in this moment.

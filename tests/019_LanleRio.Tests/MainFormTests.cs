@@ -505,6 +505,21 @@ namespace LanleRio.Tests
             }
         }
 
+        [Fact]
+        public void ManualTestStartsAgainAfterCancel()
+        {
+            Connect("1500 1000\n");
+            Press("manualTestButton");
+            Press("manualTestStartReadyButton");
+            Chart rpmTime = Get<Chart>("rpmTimeChartControl");
+            Assert.True(Pump(() => rpmTime.Series[0].Points.Count > 3));
+            Press("manualTestBackCancelButton");
+            Pump(() => Get<object>("ManualTestAction").ToString() != "canceled");
+            int canceledAt = rpmTime.Series[0].Points.Count;
+            Press("manualTestStartReadyButton");
+            Assert.True(Pump(() => rpmTime.Series[0].Points.Count > canceledAt + 5));
+        }
+
         private static int Pixel(Axis axis, int size, double value) =>
             Enumerable.Range(0, size).OrderBy(p => Math.Abs(axis.PixelPositionToValue(p) - value)).First();
 
