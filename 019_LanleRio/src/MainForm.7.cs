@@ -260,7 +260,15 @@ namespace LanleRio
                     case LinkStatus.sensorReset:
                         
                             sensorResetSuccesfull = false;
-                            serialPort.WriteLine("C00011M00000V00000E");
+                            try
+                            {
+                                serialPort.WriteLine("C00011M00000V00000E");
+                            }
+                            catch
+                            {
+                                LinkAction = LinkStatus.linkNotWorking;
+                                break;
+                            }
                             System.Threading.Thread.Sleep(300);
 
                             try
@@ -284,6 +292,7 @@ namespace LanleRio
                             if (sensorResetCounter > 20)
                             {
                                 LogLineFromThread(rm.GetString("Error2"));
+                                LinkAction = LinkStatus.connected;
                             }
 
                             sensorResetCounter++;
