@@ -67,7 +67,7 @@ namespace LanleRio
 
                 foreach (Process a in localByName)
                 {
-                    if (a.ProcessName == Path.GetFileNameWithoutExtension(AppDomain.CurrentDomain.FriendlyName))
+                    if (a.ProcessName == Path.GetFileNameWithoutExtension(AppDomain.CurrentDomain.FriendlyName) && a.Id != Process.GetCurrentProcess().Id)
                     {
                         LanleRio.WindowHelper.BringProcessToFront(a);
                         return;
