@@ -395,6 +395,9 @@ namespace ModBusComponent.Device
                     received = ReadInputRegister(address);
                 }
 
+                if (received == null)
+                    return null;
+
                 //Settings are read erroneously. We must avoid reading MSB due "0" inside what we see as a string.
                 byte bh = (byte)(received >> 8);
 
@@ -444,6 +447,9 @@ namespace ModBusComponent.Device
                 {
                     received = ReadInputRegister(address);
                 }
+
+                if (received == null)
+                    return null;
 
                 // Low byte first. For example, 0x4142 adds "BA".
                 byte bl = (byte)(received & 0x00FF);
