@@ -122,9 +122,10 @@ namespace ModBusComponent
                 return;
             }
 
-            // Only the Disconnected state is moved back to Default after a successful connect. A
-            // terminal left in Terminal_Error is not changed here.
-            if (m_StateMachine.Status.CurrentState == MachineState.Terminal_Disconnected)
+            // The Disconnected and Terminal_Error states are moved back to Default after a
+            // successful connect.
+            if (m_StateMachine.Status.CurrentState == MachineState.Terminal_Disconnected ||
+                m_StateMachine.Status.CurrentState == MachineState.Terminal_Error)
             {
                 resultingText = m_StateMachine.Status.ChangeStateTo(MachineState.Default);
                 OnMessageReceived(resultingText);
