@@ -370,7 +370,7 @@ namespace MTConnectComponent.GUIComponents {
             this.MachineStatusTableLayoutPanel.ColumnStyles.Add(new System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 25F));
             this.MachineStatusTableLayoutPanel.Controls.Add(this.SpindleStyleLabel, 2, 1);
             this.MachineStatusTableLayoutPanel.Controls.Add(this.SpindleHandlingStyleComboBox, 4, 1);
-            this.MachineStatusTableLayoutPanel.Controls.Add(this.MTConnectMachineStatusControl, 2, 3);
+            this.MachineStatusTableLayoutPanel.Controls.Add(this.MTConnectMachineStatusControl, 0, 4);
             this.MachineStatusTableLayoutPanel.Controls.Add(this.VersionDynamicPanel, 0, 3);
             this.MachineStatusTableLayoutPanel.Controls.Add(this.MTConnectVersionLabel, 0, 1);
             this.MachineStatusTableLayoutPanel.Controls.Add(this.VersionSelectComboBox, 1, 1);
@@ -497,12 +497,12 @@ namespace MTConnectComponent.GUIComponents {
             this.Version1_1TableLayoutPanel.Controls.Add(this.ManualInterrupted1_1TextBox, 2, 3);
             this.Version1_1TableLayoutPanel.Controls.Add(this.AutoInterrupted1_1TextBox, 1, 3);
             this.Version1_1TableLayoutPanel.Controls.Add(this.Interrupted1_1Label, 0, 3);
-            this.Version1_1TableLayoutPanel.Controls.Add(this.SemiAutoActive1_1TextBox, 5, 2);
+            this.Version1_1TableLayoutPanel.Controls.Add(this.SemiAutoActive1_1TextBox, 4, 2);
             this.Version1_1TableLayoutPanel.Controls.Add(this.MDIActive1_1TextBox, 3, 2);
             this.Version1_1TableLayoutPanel.Controls.Add(this.ManualActive1_1TextBox, 2, 2);
             this.Version1_1TableLayoutPanel.Controls.Add(this.AutoActive1_1TextBox, 1, 2);
             this.Version1_1TableLayoutPanel.Controls.Add(this.Active1_1Label, 0, 2);
-            this.Version1_1TableLayoutPanel.Controls.Add(this.SemiAutoReady1_1TextBox, 5, 1);
+            this.Version1_1TableLayoutPanel.Controls.Add(this.SemiAutoReady1_1TextBox, 4, 1);
             this.Version1_1TableLayoutPanel.Controls.Add(this.MDIReady1_1TextBox, 3, 1);
             this.Version1_1TableLayoutPanel.Controls.Add(this.ManualReady1_1TextBox, 2, 1);
             this.Version1_1TableLayoutPanel.Controls.Add(this.AutoReady1_1TextBox, 1, 1);
