@@ -516,7 +516,7 @@ namespace MTConnectComponent.Versions.Version1_1
             Double tagValue = 0;
             // Text that does not parse as a number is ignored. The threshold machine keeps its
             // last value.
-            if (!Double.TryParse(tagText, out tagValue))
+            if (!Double.TryParse(tagText, System.Globalization.NumberStyles.Float | System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, out tagValue))
             {
                 return;
             }
@@ -534,6 +534,13 @@ namespace MTConnectComponent.Versions.Version1_1
             Tuple<string, bool> processStateValues = ProcessState(path);
             gotoBidirectional = processStateValues.Item2;
             returnString = processStateValues.Item1;
+
+            // The recursion ends because the inner call passes string.Empty, so this branch cannot
+            // fire a second time.
+            if ((!gotoBidirectional) && (path != string.Empty))
+            {
+                return DetermineResponseState(string.Empty);
+            }
 
             // The order of these calls sets the order of lines in the message sent to the
             // terminal.
@@ -554,20 +561,13 @@ namespace MTConnectComponent.Versions.Version1_1
 
             // Resolution order: try the configured path first. If it yields no bidirectional
             // state, run the whole pass again once with an empty path. Only when the empty-path
-            // pass also fails is the machine reported Off. Counter strings from the failed pass
-            // are discarded by the recursive call.
+            // pass also fails is the machine reported Off. No counter is read on the failed pass.
             if ((path != string.Empty) && (m_Config.Path.Trim() != string.Empty))
             {
                 if (gotoBidirectional)
                 {
                     return returnString;
                 }
-            }
-            // The recursion ends because the inner call passes string.Empty, so this branch cannot
-            // fire a second time.
-            if ((!gotoBidirectional) && (path != string.Empty))
-            {
-                return DetermineResponseState(string.Empty);
             }
 
             if (gotoBidirectional)
@@ -599,7 +599,7 @@ namespace MTConnectComponent.Versions.Version1_1
 
                 return string.Empty;
             }
-            operatorID = m_StateMachine.ChangePalletID(m_Parser.GetOperatorID(path));
+            operatorID = m_StateMachine.ChangeOperatorID(m_Parser.GetOperatorID(path));
             if (String.IsNullOrWhiteSpace(operatorID))
             {
                 return string.Empty;
