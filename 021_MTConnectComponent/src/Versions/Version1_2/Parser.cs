@@ -205,10 +205,10 @@ namespace MTConnectComponent.Versions.Version1_2
         {
             if (IsTagValid("ControllerMode", path) || IsTagValid("Mode", path))
             {
-                // Either tag name is accepted. Because the two unavailable checks are joined with
-                // OR, a missing tag reads as empty rather than UNAVAILABLE, so it counts as
-                // available.
-                if (!IsTagUnAvailable("ControllerMode", path) || !IsTagUnAvailable("Mode", path))
+                // Either tag name is accepted. A missing tag reads as empty rather than
+                // UNAVAILABLE, so each tag counts only when it is present and not UNAVAILABLE.
+                if ((IsTagValid("ControllerMode", path) && !IsTagUnAvailable("ControllerMode", path))
+                    || (IsTagValid("Mode", path) && !IsTagUnAvailable("Mode", path)))
                 {
                     return true;
                 }
@@ -547,15 +547,20 @@ namespace MTConnectComponent.Versions.Version1_2
 
         public string GetPalletID(string path = "")
         {
-            // Pallet and operator IDs are read only from Samples, while IsPalletIDValid and
-            // IsOperatorIDValid look in Events. The check can therefore pass while the read
-            // returns an empty string.
-            return GetTagInnerText("PalletId",path, "", "Samples");
+            // Pallet and operator IDs are read from Samples first, then from Events, where
+            // IsPalletIDValid and IsOperatorIDValid look.
+            string palletId = GetTagInnerText("PalletId",path, "", "Samples");
+            if (string.IsNullOrWhiteSpace(palletId))
+                palletId = GetTagInnerText("PalletId", path);
+            return palletId;
         }
 
         public string GetOperatorID(string path = "")
         {
-            return GetTagInnerText("OperatorId",path, "", "Samples");
+            string operatorId = GetTagInnerText("OperatorId",path, "", "Samples");
+            if (string.IsNullOrWhiteSpace(operatorId))
+                operatorId = GetTagInnerText("OperatorId", path);
+            return operatorId;
         }
 
         /// <summary>
