@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_Configurations;
 using Predator.CNCService.Plugins.State_Machines;
@@ -340,7 +341,7 @@ namespace MTConnectComponent.Versions.Version1_2
                 return "";
             }
             double spindleload;
-            if (double.TryParse(newSpindleLoad, out spindleload))
+            if (double.TryParse(newSpindleLoad, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out spindleload))
             {
                 return m_SpindleLoadState.ChangeStateTo(spindleload);
             }
@@ -353,7 +354,7 @@ namespace MTConnectComponent.Versions.Version1_2
                 return "";
             }
             double feedRate;
-            if (double.TryParse(newFeedRate, out feedRate))
+            if (double.TryParse(newFeedRate, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out feedRate))
             {
                 return m_FeedRateState.ChangeStateTo(feedRate);
             }
@@ -367,7 +368,7 @@ namespace MTConnectComponent.Versions.Version1_2
                 return "";
             }
             double spindleSpeed;
-            if (double.TryParse(newSpindleSpeed, out spindleSpeed))
+            if (double.TryParse(newSpindleSpeed, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out spindleSpeed))
             {
                 return m_SpindleState.ChangeStateTo(spindleSpeed);
             }
@@ -411,7 +412,7 @@ namespace MTConnectComponent.Versions.Version1_2
                 return "";
             }
             double overrideNumber; 
-            if(double.TryParse(feedrateOverride, out overrideNumber))
+            if(double.TryParse(feedrateOverride, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out overrideNumber))
             {
                 // The cast truncates toward zero, so 99.7 becomes 99. A value outside the short
                 // range does not map to the same number.
@@ -427,7 +428,7 @@ namespace MTConnectComponent.Versions.Version1_2
                 return "";
             }
             double overrideNumber;
-            if (double.TryParse(spindleOverride, out overrideNumber))
+            if (double.TryParse(spindleOverride, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out overrideNumber))
             {
                 return m_SpindleOverride.ChangeStateTo((short)overrideNumber);
             }
@@ -441,7 +442,7 @@ namespace MTConnectComponent.Versions.Version1_2
                 return "";
             }
             double overrideNumber;
-            if (double.TryParse(rapidOverride, out overrideNumber))
+            if (double.TryParse(rapidOverride, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out overrideNumber))
             {
                 return m_RapidOverride.ChangeStateTo((short)overrideNumber);
             }
