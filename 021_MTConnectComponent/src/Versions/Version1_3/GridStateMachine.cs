@@ -72,6 +72,7 @@ namespace MTConnectComponent.Versions.Version1_3
         /// </summary>
         private void LoadStandardStatus(ref MachineStatusConfig machineConfig, ref ConnectionStatusConfig connectConfig)
         {
+            StateStartResponses[MachineState.Unknown] = string.Empty;
             StateStartResponses[MachineState.Idle] = string.Empty;
             StateStartResponses[MachineState.Running] = string.Empty;
             StateStartResponses[MachineState.NotResponding] = connectConfig.EnableNoResponse ? connectConfig.StartNoResponse : string.Empty;
@@ -81,6 +82,7 @@ namespace MTConnectComponent.Versions.Version1_3
             StateStartResponses[MachineState.AlarmActive] = machineConfig.EnableAlarm ? machineConfig.StartAlarm : string.Empty;
             StateStartResponses[MachineState.Paused] = machineConfig.EnablePaused ? machineConfig.StartPaused : string.Empty;
 
+            StateEndResponses[MachineState.Unknown] = string.Empty;
             StateEndResponses[MachineState.Idle] = string.Empty;
             StateEndResponses[MachineState.Running] = string.Empty;
             StateEndResponses[MachineState.NotResponding] = connectConfig.EnableNoResponse ? connectConfig.EndNoResponse : string.Empty;
