@@ -101,9 +101,9 @@ namespace MTConnectComponent.Versions.Version1_3
 			if (this.IsTagValid("ControllerMode", path) || this.IsTagValid("Mode", path))
 			{
 				// Either tag may be present, because controllers report the mode as ControllerMode
-				// or as Mode. Since a missing tag reads as not UNAVAILABLE, this passes whenever
-				// one of the two tags is absent, even if the present one is UNAVAILABLE.
-				if (!this.IsTagUnAvailable("ControllerMode", path) || !this.IsTagUnAvailable("Mode", path))
+				// or as Mode. Since a missing tag reads as not UNAVAILABLE, each tag counts only
+				// when it is present and not UNAVAILABLE.
+				if ((this.IsTagValid("ControllerMode", path) && !this.IsTagUnAvailable("ControllerMode", path)) || (this.IsTagValid("Mode", path) && !this.IsTagUnAvailable("Mode", path)))
 				{
 					return true;
 				}
@@ -661,17 +661,27 @@ namespace MTConnectComponent.Versions.Version1_3
 		}
 
 		/// <summary>
-		/// Pallet and operator IDs are read from Samples, while IsPalletIDValid and
-		/// IsOperatorIDValid check Events, the default of IsTagValid.
+		/// Pallet and operator IDs are read from Events, which IsPalletIDValid and
+		/// IsOperatorIDValid check, and then from Samples when Events give no text.
 		/// </summary>
 		public string GetPalletID(string path = "")
 		{
-			return this.GetTagInnerText("PalletId", path, "", "Samples");
+			var tagText = this.GetTagInnerText("PalletId", path);
+			if (string.IsNullOrWhiteSpace(tagText))
+			{
+				tagText = this.GetTagInnerText("PalletId", path, "", "Samples");
+			}
+			return tagText;
 		}
 
 		public string GetOperatorID(string path = "")
 		{
-			return this.GetTagInnerText("OperatorId", path, "", "Samples");
+			var tagText = this.GetTagInnerText("OperatorId", path);
+			if (string.IsNullOrWhiteSpace(tagText))
+			{
+				tagText = this.GetTagInnerText("OperatorId", path, "", "Samples");
+			}
+			return tagText;
 		}
 
 		public string GetPowerState(string path = "")
