@@ -453,7 +453,7 @@ namespace MTConnectComponent.Versions.Version1_3
             double tempForDoubleParse = 0.0;
             // Results that cannot be parsed as a number are ignored silently. Only a parsed double
             // reaches the threshold machine.
-            if (double.TryParse(rawXmlResult, out tempForDoubleParse) == false) return;
+            if (double.TryParse(rawXmlResult, System.Globalization.NumberStyles.Float | System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, out tempForDoubleParse) == false) return;
 
             string protocolReceived = m_ThresholdStateMachines[index].ChangeStateTo(tempForDoubleParse);
 
@@ -777,9 +777,7 @@ namespace MTConnectComponent.Versions.Version1_3
                 return string.Empty;
             }
 
-            // The operator ID is passed to ChangePalletID, so it is emitted the same way as a
-            // pallet ID.
-            string protocolReceived = m_StateMachine.ChangePalletID(m_Parser.GetOperatorID(path));
+            string protocolReceived = m_StateMachine.ChangeOperatorID(m_Parser.GetOperatorID(path));
             if (String.IsNullOrWhiteSpace(protocolReceived))
                 return string.Empty;
 
@@ -1044,6 +1042,13 @@ namespace MTConnectComponent.Versions.Version1_3
             controllerModeSuccess = returnedControllerSet.Item2;
             protocolReceived = returnedControllerSet.Item1;
 
+            // We did not find control mode at execution path
+            if (controllerModeSuccess == false && path != string.Empty)
+            {
+                // We check the FallBack path location (no path selected)
+                return DetermineResponseState(string.Empty);
+            }
+
             protocolReceived += ProcessPartID(path);
 
             protocolReceived += ProcessPartCount(path);
@@ -1079,8 +1084,7 @@ namespace MTConnectComponent.Versions.Version1_3
             protocolReceived += ProcessFunctionalMode(path);
 
             // When a configured path resolved a controller mode, its result stands. When it did
-            // not, the whole evaluation is redone with an empty path, and the text built for the
-            // path is discarded.
+            // not, the whole evaluation was redone with an empty path above.
             if (path != string.Empty && m_Config.Path.Trim() != string.Empty) // we are using a path and have requested a predefined path
             {
                 // We use the result of controller mode found and stop evaluating program response
@@ -1091,14 +1095,6 @@ namespace MTConnectComponent.Versions.Version1_3
             }
 
 
-            // OR 
-
-            // We did not find control mode at execution path
-            if (controllerModeSuccess == false && path != string.Empty)
-            {
-                // We check the FallBack path location (no path selected)
-                return DetermineResponseState(string.Empty);
-            }
 
             if (controllerModeSuccess == true)
             {
