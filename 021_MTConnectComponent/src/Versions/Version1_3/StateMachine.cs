@@ -2,6 +2,7 @@ namespace MTConnectComponent.Versions.Version1_3
 {
     using System;
     using System.Collections.Generic;
+    using System.Globalization;
     using Predator.CNCService.Plugins.State_Machines;
     using Predator.CNCService.Plugins.Standard_Configurations;
 
@@ -395,9 +396,9 @@ namespace MTConnectComponent.Versions.Version1_3
             if (newSpindleLoad == "UNAVAILABLE") return string.Empty;
 
             double value;
-            // TryParse uses the current culture, so on a machine whose culture uses a comma
-            // decimal separator, "12.5" may not parse as 12.5.
-            if (double.TryParse(newSpindleLoad, out value))
+            // TryParse uses the invariant culture, so "12.5" parses as 12.5 whatever the culture
+            // of the host machine.
+            if (double.TryParse(newSpindleLoad, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out value))
             {
                 return m_SpindleLoadState.ChangeStateTo(value);
             }
@@ -421,7 +422,7 @@ namespace MTConnectComponent.Versions.Version1_3
             if (newFeedRate == "UNAVAILABLE") return string.Empty;
 
             double value;
-            if (double.TryParse(newFeedRate, out value))
+            if (double.TryParse(newFeedRate, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out value))
             {
                 return m_FeedRateState.ChangeStateTo(value);
             }
@@ -443,7 +444,7 @@ namespace MTConnectComponent.Versions.Version1_3
             if (newSpindleSpeed == "UNAVAILABLE") return string.Empty;
 
             double value;
-            if (double.TryParse(newSpindleSpeed, out value))
+            if (double.TryParse(newSpindleSpeed, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out value))
             {
                 return m_SpindleState.ChangeStateTo(value);
             }
@@ -553,7 +554,7 @@ namespace MTConnectComponent.Versions.Version1_3
             if (feedrateOverride == "UNAVAILABLE") return string.Empty;
 
             double num;
-            if (double.TryParse(feedrateOverride, out num))
+            if (double.TryParse(feedrateOverride, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out num))
             {
                 // The cast to short truncates toward zero, so "99.9" becomes 99. Values outside
                 // the short range do not give a meaningful result.
@@ -577,7 +578,7 @@ namespace MTConnectComponent.Versions.Version1_3
             if (spindleOverride == "UNAVAILABLE") return string.Empty;
 
             double num;
-            if (double.TryParse(spindleOverride, out num))
+            if (double.TryParse(spindleOverride, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out num))
             {
                 // The same truncating cast applies, so a spindle override of "120.7" becomes 120.
                 return m_SpindleOverride.ChangeStateTo((short)num);
@@ -600,7 +601,7 @@ namespace MTConnectComponent.Versions.Version1_3
             if (rapidOverride == "UNAVAILABLE") return string.Empty;
 
             double num;
-            if (double.TryParse(rapidOverride, out num))
+            if (double.TryParse(rapidOverride, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out num))
             {
                 // The same truncating cast applies, so a rapid override of "50.5" becomes 50.
                 return m_RapidOverride.ChangeStateTo((short)num);
