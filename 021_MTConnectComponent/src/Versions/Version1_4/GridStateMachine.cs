@@ -45,6 +45,7 @@ namespace MTConnectComponent.Versions.Version1_4
             // connection status
             this.StateStartResponses[MachineState.Available] = string.Empty;
             this.StateStartResponses[MachineState.PowerMachine] = string.Empty;
+            this.StateStartResponses[MachineState.Unknown] = string.Empty;
             this.StateStartResponses[MachineState.NoResponse] = (connectConfig.EnableNoResponse ? connectConfig.StartNoResponse : string.Empty);
             this.StateStartResponses[MachineState.Unavailable] = (connectConfig.EnableUnavailable ? connectConfig.StartUnavailable : string.Empty);
             this.StateStartResponses[MachineState.ErrorResponse] = (connectConfig.EnableErrorResponse ? connectConfig.StartErrorResponse : string.Empty);
@@ -56,6 +57,7 @@ namespace MTConnectComponent.Versions.Version1_4
             // connection status
             this.StateEndResponses[MachineState.Available] = string.Empty;
             this.StateEndResponses[MachineState.PowerMachine] = string.Empty;
+            this.StateEndResponses[MachineState.Unknown] = string.Empty;
             this.StateEndResponses[MachineState.NoResponse] = (connectConfig.EnableNoResponse ? connectConfig.EndNoResponse : string.Empty);
             this.StateEndResponses[MachineState.Unavailable] = (connectConfig.EnableUnavailable ? connectConfig.EndUnavailable : string.Empty);
             this.StateEndResponses[MachineState.ErrorResponse] = (connectConfig.EnableErrorResponse ? connectConfig.EndErrorResponse : string.Empty);
@@ -230,7 +232,7 @@ namespace MTConnectComponent.Versions.Version1_4
                 return string.Empty;
 
             // A state missing from StateEndResponses throws KeyNotFoundException here; only the
-            // eight states set in LoadStandardStatus are present, so Unknown or any other state
+            // nine states set in LoadStandardStatus are present, so any other state
             // reaching this lookup fails.
             if (this.StateEndResponses[m_PreviousState] != string.Empty)
                 output = string.Format("{0}\r\n", StringHandling.EscapeSequence(this.StateEndResponses[m_PreviousState]));
