@@ -185,12 +185,12 @@ namespace MTConnectComponent.Versions.Version1_4
         }
         /// <summary>
         /// Either tag name counts as present. A tag that is absent reads as not UNAVAILABLE in
-        /// IsTagUnAvailable, so the second test passes whenever one of the names is missing.
+        /// IsTagUnAvailable, so each name is tested for presence and value together.
         /// </summary>
         public bool IsControllerModeValid(string path = "")
         {
-            if (IsTagValid("ControllerMode", path, "Events", "") || IsTagValid("Mode", path, "Events", ""))
-                if (IsTagUnAvailable("ControllerMode", path) == false || IsTagUnAvailable("Mode", path) == false)
+            if ((IsTagValid("ControllerMode", path, "Events", "") && IsTagUnAvailable("ControllerMode", path) == false)
+                || (IsTagValid("Mode", path, "Events", "") && IsTagUnAvailable("Mode", path) == false))
                     return true;
 
             return false;
