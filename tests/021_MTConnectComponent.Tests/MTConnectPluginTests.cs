@@ -140,6 +140,38 @@ namespace MTConnectComponent.Tests
         [InlineData("1.2")]
         [InlineData("1.3")]
         [InlineData("1.4")]
+        public void APathWithoutStateReportsTheDocumentsValues(string version)
+        {
+            DeviceConfig settings = Settings("http://127.0.0.1:" + m_Agent.Port + "/" + m_Agent.Serve(version), version);
+            settings.SetString("Path", "S1");
+            ITerminal terminal = Start(settings);
+            WaitFor("CS", "Spindle: 1200 rpm");
+            Assert.True(terminal.Disconnect());
+        }
+
+        [Theory]
+        [InlineData("1.1")]
+        [InlineData("1.2")]
+        [InlineData("1.3")]
+        public void TheOperatorIdIsReportedAsOperator(string version)
+        {
+            string folder = m_Agent.Serve(version, "<Program ", "<OperatorId dataItemId=\"op\">OP7</OperatorId><Program ");
+            DeviceConfig settings = Settings("http://127.0.0.1:" + m_Agent.Port + "/" + folder, version);
+            settings.SetString("EnableOperatorID", "True");
+            settings.SetString("StartOperatorID", "Operator: \\Value");
+            settings.SetString("EnablePalletID", "True");
+            settings.SetString("StartPalletID", "Pallet: \\Value");
+            ITerminal terminal = Start(settings);
+            WaitFor("CS", "Operator: OP7");
+            Assert.True(terminal.Disconnect());
+            Assert.DoesNotContain("Pallet: OP7", m_Run.Messages);
+        }
+
+        [Theory]
+        [InlineData("1.1")]
+        [InlineData("1.2")]
+        [InlineData("1.3")]
+        [InlineData("1.4")]
         public void NoAgentIsNotResponding(string version)
         {
             ITerminal terminal = Start(Settings("http://127.0.0.1:1/", version));

@@ -452,7 +452,7 @@ namespace MTConnectComponent.Versions.Version1_4
 
 			// A value that does not parse as a number is ignored for this poll, and the threshold
 			// machine keeps its last state.
-			if (!double.TryParse(data, out val))
+			if (!double.TryParse(data, System.Globalization.NumberStyles.Float | System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, out val))
 				return;
 
 			var s_out = m_ThresholdStateMachines[index].ChangeStateTo(val);
@@ -1353,6 +1353,14 @@ namespace MTConnectComponent.Versions.Version1_4
             codeFlag = kvp.Item2;
             msg = kvp.Item1;
 
+            // A path that yields no execution or controller state is retried once with an empty
+            // path. The empty-path call cannot recurse again, so there is at most one retry, and
+            // no counter is read on the first attempt.
+            if (!codeFlag && path != String.Empty)
+            {
+				return DetermineResponseState(String.Empty);
+			}
+
             msg += ProcessPartID(path);
 			msg += ProcessPartCount(path);
             msg += ProcessLineNumber(path);
@@ -1386,7 +1394,7 @@ namespace MTConnectComponent.Versions.Version1_4
 
 			// A non-empty path returns its own result only when the configured path is also
 			// non-blank and the state step produced a real state; otherwise the poll falls through
-			// to the whole-document retry or the unavailable state below.
+			// to the unavailable state below.
 			if (path != String.Empty)
 			{
 				if (m_Config.Path.Trim() != String.Empty)
@@ -1396,14 +1404,6 @@ namespace MTConnectComponent.Versions.Version1_4
 						return msg;
 					}
 				}
-			}
-
-            // A path that yields no execution or controller state is retried once with an empty
-            // path. The empty-path call cannot recurse again, so there is at most one retry, and
-            // the counter text from the first attempt is dropped.
-            if (!codeFlag && path != String.Empty)
-            {
-				return DetermineResponseState(String.Empty);
 			}
 
             if (codeFlag)
