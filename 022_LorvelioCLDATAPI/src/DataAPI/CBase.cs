@@ -1023,13 +1023,13 @@ namespace Lorvelio.CLDATAPI.DataAPI
 						}
 						break;
 					case Enumerations.ValidateLevelEnum.Higher:
-						if (m_enControlType > (Enumerations.ControlTypeEnum)intControlType)
+						if (m_enControlType <= (Enumerations.ControlTypeEnum)intControlType)
 						{
 							blnFailed = true;
 						}
 						break;
 					case Enumerations.ValidateLevelEnum.Lower:
-						if (m_enControlType < (Enumerations.ControlTypeEnum)intControlType)
+						if (m_enControlType >= (Enumerations.ControlTypeEnum)intControlType)
 						{
 							blnFailed = true;
 						}
