@@ -103,11 +103,11 @@ namespace Lorvelio.CLDATAPI.DataAPI
                 Int16 intDataType;
                 if (intDataUnit == (int) DataUnitEnum.unitInch)
                 {
-                    intDataType = (Int16) P300LDataTypeEnum.Common_DATATYPE_MM;
+                    intDataType = (Int16) P300LDataTypeEnum.Common_DATATYPE_INCH;
                 }
                 else
                 {
-                    intDataType = (Int16) P300LDataTypeEnum.Common_DATATYPE_INCH;
+                    intDataType = (Int16) P300LDataTypeEnum.Common_DATATYPE_MM;
                 }
                 // The offset index is cast to Int16 in an unchecked context, so values above 32767
                 // wrap. For example, 40000 becomes -25536. The value is passed as text formatted
@@ -131,6 +131,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
             {
                  // Logging runs on both success and failure, using the same message built at the
                  // start.
+                 m_objP300FCommand.UnLockApi();
                  LogMessage(strMethodName, strMessage, strOldMessage, LoggingLevelEnum.logSet, blnResultFail);
 
                 Monitor.Exit(MonitorObject);
@@ -199,11 +200,11 @@ namespace Lorvelio.CLDATAPI.DataAPI
                 Int16 intDataType;
                 if (intDataUnit == (int) DataUnitEnum.unitInch)
                 {
-                    intDataType = (Int16) P300LDataTypeEnum.Common_DATATYPE_MM;
+                    intDataType = (Int16) P300LDataTypeEnum.Common_DATATYPE_INCH;
                 }
                 else
                 {
-                    intDataType = (Int16) P300LDataTypeEnum.Common_DATATYPE_INCH;
+                    intDataType = (Int16) P300LDataTypeEnum.Common_DATATYPE_MM;
                 }
                 // The offset index is cast to Int16 in an unchecked context and wraps above 32767.
                 // The value is passed as culture-formatted text.
@@ -294,11 +295,11 @@ namespace Lorvelio.CLDATAPI.DataAPI
                 Int16 intDataType;
                 if (intDataUnit == (int) DataUnitEnum.unitInch)
                 {
-                    intDataType = (Int16) P300LDataTypeEnum.Common_DATATYPE_MM;
+                    intDataType = (Int16) P300LDataTypeEnum.Common_DATATYPE_INCH;
                 }
                 else
                 {
-                    intDataType = (Int16) P300LDataTypeEnum.Common_DATATYPE_INCH;
+                    intDataType = (Int16) P300LDataTypeEnum.Common_DATATYPE_MM;
                 }
                 // The offset index is cast to Int16 in an unchecked context and wraps above 32767.
                 // The value is passed as culture-formatted text.
