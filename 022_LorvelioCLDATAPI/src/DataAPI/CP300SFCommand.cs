@@ -18,9 +18,9 @@ namespace Lorvelio.CLDATAPI.DataAPI
 	public class CP300SFCommand : CFCommand
 	{
 		/// <summary>
-		/// The field is static, so every instance shares the most recently created ToolApi object.
+		/// Each instance holds its own ToolApi object, created in the constructor.
 		/// </summary>
-		private static ToolApi m_objP300FCommand;
+		private ToolApi m_objP300FCommand;
 
 		#region Constructors
 
