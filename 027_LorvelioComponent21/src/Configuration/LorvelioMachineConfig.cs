@@ -18,7 +18,9 @@ namespace LorvelioComponent_21.Configuration
         private static readonly List<string> EntriesToSave = new List<string>
         {
             "EDMEnabled",
-            "SpindleHeadSide"
+            "SpindleHeadSide",
+            "MachineKind",
+            "RightOrSingleMachine"
         };
 
         /// <summary>
