@@ -143,7 +143,7 @@ namespace LorvelioComponent_21
             }
 
             // Set only after every API object has been created without an exception. Disconnect
-            // never clears this flag.
+            // clears this flag once the connection is closed.
             m_ConnectedFlag = true;
 
             return true;
@@ -161,6 +161,8 @@ namespace LorvelioComponent_21
                 {
                     m_LorvelioMachineTerminalConnection.Close();
                 }
+
+                m_ConnectedFlag = false;
             }
             catch
             {
@@ -212,6 +214,9 @@ namespace LorvelioComponent_21
                 string alarmMessage = string.Empty;
 
                 alarmMessage = m_LorvelioMachineTerminalConnection.GetCurrentAlarmMessage();
+                if (alarmMessage == null)
+                    return Predator.CNCService.Plugins.State_Machines.MachineState.Uknown;
+
                 alarmMessage = alarmMessage.ToLower().Trim();
                 
                 // An empty message means there is no alarm. Uknown tells GetMachineState to go on
