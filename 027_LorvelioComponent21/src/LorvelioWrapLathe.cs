@@ -109,7 +109,7 @@ namespace LorvelioComponent_21
         }
 
         /// <summary>
-        /// Does not clear the connected flag, so IsConnected still reports true after this call.
+        /// Clears the connected flag when the close succeeds, so IsConnected then reports false.
         /// </summary>
         bool ILorvelioAPI.Disconnect()
         {
@@ -125,6 +125,7 @@ namespace LorvelioComponent_21
                 //returning false to indicate failure
                 return false;
             }
+            m_ConnectedFlag = false;
             return true;
         }
 
