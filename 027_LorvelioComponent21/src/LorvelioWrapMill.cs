@@ -162,8 +162,9 @@ namespace LorvelioComponent_21
                 if (m_LorvelioMachineTerminalConnection != null)
                 {
                     // Only the machine object is closed; the other API objects are left as they
-                    // are, and m_ConnectedFlag is not cleared here.
+                    // are, and m_ConnectedFlag is cleared once the close succeeds.
                     m_LorvelioMachineTerminalConnection.Close();
+                    m_ConnectedFlag = false;
                 }
             }
             catch
@@ -231,6 +232,9 @@ namespace LorvelioComponent_21
             {
                 // attempt to get the current alarm information
                 var alarm = m_LorvelioMachineTerminalConnection.GetCurrentAlarm();
+
+                if (alarm == null || alarm.AlarmMessage == null)
+                    return MachineState.Ready;
 
                 // The message is lower-cased and trimmed before the keyword tests, so "Emergency
                 // Stop" and "EMERGENCY STOP " both match.
