@@ -196,5 +196,21 @@ namespace PelveZo.Tests
             var device = new QualadorDevice(new TableSocket("GGNUMSERIE=Z1 GGPA[3].4=1 GGPA[3].5=0"));
             Assert.Equal(new[] { true, false, false }, new[] { device.GetBitFromPLCAddress(3, 4), device.GetBitFromPLCAddress(3, 5), device.GetBitFromPLCAddress(3, 6) });
         }
+
+        [Fact]
+        public void BridgeWritingMoreThanAPipeHoldsRunsToItsEnd()
+        {
+            // /bin/sh runs the INI file it is given: 200 KB of lines on stdout and on stderr, then it writes <INI>.done.
+            string script = Path.GetTempFileName();
+            File.WriteAllText(script, "yes | head -c 200000; yes | head -c 200000 >&2; touch \"$0.done\"\n");
+            var bridge = new EPS.EPSProcess { EPSExecutablePath = "/bin/sh", ConfigINIPath = script };
+            Assert.True(bridge.Start());
+            for (int i = 0; i < 50 && !File.Exists(script + ".done"); i++) Thread.Sleep(100);
+            bool done = File.Exists(script + ".done");
+            bridge.Stop();
+            File.Delete(script);
+            File.Delete(script + ".done");
+            Assert.True(done);
+        }
     }
 }

@@ -105,6 +105,8 @@ namespace PelveZo.EPS
                 // Closing standard input right after launch gives the bridge end-of-input on
                 // stdin.
                 m_UnderlyingEPSProcess.StandardInput.Close();
+                m_UnderlyingEPSProcess.BeginOutputReadLine();
+                m_UnderlyingEPSProcess.BeginErrorReadLine();
             }
             catch
             {
