@@ -40,8 +40,8 @@ namespace PredatorMDC3GComponent.Configuration
         /// </summary>
         private DeviceConfig m_InternalConfig;
         /// <summary>
-        /// Stays empty in the shown code; it is passed as the first format argument, so the
-        /// templates' {0} receives this empty text and Index is ignored.
+        /// Stays empty in the shown code; it is passed after Index, so the templates' {0}
+        /// receives the index and this text is unused.
         /// </summary>
         private string m_TypeText = string.Empty;
 
@@ -56,11 +56,11 @@ namespace PredatorMDC3GComponent.Configuration
         /// </summary>
         public bool Enabled
         {
-            // Because {0} takes the empty type text, every entry formats to the same key, so all
-            // entries share one enabled value.
+            // Because {0} takes the index, every entry formats to its own key, so each
+            // entry has its own enabled value.
             get
-            { return m_InternalConfig.GetBool(string.Format(MDC3GEntryTemplate.EnabledKeyTemplate, m_TypeText, Index), false); }
-            set { m_InternalConfig.SetBool(string.Format(MDC3GEntryTemplate.EnabledKeyTemplate, m_TypeText, Index), value); }
+            { return m_InternalConfig.GetBool(string.Format(MDC3GEntryTemplate.EnabledKeyTemplate, Index, m_TypeText), false); }
+            set { m_InternalConfig.SetBool(string.Format(MDC3GEntryTemplate.EnabledKeyTemplate, Index, m_TypeText), value); }
         }
 
         /// <summary>
@@ -68,10 +68,10 @@ namespace PredatorMDC3GComponent.Configuration
         /// </summary>
         public string Start
         {
-            // As with Enabled, every entry reads and writes one shared start key, not one per
+            // As with Enabled, every entry reads and writes its own start key, one per
             // index.
-            get { return m_InternalConfig.GetString(string.Format(MDC3GEntryTemplate.StartKeyTemplate, m_TypeText, Index), string.Empty); }
-            set { m_InternalConfig.SetString(string.Format(MDC3GEntryTemplate.StartKeyTemplate, m_TypeText, Index), value); }
+            get { return m_InternalConfig.GetString(string.Format(MDC3GEntryTemplate.StartKeyTemplate, Index, m_TypeText), string.Empty); }
+            set { m_InternalConfig.SetString(string.Format(MDC3GEntryTemplate.StartKeyTemplate, Index, m_TypeText), value); }
         }
 
         /// <summary>
@@ -79,9 +79,9 @@ namespace PredatorMDC3GComponent.Configuration
         /// </summary>
         public string End
         {
-            // As with Start, all entries share a single end key.
-            get { return m_InternalConfig.GetString(string.Format(MDC3GEntryTemplate.EndKeyTemplate, m_TypeText, Index), string.Empty); }
-            set { m_InternalConfig.SetString(string.Format(MDC3GEntryTemplate.EndKeyTemplate, m_TypeText, Index), value); }
+            // As with Start, each entry has its own end key.
+            get { return m_InternalConfig.GetString(string.Format(MDC3GEntryTemplate.EndKeyTemplate, Index, m_TypeText), string.Empty); }
+            set { m_InternalConfig.SetString(string.Format(MDC3GEntryTemplate.EndKeyTemplate, Index, m_TypeText), value); }
         }
 
         /// <summary>
