@@ -51,7 +51,7 @@ namespace SecureGerberComponent.Tests
 
         public void Dispose()
         {
-            // A dropped Device disconnects SecureWrap (shared) when finalized: let that happen before the next test.
+            // A dropped Device that made the latest connection disconnects SecureWrap (shared) when finalized: let that happen before the next test.
             m_Run.Dispose();
             GC.Collect();
             GC.WaitForPendingFinalizers();

@@ -15,6 +15,10 @@ namespace SecureGerberComponent.SecureGerberDevice
 
         private readonly SecureGerberConfiguration m_Config;
 
+        private static int s_NextId;
+        private static int s_ConnectedId;
+        private readonly int m_Id = Interlocked.Increment(ref s_NextId);
+
         #endregion
 
         #region Events
@@ -56,12 +60,15 @@ namespace SecureGerberComponent.SecureGerberDevice
         }
 
         /// <summary>
-        /// The finalizer disconnects too, so a Disconnect call can also run on the finalizer thread
-        /// after the device is dropped.
+        /// The finalizer disconnects too when this device made the latest connection, so a Disconnect
+        /// call can also run on the finalizer thread after the device is dropped.
         /// </summary>
         ~Device()
         {
-            SecureWrap.Disconnect();
+            if (Interlocked.CompareExchange(ref s_ConnectedId, 0, m_Id) == m_Id)
+            {
+                SecureWrap.Disconnect();
+            }
         }
         #endregion
 
@@ -176,6 +183,7 @@ namespace SecureGerberComponent.SecureGerberDevice
             // Connects on the configured address and port without going through the IPParser
             // cleaning done in CreateDevice.
             bool connection = SecureWrap.Connect(m_Config.Address, m_Config.Port);
+            Interlocked.Exchange(ref s_ConnectedId, m_Id);
 
             // This code needs to wait 1 second after the connect to give the Secure Application
             // a chance to change the MachineStatus DataElement to MachineStatus = 20
