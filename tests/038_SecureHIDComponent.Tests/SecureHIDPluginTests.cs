@@ -148,7 +148,9 @@ namespace SecureHIDComponent.Tests
                 List<Control> controls = Descendants(ui.Control).ToList();
                 Assert.Equal("127.0.0.1:8194", controls.Single(c => c.Name == "MachineURLTextBox").Text);
                 Assert.Equal("Operator Input", controls.Single(c => c.Name == "HIDWindowTitleTextBox").Text);
+                int changes = ui.Changes;
                 controls.Single(c => c.Name == "MachineURLTextBox").Text = "127.0.0.1:8200";
+                Assert.True(ui.Changes > changes, "a pasted address is reported");
                 // A chosen radio and a ticked folder unlock their boxes, and the regex test dialog below (over ticked row 1) changes no row.
                 ((RadioButton)controls.Single(c => c.Name == "HIDWindowHotKeyRadioButton")).PerformClick();
                 ((CheckBox)controls.Single(c => c.Name == "WatchFolderCheckBox")).Checked = true;

@@ -189,16 +189,21 @@ namespace SecureHIDComponent.GUIComponents
 
 		#region Event Handlers
 		/// <summary>
-		/// KeyPress is raised before the typed character enters the box, so listeners are notified
-		/// before the bound value holds that character.
+		/// The binding writes the edited value only after this control's own change handlers, so
+		/// the value is written first and listeners read the new one.
 		/// </summary>
-		private void AnyTextBox_KeyPress(object sender, System.Windows.Forms.KeyPressEventArgs e)
+		private void WriteBoundValue(object sender, string property)
 		{
-			OnSettingsChanged();
+			System.Windows.Forms.Control control = sender as System.Windows.Forms.Control;
+			if (control != null && m_EventsFireFlag && control.DataBindings[property] != null)
+			{
+				control.DataBindings[property].WriteValue();
+			}
 		}
 
 		private void AnyTextBox_TextChanged(object sender, System.EventArgs e)
 		{
+			WriteBoundValue(sender, "Text");
 			OnSettingsChanged();
 		}
 
@@ -223,6 +228,7 @@ namespace SecureHIDComponent.GUIComponents
 
 		private void AnyEnableCheckBox_CheckedChanged(object sender, System.EventArgs e)
 		{
+			WriteBoundValue(sender, "Checked");
 			OnSettingsChanged();
 		}
 
@@ -476,7 +482,7 @@ namespace SecureHIDComponent.GUIComponents
 			MachineURLTextBox.Size = new System.Drawing.Size(381, 20);
 			MachineURLTextBox.TabIndex = 1;
 			MachineURLTextBox.TextChanged += new System.EventHandler(MachineURLTextBox_TextChanged);
-			MachineURLTextBox.KeyPress += new System.Windows.Forms.KeyPressEventHandler(AnyTextBox_KeyPress);
+			MachineURLTextBox.TextChanged += new System.EventHandler(AnyTextBox_TextChanged);
 			//
 			//HIDInputGroupBox
 			//
@@ -533,7 +539,7 @@ namespace SecureHIDComponent.GUIComponents
 			HIDHotKeyTextBox.Name = "HIDHotKeyTextBox";
 			HIDHotKeyTextBox.Size = new System.Drawing.Size(375, 20);
 			HIDHotKeyTextBox.TabIndex = 8;
-			HIDHotKeyTextBox.KeyPress += new System.Windows.Forms.KeyPressEventHandler(AnyTextBox_KeyPress);
+			HIDHotKeyTextBox.TextChanged += new System.EventHandler(AnyTextBox_TextChanged);
 			//
 			//HIDWindowTitleRadioButton
 			//
@@ -556,7 +562,7 @@ namespace SecureHIDComponent.GUIComponents
 			HIDWindowTitleTextBox.Name = "HIDWindowTitleTextBox";
 			HIDWindowTitleTextBox.Size = new System.Drawing.Size(375, 20);
 			HIDWindowTitleTextBox.TabIndex = 9;
-			HIDWindowTitleTextBox.KeyPress += new System.Windows.Forms.KeyPressEventHandler(AnyTextBox_KeyPress);
+			HIDWindowTitleTextBox.TextChanged += new System.EventHandler(AnyTextBox_TextChanged);
 			//
 			//DNCInputGroupBox
 			//
@@ -604,6 +610,7 @@ namespace SecureHIDComponent.GUIComponents
 			DNCWindowHotKeyRadioButton.Text = "Hot Key";
 			DNCWindowHotKeyRadioButton.TextAlign = System.Drawing.ContentAlignment.MiddleRight;
 			DNCWindowHotKeyRadioButton.UseVisualStyleBackColor = true;
+			DNCWindowHotKeyRadioButton.CheckedChanged += new System.EventHandler(AnyEnableCheckBox_CheckedChanged);
 			//
 			//DNCHotKeyTextBox
 			//
@@ -612,7 +619,7 @@ namespace SecureHIDComponent.GUIComponents
 			DNCHotKeyTextBox.Name = "DNCHotKeyTextBox";
 			DNCHotKeyTextBox.Size = new System.Drawing.Size(375, 20);
 			DNCHotKeyTextBox.TabIndex = 8;
-			DNCHotKeyTextBox.KeyPress += new System.Windows.Forms.KeyPressEventHandler(AnyTextBox_KeyPress);
+			DNCHotKeyTextBox.TextChanged += new System.EventHandler(AnyTextBox_TextChanged);
 			//
 			//DNCWindowTitleRadioButton
 			//
@@ -626,6 +633,7 @@ namespace SecureHIDComponent.GUIComponents
 			DNCWindowTitleRadioButton.Text = "Window Title";
 			DNCWindowTitleRadioButton.TextAlign = System.Drawing.ContentAlignment.MiddleRight;
 			DNCWindowTitleRadioButton.UseVisualStyleBackColor = true;
+			DNCWindowTitleRadioButton.CheckedChanged += new System.EventHandler(AnyEnableCheckBox_CheckedChanged);
 			//
 			//DNCWindowTitleTextBox
 			//
@@ -634,7 +642,7 @@ namespace SecureHIDComponent.GUIComponents
 			DNCWindowTitleTextBox.Name = "DNCWindowTitleTextBox";
 			DNCWindowTitleTextBox.Size = new System.Drawing.Size(375, 20);
 			DNCWindowTitleTextBox.TabIndex = 9;
-			DNCWindowTitleTextBox.KeyPress += new System.Windows.Forms.KeyPressEventHandler(AnyTextBox_KeyPress);
+			DNCWindowTitleTextBox.TextChanged += new System.EventHandler(AnyTextBox_TextChanged);
 			//
 			//WatchFolderCheckBox
 			//
@@ -648,6 +656,7 @@ namespace SecureHIDComponent.GUIComponents
 			WatchFolderCheckBox.Text = "Watch Folder";
 			WatchFolderCheckBox.TextAlign = System.Drawing.ContentAlignment.MiddleRight;
 			WatchFolderCheckBox.UseVisualStyleBackColor = true;
+			WatchFolderCheckBox.CheckedChanged += new System.EventHandler(AnyEnableCheckBox_CheckedChanged);
 			//
 			//SelectFolderCheckBox
 			//
@@ -661,6 +670,7 @@ namespace SecureHIDComponent.GUIComponents
 			SelectFolderCheckBox.Text = "Select Folder";
 			SelectFolderCheckBox.TextAlign = System.Drawing.ContentAlignment.MiddleRight;
 			SelectFolderCheckBox.UseVisualStyleBackColor = true;
+			SelectFolderCheckBox.CheckedChanged += new System.EventHandler(AnyEnableCheckBox_CheckedChanged);
 			//
 			//WatchFolderTextBox
 			//
@@ -670,7 +680,7 @@ namespace SecureHIDComponent.GUIComponents
 			WatchFolderTextBox.Name = "WatchFolderTextBox";
 			WatchFolderTextBox.Size = new System.Drawing.Size(381, 20);
 			WatchFolderTextBox.TabIndex = 18;
-			WatchFolderTextBox.KeyPress += new System.Windows.Forms.KeyPressEventHandler(AnyTextBox_KeyPress);
+			WatchFolderTextBox.TextChanged += new System.EventHandler(AnyTextBox_TextChanged);
 			//
 			//SelectFolderTextBox
 			//
@@ -680,7 +690,7 @@ namespace SecureHIDComponent.GUIComponents
 			SelectFolderTextBox.Name = "SelectFolderTextBox";
 			SelectFolderTextBox.Size = new System.Drawing.Size(381, 20);
 			SelectFolderTextBox.TabIndex = 19;
-			SelectFolderTextBox.KeyPress += new System.Windows.Forms.KeyPressEventHandler(AnyTextBox_KeyPress);
+			SelectFolderTextBox.TextChanged += new System.EventHandler(AnyTextBox_TextChanged);
 			//
 			//SecureHIDPollTimersControl
 			//
