@@ -19,6 +19,7 @@ namespace SecureSiemensComponent.SecureSiemensDevice
         private UInt32 m_Channel;
         private bool m_AllowOperationRequest;
         private bool m_AllowFeedholdRequest;
+        private static int s_LiveDevices;
 
         public event System.EventHandler<DeviceErrorEventArg> UnderlyingLogError;
         public event System.EventHandler<DeviceErrorEventArg> UnderlyingTraceError;
@@ -42,18 +43,22 @@ namespace SecureSiemensComponent.SecureSiemensDevice
 
         public Device(string ipAddress, UInt32 port)
         {
+            Interlocked.Increment(ref s_LiveDevices);
             m_IPAddress = ipAddress;
             m_Port = port;
             OnLogTrace($"Device created with IP: {ipAddress}, Port: {port}");
         }
 
         /// <summary>
-        /// The finalizer disconnects SecureWrap, which is static, so collecting one Device drops
-        /// the shared connection.
+        /// The finalizer disconnects SecureWrap, which is static, only when the last live Device
+        /// is collected.
         /// </summary>
         ~Device()
         {
-            SecureWrap.Disconnect();
+            if (Interlocked.Decrement(ref s_LiveDevices) == 0)
+            {
+                SecureWrap.Disconnect();
+            }
         }
 
         /// <summary>
