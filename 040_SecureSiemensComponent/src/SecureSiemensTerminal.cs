@@ -652,7 +652,7 @@ namespace SecureSiemensComponent
 
         /// <summary>
         /// Order matters here: the override program name is sent, or cleared when leaving Override,
-        /// before the status change is reported, and PreviousState is read before ChangeStateTo
+        /// before the status change is reported, and CurrentState is read before ChangeStateTo
         /// updates it.
         /// </summary>
         private bool ProcessStatusChange()
@@ -670,7 +670,7 @@ namespace SecureSiemensComponent
             }
 
             // reset program name if no longer an override
-            if (this.m_StateMachine.StatusState.PreviousState == MachineState.Override && machineState != MachineState.Override)
+            if (this.m_StateMachine.StatusState.CurrentState == MachineState.Override && machineState != MachineState.Override)
             {
                 message = this.m_StateMachine.ProgramOverrideState.ChangeStateToNoLongerOverride();
                 OnMessageReceived(message);
@@ -895,6 +895,7 @@ namespace SecureSiemensComponent
 
         private void SetupTagStateMachines(ref TagConfig config)
         {
+            m_TagStateMachines.Clear();
             // Shape State Machine to config
             for (uint i = 0; i < config.Entries.Count; i++)
             {
@@ -909,6 +910,7 @@ namespace SecureSiemensComponent
 
         private void SetupThresholdStateMachines(ref ThresholdTagConfig config)
         {
+            m_ThresholdStateMachines.Clear();
             // Shape State Machine to config
             for (uint i = 0; i < config.Entries.Count; i++)
             {

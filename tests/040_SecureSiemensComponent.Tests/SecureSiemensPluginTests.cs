@@ -14,7 +14,7 @@ namespace SecureSiemensComponent.Tests
 {
     public class SecureSiemensPluginTests : IDisposable
     {
-        // A Device's finalizer disconnects the one static agent link: no device may be collected during the run.
+        // The last Device's finalizer disconnects the one static agent link: no device may be collected during the run.
         private static readonly List<object> s_KeepAlive = new List<object>();
         private readonly IPluginFactory m_Factory = new PluginFactory();
         private readonly TerminalRecorder m_Run = new TerminalRecorder(TerminalRecorder.Trimmed);
@@ -68,6 +68,7 @@ namespace SecureSiemensComponent.Tests
             siemens.ProgramOverride.Entries[0].Enabled = true;
             siemens.ProgramOverride.Entries[0].Name = "WARMUP.MPF";
             siemens.ProgramOverride.Entries[0].Start = "warm-up \\Value";
+            siemens.ProgramOverride.Entries[0].End = "warm-up end;";
             return config;
         }
 
@@ -101,6 +102,10 @@ namespace SecureSiemensComponent.Tests
                 // The override program runs: feed and spindle are no longer read, the threshold moved past its 5 %.
                 agent.Write(Machine(name: "_N_WARMUP_MPF", position: "200", feed: "800"));
                 WaitFor(cutting.Concat(new[] { "warm-up WARMUP.MPF", "cycle end;override", "program WARMUP.MPF", "position 200" }).ToArray());
+                // Leaving it ends the override on the next poll, before the state change.
+                agent.Write(Machine());
+                WaitFor(cutting.Concat(new[] { "warm-up WARMUP.MPF", "cycle end;override", "program WARMUP.MPF", "position 200", "warm-up end;" })
+                    .Concat(cutting.Except(new[] { "parts 42", "tool0 7", "tool10 7" })).ToArray());
                 Assert.True(m_Run.Terminal.isResponding());
             }
         }
