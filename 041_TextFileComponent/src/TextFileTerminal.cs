@@ -243,6 +243,7 @@ namespace TextFileComponent
         private void SetupStateMachines()
         {
             // Tags
+            m_TagStateMachines.Clear();
             foreach (RegexEntryConfig tagConfig in m_Configuration.RegexConfiguration.Entries)
             {
                 // One machine is added for every entry, even a disabled one, so each list position
@@ -261,6 +262,7 @@ namespace TextFileComponent
 
         private void SetupThresholdStateMachines()
         {
+            m_ThresholdStateMachine.Clear();
             foreach (RegexThresholdEntryConfig thresholdConfigEntry in m_Configuration.RegexThresholdConfiguration.Entries)
             {
                 // One machine per entry, in the same order, so ProcessThresholds can index this

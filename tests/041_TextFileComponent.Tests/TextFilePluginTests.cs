@@ -120,6 +120,22 @@ namespace TextFileComponent.Tests
         }
 
         [Fact]
+        public void SettingsLoadedAgainUseTheNewOutput()
+        {
+            string log = Path.Combine(m_Folder, "machine.log");
+            File.WriteAllText(log, "LOAD 40\n");
+            DeviceConfig settings = Settings(log);
+            using (var run = Start(settings, true))
+            {
+                Assert.Equal(new[] { "Load 40" }, WaitFor(run, 1));
+                new TextFileConfig(settings).RegexThresholdConfiguration[0].Output = @"Spindle \Value";
+                Assert.True(run.Terminal.LoadSettings(settings));
+                File.AppendAllText(log, "LOAD 90\n");
+                Assert.Equal(new[] { "Load 40", "Spindle 90" }, WaitFor(run, 2));
+            }
+        }
+
+        [Fact]
         public void RequesterResumesAtItsOffsetAndRereadsARewrittenSource()
         {
             string log = Path.Combine(m_Folder, "machine.log");
