@@ -85,7 +85,7 @@ namespace fenlaDor
                         myCMCProgram.CancelMainProgram();
                         myCMCProgram.SelectMainProgram(prog, "", "", Lorvelio.CMCMDAPI.Enumerations.FileReadModeEnum.STANDARD);
                     }
-                    catch { Console.WriteLine("Unable to set program: " + prog); }
+                    catch { Console.WriteLine("Unable to set program: " + prog); throw new HttpResponseException(new HttpResponseMessage(System.Net.HttpStatusCode.InternalServerError)); }
 
                     return;
                 case "common":
@@ -94,7 +94,7 @@ namespace fenlaDor
                         myCVariables.SetCommonVariableValue(Int32.Parse(variable), value);
 
                     }
-                    catch { Console.WriteLine("Unable to Set Common Variable: " + variable + " to " + value.ToString()); }
+                    catch { Console.WriteLine("Unable to Set Common Variable: " + variable + " to " + value.ToString()); throw new HttpResponseException(new HttpResponseMessage(System.Net.HttpStatusCode.InternalServerError)); }
 
                     return;
                 case "alarm":
