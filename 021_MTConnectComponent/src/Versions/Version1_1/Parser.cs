@@ -222,12 +222,10 @@ namespace MTConnectComponent.Versions.Version1_1
             if (IsTagValid("ControllerMode", path, "Events", "") ||
                 IsTagValid("Mode", path, "Events", ""))
             {
-                // The result is true when either ControllerMode or Mode is not UNAVAILABLE. A
-                // missing tag yields empty text, which is not UNAVAILABLE, so the tag that was not
-                // found satisfies this test by itself. In practice the outer presence check is
-                // what decides.
-                if (!IsTagUnAvailable("ControllerMode", path) ||
-                    !IsTagUnAvailable("Mode", path))
+                // A missing tag yields empty text, which is not UNAVAILABLE, so each tag counts
+                // only when it is present and not UNAVAILABLE.
+                if ((IsTagValid("ControllerMode", path, "Events", "") && !IsTagUnAvailable("ControllerMode", path)) ||
+                    (IsTagValid("Mode", path, "Events", "") && !IsTagUnAvailable("Mode", path)))
                 {
                     return true;
                 }
@@ -836,9 +834,11 @@ namespace MTConnectComponent.Versions.Version1_1
         /// <returns></returns>
         public string GetPalletID(string path = "")
         {
-            // This reads from Samples, but IsPalletIDValid checks Events. A pallet ID reported
-            // only under Events is found valid, yet this returns empty.
-            return GetTagInnerText("PalletId", path, "", "Samples");
+            // This reads from Samples first, then from Events, where IsPalletIDValid looks.
+            string palletID = GetTagInnerText("PalletId", path, "", "Samples");
+            if (String.IsNullOrWhiteSpace(palletID))
+                palletID = GetTagInnerText("PalletId", path);
+            return palletID;
         }
 
         /// <summary>
@@ -848,8 +848,10 @@ namespace MTConnectComponent.Versions.Version1_1
         /// <returns></returns>
         public string GetOperatorID(string path = "")
         {
-            // This reads from Samples, while IsOperatorIDValid checks Events.
-            return GetTagInnerText("OperatorId", path, "", "Samples");
+            string operatorID = GetTagInnerText("OperatorId", path, "", "Samples");
+            if (String.IsNullOrWhiteSpace(operatorID))
+                operatorID = GetTagInnerText("OperatorId", path);
+            return operatorID;
         }
 
         /// <summary>
