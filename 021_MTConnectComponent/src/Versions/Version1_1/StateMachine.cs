@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.State_Machines;
 using Predator.CNCService.Plugins.Standard_Configurations;
@@ -310,7 +311,7 @@ namespace MTConnectComponent.Versions.Version1_1
 			double newSpindleLoadd;
 			// A value that does not parse as a double is dropped silently and returns an empty
 			// string.
-			if(double.TryParse(newSpindleLoad, out newSpindleLoadd))
+			if(double.TryParse(newSpindleLoad, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out newSpindleLoadd))
 				return m_SpindleLoadState.ChangeStateTo(newSpindleLoadd);
 
 			return string.Empty;
@@ -322,7 +323,7 @@ namespace MTConnectComponent.Versions.Version1_1
 				return string.Empty;
 
 			double newFeedRated;
-			if(double.TryParse(newFeedRate, out newFeedRated))
+			if(double.TryParse(newFeedRate, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out newFeedRated))
 				return m_FeedRateState.ChangeStateTo(newFeedRated);
 
 			return string.Empty;
@@ -334,7 +335,7 @@ namespace MTConnectComponent.Versions.Version1_1
 				return string.Empty;
 
 			double newSpindleSpeedd;
-			if(double.TryParse(newSpindleSpeed, out newSpindleSpeedd))
+			if(double.TryParse(newSpindleSpeed, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out newSpindleSpeedd))
 				return m_SpindleState.ChangeStateTo(newSpindleSpeedd);
 
 			return string.Empty;
@@ -371,7 +372,7 @@ namespace MTConnectComponent.Versions.Version1_1
 				return string.Empty;
 
 			double percentage;
-			if(double.TryParse(feedrateOverride, out percentage))
+			if(double.TryParse(feedrateOverride, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out percentage))
 				return m_FeedrateOverride.ChangeStateTo((short)percentage);
 
 			return string.Empty;
@@ -383,7 +384,7 @@ namespace MTConnectComponent.Versions.Version1_1
 				return string.Empty;
 
 			double percentage;
-			if(double.TryParse(spindleOverride, out percentage))
+			if(double.TryParse(spindleOverride, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out percentage))
 				return m_SpindleOverride.ChangeStateTo((short)percentage);
 
 			return string.Empty;
@@ -395,7 +396,7 @@ namespace MTConnectComponent.Versions.Version1_1
 				return string.Empty;
 
 			double percentage;
-			if(double.TryParse(rapidOverride, out percentage))
+			if(double.TryParse(rapidOverride, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out percentage))
 				return m_RapidOverride.ChangeStateTo((short)percentage);
 
 			return string.Empty;

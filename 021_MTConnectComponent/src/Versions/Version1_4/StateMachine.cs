@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_Configurations;
 using Predator.CNCService.Plugins.State_Machines;
@@ -694,10 +695,10 @@ namespace MTConnectComponent.Versions.Version1_4
 
             Double dNewSpindleLoad;
 
-            // Double.TryParse uses the current culture, so the decimal separator depends on the
-            // host's settings. Text that cannot be parsed produces no response, and the machine
-            // state is left as it was.
-            if (Double.TryParse(newSpindleLoad, out dNewSpindleLoad))
+            // Double.TryParse uses the invariant culture, as the agent writes numbers with a dot.
+            // Text that cannot be parsed produces no response, and the machine state is left as
+            // it was.
+            if (Double.TryParse(newSpindleLoad, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out dNewSpindleLoad))
             {
                 return m_SpindleLoadState.ChangeStateTo(dNewSpindleLoad);
             }
@@ -722,7 +723,7 @@ namespace MTConnectComponent.Versions.Version1_4
             Double dNewRate;
 
             // Non-numeric feed-rate text is ignored rather than reported.
-            if (Double.TryParse(newFeedRate, out dNewRate))
+            if (Double.TryParse(newFeedRate, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out dNewRate))
             {
                 return m_FeedRateState.ChangeStateTo(dNewRate);
             }
@@ -747,7 +748,7 @@ namespace MTConnectComponent.Versions.Version1_4
             Double dNewSpindleSpeed;
 
             // Non-numeric spindle speed text is ignored, so the last stored speed is kept.
-            if (Double.TryParse(newSpindleSpeed, out dNewSpindleSpeed))
+            if (Double.TryParse(newSpindleSpeed, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out dNewSpindleSpeed))
             {
                 return m_SpindleState.ChangeStateTo(dNewSpindleSpeed);
             }
@@ -833,7 +834,7 @@ namespace MTConnectComponent.Versions.Version1_4
 
             Double dNewFeedrateOverride;
 
-            if (Double.TryParse(feedrateOverride, out dNewFeedrateOverride))
+            if (Double.TryParse(feedrateOverride, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out dNewFeedrateOverride))
             {
                 // The cast to Int16 truncates toward zero, so 99.9 becomes 99. Values outside the
                 // Int16 range are not checked, and in an unchecked context they wrap.
@@ -859,7 +860,7 @@ namespace MTConnectComponent.Versions.Version1_4
 
             Double dNewSpindleOverride;
 
-            if (Double.TryParse(spindleOverride, out dNewSpindleOverride))
+            if (Double.TryParse(spindleOverride, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out dNewSpindleOverride))
             {
                 // The fraction is truncated before comparison, so 100.4 and 100.0 count as the
                 // same override.
@@ -885,7 +886,7 @@ namespace MTConnectComponent.Versions.Version1_4
 
             Double dNewRapidOverride;
 
-            if (Double.TryParse(rapidOverride, out dNewRapidOverride))
+            if (Double.TryParse(rapidOverride, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out dNewRapidOverride))
             {
                 // The rapid override is truncated to Int16 in the same way as the other overrides.
                 return m_RapidOverride.ChangeStateTo((Int16)dNewRapidOverride);
