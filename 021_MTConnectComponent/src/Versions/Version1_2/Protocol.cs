@@ -472,7 +472,7 @@ namespace MTConnectComponent.Versions.Version1_2
             // Non-numeric node text is ignored without logging, and the threshold machine keeps
             // its last value.
             var valAsDouble = 0.0;
-            if(!double.TryParse(val, out valAsDouble))
+            if(!double.TryParse(val, System.Globalization.NumberStyles.Float | System.Globalization.NumberStyles.AllowThousands, System.Globalization.CultureInfo.InvariantCulture, out valAsDouble))
             {
                 return;
             }
@@ -483,8 +483,8 @@ namespace MTConnectComponent.Versions.Version1_2
         /// <summary>
         /// Gathers the state message and each enabled value message for the given path, in this
         /// fixed order. If no state was determined for a non-empty path, it recurses once with the
-        /// empty path and discards the values it already gathered. If no state is found with either
-        /// path, the machine reports STATE_UNKNOWN.
+        /// empty path before gathering any value. If no state is found with either path, the
+        /// machine reports STATE_UNKNOWN.
         /// </summary>
         private string DetermineResponseState(string path = "")
         {
@@ -495,6 +495,11 @@ namespace MTConnectComponent.Versions.Version1_2
             didChangeState = tuple.Item2;
             response = tuple.Item1;
 
+            if (!didChangeState && path != string.Empty)
+            {
+                // Without a state for the path, everything is read with the empty path instead.
+                return DetermineResponseState();
+            }
 
             response += ProcessPartID(path);
 
@@ -532,13 +537,6 @@ namespace MTConnectComponent.Versions.Version1_2
                     return response;
                 }
             }
-            if (!didChangeState && path != string.Empty)
-            {
-                // The values gathered for the path are dropped, and everything is re-read with the
-                // empty path. The value Change calls made here were already applied to the state
-                // machine.
-                return DetermineResponseState();
-            }
             if (didChangeState)
             {
                 return response;
@@ -563,8 +561,7 @@ namespace MTConnectComponent.Versions.Version1_2
                 return String.Empty;
             }
 
-            // The operator ID is passed to ChangePalletID, so it shares the pallet ID's state.
-            var response = m_StateMachine.ChangePalletID(m_Parser.GetOperatorID(path));
+            var response = m_StateMachine.ChangeOperatorID(m_Parser.GetOperatorID(path));
             if (String.IsNullOrWhiteSpace(response))
             {
                 return string.Empty;
