@@ -75,6 +75,7 @@ namespace ModBusComponent
 
 		private void LoadCoilStateMachines(ref EntryConfig coilConfig)
 		{
+			m_CoilStates.Clear();
 			for (uint i = 0; i < coilConfig.Entries.Count; i++)
 			{
 				HighLowStateMachine m = new HighLowStateMachine ();
@@ -87,6 +88,7 @@ namespace ModBusComponent
 
 		private void LoadInputStateMachines(ref EntryConfig inputConfig)
 		{
+			m_InputStates.Clear();
 			for (uint i = 0; i < inputConfig.Entries.Count; i++)
 			{
 				HighLowStateMachine m = new HighLowStateMachine ();
@@ -99,6 +101,7 @@ namespace ModBusComponent
 
 		private void LoadInputRegisterStateMachines(ref EntryConfig registerConfig)
 		{
+			m_InputRegisterStates.Clear();
 			for (uint i = 0; i < registerConfig.Entries.Count;i++)
 			{
 				// Built with scaling disabled and then switched to ScaleValue afterwards, so every
@@ -112,6 +115,7 @@ namespace ModBusComponent
 
 		private void LoadHoldingRegisterStateMachines(ref EntryConfig registerConfig)
 		{
+			m_HoldingRegisterStates.Clear();
 			for (uint i = 0; i < registerConfig.Entries.Count;i++)
 			{
 				ProgramPartLineStyleStateMachine m = new ProgramPartLineStyleStateMachine (registerConfig [i].Start, registerConfig [i].End, DeltaSupportType.Disabled, ScaledValueSupportType.Disabled);
@@ -123,6 +127,7 @@ namespace ModBusComponent
 
 		private void LoadThresholdInputRegisterStateMachines(ref ThresholdEntryConfig registerConfig)
 		{
+			m_ThresholdInputRegisterStates.Clear();
 			for (uint i = 0; i < registerConfig.Entries.Count;i++)
 			{
 				// Int32.MaxValue is passed as the third limit, so only the configured Threshold
@@ -136,6 +141,7 @@ namespace ModBusComponent
 
 		private void LoadThresholdHoldingRegisterStateMachines(ref ThresholdEntryConfig registerConfig)
 		{
+			m_ThresholdHoldingRegisterStates.Clear();
 			for (uint i = 0; i < registerConfig.Entries.Count;i++)
 			{
 				SpindleFeedStyleStateMachine m = new SpindleFeedStyleStateMachine (registerConfig [i].Output, registerConfig [i].Threshold, Int32.MaxValue, ScaledValueSupportType.Disabled);
@@ -146,8 +152,8 @@ namespace ModBusComponent
 		}
 
 		/// <summary>
-		/// Each Load method appends to its list without clearing it; calling this twice doubles
-		/// every list and breaks the index match with the config entries.
+		/// Each Load method clears its list before filling it, so a second load keeps the index
+		/// match with the config entries.
 		/// </summary>
 		internal void LoadStateMachines(ref ModBusConfig config)
 		{

@@ -107,6 +107,22 @@ inputreg 10 float:DCBA 3.25
         }
 
         [Fact]
+        public void SettingsLoadedAgainKeepPolling()
+        {
+            using (var slave = new ModbusSlave(Seed))
+            {
+                DeviceConfig settings = Settings(slave.Port, m => Set(m.Coils[0], 0, "Coil 0 on"));
+                using (var run = Start(settings))
+                {
+                    run.WaitFor("Coil 0 on", 10000);
+                    Set(new ModBusConfig(ref settings).Coils[0], 0, "Coil A on");
+                    Assert.True(run.Terminal.LoadSettings(settings));
+                    run.WaitFor("Coil A on", 5000);
+                }
+            }
+        }
+
+        [Fact]
         public void UnitIdIsSentWithEachRequest()
         {
             using (var slave = new ModbusSlave(Seed, 0, "--unit 7"))
