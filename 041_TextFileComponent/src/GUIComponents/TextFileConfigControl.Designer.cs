@@ -226,7 +226,7 @@ namespace TextFileComponent.GUIComponents
             this.MachineURLTextBox.TabIndex = 1;
             this.MachineURLTextBox.DoneTyping += new Predator.GUI.PingAddressBox.DoneTypingEventHandler(this.MachineURLTextBox_DoneTyping);
             this.MachineURLTextBox.TextChanged += new System.EventHandler(this.MachineURLTextBox_TextChanged);
-            this.MachineURLTextBox.KeyPress += new System.Windows.Forms.KeyPressEventHandler(this.AnyTextBox_KeyPress);
+            this.MachineURLTextBox.TextChanged += new System.EventHandler(this.AnyTextBox_TextChanged);
             // 
             // ReadFromEndCheckBox
             // 

@@ -142,10 +142,6 @@ namespace TextFileComponent.GUIComponents
             }
         }
 
-        /// <summary>
-        /// For the path box only KeyPress reports a change, because its TextChanged handler does
-        /// not. Text set from code therefore never raises SettingsChanged there.
-        /// </summary>
         private void AnyTextBox_KeyPress(object sender, KeyPressEventArgs e)
         {
             OnSettingsChanged();
