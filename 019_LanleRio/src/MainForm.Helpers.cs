@@ -249,8 +249,8 @@ namespace LanleRio
             // The first three characters are a year offset from 2000, and the remainder is a month
             // number in the current culture. For example, "0203" gives "March 2020". Input shorter
             // than four characters, non-digits, or a month outside 1 to 13 make this throw.
-            int test = 2000 + Convert.ToInt32(dateCode.Substring(0, 3));
-            return DateTimeFormatInfo.CurrentInfo.GetMonthName(Convert.ToInt32(dateCode.Substring(3))) + ' ' + test.ToString();
+            int year = 2000 + Convert.ToInt32(dateCode.Substring(0, 3));
+            return DateTimeFormatInfo.CurrentInfo.GetMonthName(Convert.ToInt32(dateCode.Substring(3))) + ' ' + year.ToString();
         }
 
         // Function displays a messasge in the message box.
@@ -269,9 +269,9 @@ namespace LanleRio
             // "settings". Other repeated messages are logged again.
             if (text != prevLogLine || !text.Contains("settings"))
             {
-                String text2 = "> " + text;
+                String line = "> " + text;
 
-                messageListBox.Items.Add(text2);
+                messageListBox.Items.Add(line);
                 // Selecting and then deselecting the last item scrolls the list to the newest line
                 // without leaving anything selected.
                 messageListBox.SetSelected(messageListBox.Items.Count - 1, true);
@@ -312,9 +312,9 @@ namespace LanleRio
 
                     if (text != prevLogLine || !text.Contains("settings"))
                     {
-                        String text2 = "> " + text;
+                        String line = "> " + text;
 
-                        messageListBox.Items.Add(text2);
+                        messageListBox.Items.Add(line);
                         messageListBox.SetSelected(messageListBox.Items.Count - 1, true);
                         messageListBox.SetSelected(messageListBox.Items.Count - 1, false);
 
@@ -340,14 +340,14 @@ namespace LanleRio
         // Functions changes the speed limit (G50) in the program.
         private bool SetG50(String newSpeed)
         {
-            FileStream fileStream = null;
-            FileStream fileStream2 = null;
+            FileStream previousStream = null;
+            FileStream programStream = null;
             StreamReader streamReader = null;
             StreamWriter streamWriter = null;
-            string text = string.Empty;
-            string text2 = string.Empty;
-            string text3 = string.Empty;
-            string text4 = string.Empty;
+            string line = string.Empty;
+            string programFile = string.Empty;
+            string backupFile = string.Empty;
+            string previousFile = string.Empty;
 
             if (appMode == AppMode.OSPmode)
             {
@@ -358,16 +358,16 @@ namespace LanleRio
                     return false;
                 }
 
-                text2 = GetCurrentProgram();
+                programFile = GetCurrentProgram();
             }
             else
             {
-                text2 = ConfigurationManager.AppSettings["G50ProgramFile"] ?? @"C:\Users\testuser\Desktop\TURNING.MIN";
+                programFile = ConfigurationManager.AppSettings["G50ProgramFile"] ?? @"C:\Users\testuser\Desktop\TURNING.MIN";
             }
 
             // GetCurrentProgram returns an empty string when the API call fails, so a failure and
             // "no active program" both end here with String10.
-            switch (text2)
+            switch (programFile)
             {
                 case "":
                     LogLineFromThread(rm.GetString("String10"));
@@ -376,7 +376,7 @@ namespace LanleRio
                     if (appMode == AppMode.OSPmode)
                     {
                         // Builds NCSS file path.
-                        text2 = System.IO.Path.Combine(defaultProgramPath, GetCurrentProgram());
+                        programFile = System.IO.Path.Combine(defaultProgramPath, GetCurrentProgram());
 
                         // Stops program execution.
                         if (!CancelProgramInExecution())
@@ -390,29 +390,29 @@ namespace LanleRio
 
             try
             {
-                text3 = System.IO.Path.ChangeExtension(text2, "BCK");
-                text4 = System.IO.Path.ChangeExtension(text2, "PRV");
+                backupFile = System.IO.Path.ChangeExtension(programFile, "BCK");
+                previousFile = System.IO.Path.ChangeExtension(programFile, "PRV");
 
-                if (System.IO.File.Exists(text3))
+                if (System.IO.File.Exists(backupFile))
                 {
-                    System.IO.File.Delete(text3);
+                    System.IO.File.Delete(backupFile);
                 }
-                if (System.IO.File.Exists(text4))
+                if (System.IO.File.Exists(previousFile))
                 {
-                    System.IO.File.Delete(text4);
+                    System.IO.File.Delete(previousFile);
                 }
 
                 // BCK and PRV are both copies taken before the original is deleted. File.Copy does
                 // not overwrite, which is why any older copies are removed first. The program is
                 // rewritten by reading PRV and writing a new file under the original name. PRV is
                 // deleted at the end, and BCK stays as the unedited copy.
-                System.IO.File.Copy(text2, text3);
-                System.IO.File.Copy(text2, text4);
-                System.IO.File.Delete(text2);
-                fileStream = new FileStream(text4, FileMode.Open, FileAccess.Read, FileShare.ReadWrite);
-                streamReader = new StreamReader(fileStream);
-                fileStream2 = new FileStream(text2, FileMode.Create, FileAccess.Write, FileShare.ReadWrite);
-                streamWriter = new StreamWriter(fileStream2);
+                System.IO.File.Copy(programFile, backupFile);
+                System.IO.File.Copy(programFile, previousFile);
+                System.IO.File.Delete(programFile);
+                previousStream = new FileStream(previousFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite);
+                streamReader = new StreamReader(previousStream);
+                programStream = new FileStream(programFile, FileMode.Create, FileAccess.Write, FileShare.ReadWrite);
+                streamWriter = new StreamWriter(programStream);
                 bool useLeftSpindle = false;
                 bool useRightSpindle = false;
                 bool writeLine = true;
@@ -435,71 +435,71 @@ namespace LanleRio
                 // Every input line is written out again. writeLine only decides whether a G50 line
                 // may be rewritten. It starts true, so G50 lines before any G140 or G141 marker
                 // are always eligible.
-                while ((text = streamReader.ReadLine()) != null)
+                while ((line = streamReader.ReadLine()) != null)
                 {
-                    if (useLeftSpindle && text.ToUpper().Contains("G141"))
+                    if (useLeftSpindle && line.ToUpper().Contains("G141"))
                     {
                         writeLine = true;
                     }
-                    else if (useLeftSpindle && text.ToUpper().Contains("G140"))
+                    else if (useLeftSpindle && line.ToUpper().Contains("G140"))
                     {
                         writeLine = false;
                     }
 
-                    if (useRightSpindle && text.ToUpper().Contains("G140"))
+                    if (useRightSpindle && line.ToUpper().Contains("G140"))
                     {
                         writeLine = true;
                     }
-                    else if (useRightSpindle && text.ToUpper().Contains("G141"))
+                    else if (useRightSpindle && line.ToUpper().Contains("G141"))
                     {
                         writeLine = false;
                     }
 
                     // Lines containing "(" are skipped, so comment lines, including the "( WAS ...
                     // )" lines written here, are never rewritten a second time.
-                    if (text.ToUpper().Contains("G50") && !text.ToUpper().Contains("(") && writeLine)
+                    if (line.ToUpper().Contains("G50") && !line.ToUpper().Contains("(") && writeLine)
                     {
                         // Everything after the first 'S' must parse as an integer, or Convert
                         // throws and the catch reports String25. For example, with "G50 S4000" and
                         // newSpeed "2500", the output is "( WAS G50 S4000 )" followed by "G50
                         // S2500". A value equal to or below newSpeed is kept as it is.
-                        if ((Convert.ToInt32(text.Substring(text.IndexOf('S') + 1)) > Convert.ToInt32(newSpeed)))
+                        if ((Convert.ToInt32(line.Substring(line.IndexOf('S') + 1)) > Convert.ToInt32(newSpeed)))
                         {
-                            streamWriter.WriteLine("( WAS " + text + " )");
+                            streamWriter.WriteLine("( WAS " + line + " )");
                             streamWriter.WriteLine("G50 S" + newSpeed);
                         }
                         else
                         {
-                            streamWriter.WriteLine(text);
+                            streamWriter.WriteLine(line);
                         }
                     }
                     else
                     {
-                        streamWriter.WriteLine(text);
+                        streamWriter.WriteLine(line);
                     }
                 }
 
                 streamWriter.Flush();
                 streamWriter.Close();
                 streamReader.Close();
-                fileStream.Close();
-                fileStream2.Close();
-                System.IO.File.Delete(text4);
+                previousStream.Close();
+                programStream.Close();
+                System.IO.File.Delete(previousFile);
             }
             catch
             {
                 try { if (streamWriter != null) streamWriter.Close(); } catch { }
-                try { if (fileStream2 != null) fileStream2.Close(); } catch { }
+                try { if (programStream != null) programStream.Close(); } catch { }
                 if (streamReader != null) streamReader.Close();
-                if (fileStream != null) fileStream.Close();
+                if (previousStream != null) previousStream.Close();
 
                 // The original program is put back from the PRV copy.
                 try
                 {
-                    if (text4 != string.Empty && System.IO.File.Exists(text4))
+                    if (previousFile != string.Empty && System.IO.File.Exists(previousFile))
                     {
-                        System.IO.File.Copy(text4, text2, true);
-                        System.IO.File.Delete(text4);
+                        System.IO.File.Copy(previousFile, programFile, true);
+                        System.IO.File.Delete(previousFile);
                     }
                 }
                 catch { }
@@ -509,7 +509,7 @@ namespace LanleRio
             }
 
             // Loads NCSS file into the queue and starts execution.
-            if (!SetProgramForExecution(text2))
+            if (!SetProgramForExecution(programFile))
             {
                 LogLineFromThread(rm.GetString("String26"));
                 return false;
@@ -558,7 +558,7 @@ namespace LanleRio
                 return;
             }
 
-            int num = 0;
+            int lastNumber = 0;
 
             // Only names of the form "<ExcelFileName>-N" with an integer N count, and the next
             // file gets the highest N plus one. For example, with Test-3.xlsx and Test-7.xlsx the
@@ -567,17 +567,17 @@ namespace LanleRio
             {
                 if (Path.GetFileNameWithoutExtension(path).StartsWith(settings.ExcelFileName + "-", StringComparison.Ordinal))
                 {
-                    int num2 = 0;
+                    int number = 0;
 
-                    if (int.TryParse(Path.GetFileNameWithoutExtension(path).Substring(settings.ExcelFileName.Length + 1), out num2) &&
-                        num2 > num)
+                    if (int.TryParse(Path.GetFileNameWithoutExtension(path).Substring(settings.ExcelFileName.Length + 1), out number) &&
+                        number > lastNumber)
                     {
-                        num = num2;
+                        lastNumber = number;
                     }
                 }
             }
 
-            if (CreateExcelFile(this.settings.ExcelFilePath, this.settings.ExcelFileName, num + 1))
+            if (CreateExcelFile(this.settings.ExcelFilePath, this.settings.ExcelFileName, lastNumber + 1))
             {
                 LogLineFromThread(rm.GetString("String45"));
                 LogLineFromThread("File: " + this.settings.ExcelFileName + ".xlsx");
@@ -593,8 +593,8 @@ namespace LanleRio
         private bool CreateGcodeFile(string forceTestFileName)
         {
             List<string> list = new List<string>();
-            bool test_no_1 = true;
-            string text = string.Empty;
+            bool gearPerSpeed = true;
+            string gear = string.Empty;
 
             if (Machine == MachineType.lathe2T1SP || Machine == MachineType.lathe2T2SP || Machine == MachineType.lathe3T2SP)
             {
@@ -619,11 +619,11 @@ namespace LanleRio
             list.Add("( STEP: " + settings.AutomaticTestStepsRPM.ToString() + " )");
             // G50 caps the spindle speed at the test maximum for the whole program.
             list.Add("G50 S" + settings.AutomaticTestMaxRPM.ToString());
-            int num = settings.AutomaticTestMinRPM;
+            int startRpm = settings.AutomaticTestMinRPM;
 
             // If one fixed gear range covers the whole test, from the minimum to the maximum, that
-            // gear is emitted once and test_no_1 becomes false, so no gear changes happen inside
-            // the loop. A spindle with a single gear gets no M4x at all. Otherwise test_no_1 stays
+            // gear is emitted once and gearPerSpeed becomes false, so no gear changes happen inside
+            // the loop. A spindle with a single gear gets no M4x at all. Otherwise gearPerSpeed stays
             // true, and the gear is chosen for each speed with GetGear.
             if (leftSpindleRadioButton.Checked && settings.LeftGearNum != 1)
             {
@@ -631,58 +631,58 @@ namespace LanleRio
                 // count of 4 tries only range 4.
                 if (settings.LeftGearNum < 3)
                 {
-                    if (num >= settings.Gear1leftMinRPM && settings.AutomaticTestMaxRPM <= settings.Gear1leftMaxRPM)
+                    if (startRpm >= settings.Gear1leftMinRPM && settings.AutomaticTestMaxRPM <= settings.Gear1leftMaxRPM)
                     {
                         list.Add("M41");
-                        test_no_1 = false;
+                        gearPerSpeed = false;
                     }
-                    else if (num >= settings.Gear2leftMinRPM && settings.AutomaticTestMaxRPM <= settings.Gear2leftMaxRPM)
+                    else if (startRpm >= settings.Gear2leftMinRPM && settings.AutomaticTestMaxRPM <= settings.Gear2leftMaxRPM)
                     {
                         list.Add("M42");
-                        test_no_1 = false;
+                        gearPerSpeed = false;
                     }
                 }
                 else if (settings.LeftGearNum < 4)
                 {
-                    if (num >= settings.Gear3leftMinRPM && settings.AutomaticTestMaxRPM <= settings.Gear3leftMaxRPM)
+                    if (startRpm >= settings.Gear3leftMinRPM && settings.AutomaticTestMaxRPM <= settings.Gear3leftMaxRPM)
                     {
                         list.Add("M43");
-                        test_no_1 = false;
+                        gearPerSpeed = false;
                     }
                 }
-                else if (settings.LeftGearNum == 4 && num >= settings.Gear4leftMinRPM && settings.AutomaticTestMaxRPM <= settings.Gear4leftMaxRPM)
+                else if (settings.LeftGearNum == 4 && startRpm >= settings.Gear4leftMinRPM && settings.AutomaticTestMaxRPM <= settings.Gear4leftMaxRPM)
                 {
                     list.Add("M44");
-                    test_no_1 = false;
+                    gearPerSpeed = false;
                 }
             }
             else if (!leftSpindleRadioButton.Checked && settings.RightGearNum != 1)
             {
                 if (settings.RightGearNum < 3)
                 {
-                    if (num >= settings.Gear1rightMinRPM && settings.AutomaticTestMaxRPM <= settings.Gear1rightMaxRPM)
+                    if (startRpm >= settings.Gear1rightMinRPM && settings.AutomaticTestMaxRPM <= settings.Gear1rightMaxRPM)
                     {
                         list.Add("M41");
-                        test_no_1 = false;
+                        gearPerSpeed = false;
                     }
-                    else if (num >= settings.Gear2rightMinRPM && settings.AutomaticTestMaxRPM <= settings.Gear2rightMaxRPM)
+                    else if (startRpm >= settings.Gear2rightMinRPM && settings.AutomaticTestMaxRPM <= settings.Gear2rightMaxRPM)
                     {
                         list.Add("M42");
-                        test_no_1 = false;
+                        gearPerSpeed = false;
                     }
                 }
                 else if (settings.RightGearNum < 4)
                 {
-                    if (num >= settings.Gear3rightMinRPM && settings.AutomaticTestMaxRPM <= settings.Gear3rightMaxRPM)
+                    if (startRpm >= settings.Gear3rightMinRPM && settings.AutomaticTestMaxRPM <= settings.Gear3rightMaxRPM)
                     {
                         list.Add("M43");
-                        test_no_1 = false;
+                        gearPerSpeed = false;
                     }
                 }
-                else if (settings.RightGearNum == 4 && num >= settings.Gear4rightMinRPM && settings.AutomaticTestMaxRPM <= settings.Gear4rightMaxRPM)
+                else if (settings.RightGearNum == 4 && startRpm >= settings.Gear4rightMinRPM && settings.AutomaticTestMaxRPM <= settings.Gear4rightMaxRPM)
                 {
                     list.Add("M44");
-                    test_no_1 = false;
+                    gearPerSpeed = false;
                 }
             }
             else if (
@@ -691,42 +691,42 @@ namespace LanleRio
                 !leftSpindleRadioButton.Checked && settings.RightGearNum == 1
                 )
             {
-                test_no_1 = false;
+                gearPerSpeed = false;
             }
 
-            if (test_no_1)
+            if (gearPerSpeed)
             {
                 if (leftSpindleRadioButton.Checked)
                 {
-                    list.Add(text = GetGear(num, "left"));
+                    list.Add(gear = GetGear(startRpm, "left"));
                 }
                 else
                 {
-                    list.Add(text = GetGear(num, "right"));
+                    list.Add(gear = GetGear(startRpm, "right"));
                 }
             }
 
             // G97 sets constant-RPM mode at the minimum speed. Each speed, including this first
             // one, is held for the dwell time.
-            list.Add("G97 S" + num.ToString() + " M03");
+            list.Add("G97 S" + startRpm.ToString() + " M03");
             list.Add("G04 F" + settings.AutomaticTestDwellRPM.ToString() + ".0");
             // The number of steps is rounded up, and the last step is clamped to the maximum
             // below. For example, min 500, max 2000 and step 400 give ceil(3.75) = 4 steps: 900,
             // 1300, 1700 and 2000.
-            int num2 = (int)Math.Ceiling((settings.AutomaticTestMaxRPM - settings.AutomaticTestMinRPM) / (double)settings.AutomaticTestStepsRPM);
+            int steps = (int)Math.Ceiling((settings.AutomaticTestMaxRPM - settings.AutomaticTestMinRPM) / (double)settings.AutomaticTestStepsRPM);
 
-            for (int i = 1; i <= num2; i++)
+            for (int i = 1; i <= steps; i++)
             {
-                int num3 = num + settings.AutomaticTestStepsRPM * i;
+                int rpm = startRpm + settings.AutomaticTestStepsRPM * i;
                 
-                if (num3 > settings.AutomaticTestMaxRPM)
+                if (rpm > settings.AutomaticTestMaxRPM)
                 {
-                    num3 = settings.AutomaticTestMaxRPM;
+                    rpm = settings.AutomaticTestMaxRPM;
                 }
                 
                 string spindle = "right";
 
-                if (test_no_1)
+                if (gearPerSpeed)
                 {
                     if (leftSpindleRadioButton.Checked)
                     {
@@ -735,19 +735,19 @@ namespace LanleRio
                     
                     // A gear change is preceded by M05, so the spindle is stopped first. M03 is
                     // therefore repeated on every speed line in this mode to restart it.
-                    if (GetGear(num3, spindle) != text)
+                    if (GetGear(rpm, spindle) != gear)
                     {
                         list.Add("M05");
-                        list.Add(text = GetGear(num3, spindle));
+                        list.Add(gear = GetGear(rpm, spindle));
                     }
                     
-                    list.Add("S" + num3.ToString() + " M03");
+                    list.Add("S" + rpm.ToString() + " M03");
                 }
                 else
                 {
                     // With a fixed gear the spindle keeps running from the first M03, so only the
                     // new S word is needed.
-                    list.Add("S" + num3.ToString());
+                    list.Add("S" + rpm.ToString());
                 }
                 
                 list.Add("G04 F" + settings.AutomaticTestDwellRPM.ToString() + ".0");
@@ -882,9 +882,9 @@ namespace LanleRio
         private void InputIntegerWithLimit(object sender, KeyPressEventArgs e, string limit)
         {
             TextBox textBox = sender as TextBox;
-            bool flag = false;
-            int num = 0;
-            string text = textBox.Text;
+            bool replaced = false;
+            int selectionIndex = 0;
+            string previousText = textBox.Text;
 
             // Accepted digits are inserted here rather than by the TextBox, so Handled is true in
             // both outcomes.
@@ -898,34 +898,34 @@ namespace LanleRio
                     }
                     else
                     {
-                        num = textBox.Text.LastIndexOf(textBox.SelectedText, StringComparison.Ordinal);
-                        textBox.Text = textBox.Text.Remove(num, textBox.SelectedText.Length);
-                        flag = true;
+                        selectionIndex = textBox.Text.LastIndexOf(textBox.SelectedText, StringComparison.Ordinal);
+                        textBox.Text = textBox.Text.Remove(selectionIndex, textBox.SelectedText.Length);
+                        replaced = true;
                     }
 
                     textBox.SelectionLength = 0;
                 }
 
-                string text2 = string.Empty;
+                string newText = string.Empty;
 
-                if (!flag)
+                if (!replaced)
                 {
-                    text2 = textBox.Text + e.KeyChar.ToString();
+                    newText = textBox.Text + e.KeyChar.ToString();
                 }
                 else
                 {
-                    text2 = textBox.Text.Insert(num, e.KeyChar.ToString());
+                    newText = textBox.Text.Insert(selectionIndex, e.KeyChar.ToString());
                 }
 
                 // A digit is refused if the resulting value would exceed limit. For example, with
                 // a limit of "6000", typing "1" after "600" gives 6001 and is rejected. After a
                 // rejected replacement the original text is restored.
-                if (Convert.ToInt32(text2) > Convert.ToInt32(limit))
+                if (Convert.ToInt32(newText) > Convert.ToInt32(limit))
                 {
-                    if (flag)
+                    if (replaced)
                     {
-                        textBox.Text = text;
-                        textBox.SelectionStart = num + 1;
+                        textBox.Text = previousText;
+                        textBox.SelectionStart = selectionIndex + 1;
                         textBox.SelectionLength = 0;
                     }
 
@@ -933,11 +933,11 @@ namespace LanleRio
                 }
                 else
                 {
-                    textBox.Text = text2;
+                    textBox.Text = newText;
 
-                    if (flag)
+                    if (replaced)
                     {
-                        textBox.SelectionStart = num + 1;
+                        textBox.SelectionStart = selectionIndex + 1;
                         textBox.SelectionLength = 0;
                     }
                     else
@@ -963,8 +963,8 @@ namespace LanleRio
         private void InputDecimalNumberWithPrecision(object sender, KeyPressEventArgs e, int precision)
         {
             TextBox textBox = sender as TextBox;
-            string text = e.KeyChar.ToString();
-            bool flag = false;
+            string keyText = e.KeyChar.ToString();
+            bool replaced = false;
             string numberDecimalSeparator = numberFormatInfo.NumberDecimalSeparator;
 
             if (textBox.SelectedText.Length > 0)
@@ -975,9 +975,9 @@ namespace LanleRio
                 }
                 else
                 {
-                    int num2 = textBox.Text.LastIndexOf(textBox.SelectedText, StringComparison.Ordinal);
-                    textBox.Text = textBox.Text.Remove(num2, textBox.SelectedText.Length);
-                    flag = true;
+                    int selectionIndex = textBox.Text.LastIndexOf(textBox.SelectedText, StringComparison.Ordinal);
+                    textBox.Text = textBox.Text.Remove(selectionIndex, textBox.SelectedText.Length);
+                    replaced = true;
                 }
             }
 
@@ -1003,7 +1003,7 @@ namespace LanleRio
             {
                 e.Handled = false;
             }
-            else if (text.Equals(numberDecimalSeparator))
+            else if (keyText.Equals(numberDecimalSeparator))
             {
                 // A second decimal separator is refused. The separator comes from
                 // numberFormatInfo, not from a fixed '.'.
@@ -1016,7 +1016,7 @@ namespace LanleRio
 
             // After part of the text is replaced, the key is appended at the end and the TextBox's
             // own insertion is suppressed.
-            if (flag)
+            if (replaced)
             {
                 if (!e.Handled)
                 {

@@ -143,8 +143,8 @@ namespace LanleRio
                             // Only the force is multiplied. RPM is just re-rounded to
                             // unitPrecision, and the text box gets RPM rounded down to a whole
                             // number.
-                            double selectedRPMvalue = Math.Round(Convert.ToDouble(this.settings.SelectedRPM), this.unitPrecision);
-                            double selectedForceValue = Math.Round(Convert.ToDouble(this.settings.SelectedForce) * selectedValueScaleFactor, this.unitPrecision);
+                            double selectedRPMvalue = Math.Round(this.settings.SelectedRPM, this.unitPrecision);
+                            double selectedForceValue = Math.Round(this.settings.SelectedForce * selectedValueScaleFactor, this.unitPrecision);
                             this.ForceRpmChartShowCallout(selectedRPMvalue, selectedForceValue);
                             this.settings.SelectedForce = selectedForceValue;
                             this.settings.SelectedRPM = selectedRPMvalue;
@@ -164,8 +164,8 @@ namespace LanleRio
                         // Rescale the callout value if it needs it.
                         if (this.forceTimeCallout.Visible)
                         {
-                            double selectedRPMvalue = Math.Round(Convert.ToDouble(this.settings.SelectedRPM), this.unitPrecision);
-                            double selectedForceValue = Math.Round(Convert.ToDouble(this.settings.SelectedForce) * selectedValueScaleFactor, this.unitPrecision);
+                            double selectedRPMvalue = Math.Round(this.settings.SelectedRPM, this.unitPrecision);
+                            double selectedForceValue = Math.Round(this.settings.SelectedForce * selectedValueScaleFactor, this.unitPrecision);
                             this.ForceTimeChartShowCallout(selectedRPMvalue, selectedForceValue);
                             this.settings.SelectedForce = selectedForceValue;
                             this.settings.SelectedRPM = selectedRPMvalue;

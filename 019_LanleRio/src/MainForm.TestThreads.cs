@@ -905,8 +905,8 @@ namespace LanleRio
 
                                 // Add data to the chart
 
-                                AddDataPointToChart(forceTimeChartControl, Convert.ToDouble(counter * settings.SamplingInterval / 1000), realtimeGripForce);
-                                AddDataPointToChart(rpmTimeChartControl, Convert.ToDouble(counter * settings.SamplingInterval / 1000), realtimeRPM);
+                                AddDataPointToChart(forceTimeChartControl, counter * settings.SamplingInterval / 1000, realtimeGripForce);
+                                AddDataPointToChart(rpmTimeChartControl, counter * settings.SamplingInterval / 1000, realtimeRPM);
                                 manualTestPointsCollectedLabel.Text = counter + " " + rm.GetString("Point_Collected");
                             });
 
@@ -984,13 +984,13 @@ namespace LanleRio
                                 // go back to automatic spacing (0).
                                 if ((int)(forceTimeChartControl.ChartAreas[0].AxisY.Maximum - forceTimeChartControl.ChartAreas[0].AxisY.Minimum) >= 5000)
                                 {
-                                    ((Chart)forceTimeChartControl).ChartAreas[0].AxisY.Interval = 2000;
-                                    ((Chart)forceTimeChartControl).ChartAreas[0].AxisY.IntervalAutoMode = IntervalAutoMode.VariableCount;
+                                    forceTimeChartControl.ChartAreas[0].AxisY.Interval = 2000;
+                                    forceTimeChartControl.ChartAreas[0].AxisY.IntervalAutoMode = IntervalAutoMode.VariableCount;
                                 }
                                 else
                                 {
-                                    ((Chart)forceTimeChartControl).ChartAreas[0].AxisY.Interval = 0;
-                                    ((Chart)forceTimeChartControl).ChartAreas[0].AxisY.IntervalAutoMode = IntervalAutoMode.VariableCount;
+                                    forceTimeChartControl.ChartAreas[0].AxisY.Interval = 0;
+                                    forceTimeChartControl.ChartAreas[0].AxisY.IntervalAutoMode = IntervalAutoMode.VariableCount;
                                 }
 
                                 ManualTestAction = ManualTestStatus.createExcelFile;

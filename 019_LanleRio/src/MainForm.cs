@@ -535,7 +535,7 @@ namespace LanleRio
             // Calculate the averages of X and Y
             int count = points.Count;
             // An empty list throws here, because Average needs at least one element.
-            double conutionF = points.Average(point => point.XValue);
+            double xAverageF = points.Average(point => point.XValue);
             double loadF = points.Average(point => point.YValues[0]);
 
             // Calculate the sum of X^2 and X*Y for each point
@@ -543,10 +543,10 @@ namespace LanleRio
             double xyF = points.Sum(point => point.XValue * point.YValues[0]);
 
             // Calculate the coefficients a and b of the linear regression equation
-            double a = (xyF / count - conutionF * loadF) / (xSquareF / count - conutionF * conutionF);
+            double a = (xyF / count - xAverageF * loadF) / (xSquareF / count - xAverageF * xAverageF);
             // b holds the negated intercept, hence the minus in the fitted line. For (0,1), (1,3),
             // (2,5): a = 2 and b = -1, so y = 2x + 1.
-            double b = a * conutionF - loadF;
+            double b = a * xAverageF - loadF;
 
             // Generate the best-fit data points
             return points.Select(point => new DataPoint(point.XValue, a * point.XValue - b)).ToList();

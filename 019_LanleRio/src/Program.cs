@@ -18,14 +18,14 @@ namespace LanleRio
             Application.EnableVisualStyles();
             Application.SetCompatibleTextRenderingDefault(false);
 
-            bool Nice;
-            // Only one instance runs: Nice is true only when this process newly created, and so
+            bool firstInstance;
+            // Only one instance runs: firstInstance is true only when this process newly created, and so
             // owns, the mutex named after the product.
-            Mutex mu = new Mutex(true, Application.ProductName, out Nice);
+            Mutex mu = new Mutex(true, Application.ProductName, out firstInstance);
             // Mono does not share named mutexes between processes: there a lock on a file named after the
             // product tells a second launch that a copy runs.
             FileStream monoLock = null;
-            if (Nice && Type.GetType("Mono.Runtime") != null)
+            if (firstInstance && Type.GetType("Mono.Runtime") != null)
             {
                 try
                 {
@@ -34,11 +34,11 @@ namespace LanleRio
                 }
                 catch (IOException)
                 {
-                    Nice = false;
+                    firstInstance = false;
                 }
             }
 
-            if (Nice)
+            if (firstInstance)
             {
                 try
                 {
