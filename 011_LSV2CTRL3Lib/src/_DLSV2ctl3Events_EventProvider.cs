@@ -35,7 +35,7 @@ namespace LSV2CTRL_3Lib
             // If the lookup fails, the error propagates before either field is set, so both stay
             // null and a later add retries the lookup.
             m_ConnectionPointContainer.FindConnectionPoint(ref CPGuid, out tmpConnectionPoint);
-            m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint)tmpConnectionPoint;
+            m_ConnectionPoint = tmpConnectionPoint;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
