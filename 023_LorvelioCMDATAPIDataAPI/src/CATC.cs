@@ -19,13 +19,10 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		/// </summary>
 		private void CheckConversionToolNumber(int intToolNo, string strSource)
 		{
-			int num = intToolNo;
-			string str;
-			if (num <= 0)
+			if (intToolNo <= 0)
 			{
-				int num2 = intToolNo;
-				str = string.Format("Invalid tool number - {0}", num2.ToString());
-				this.ThrowAE(strSource, str);
+				string strErrorMessage = string.Format("Invalid tool number - {0}", intToolNo.ToString());
+				this.ThrowAE(strSource, strErrorMessage);
 			}
 		}
 	}

@@ -21,26 +21,24 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		public void SetDataUnit(DataUnitEnum enDataUnit)
 		{
 			Monitor.Enter(this.MonitorObject);
-			bool flag = false;
-			string text = "";
-			string text2 = text;
-			string text3 = text;
+			bool blnException = false;
+			string strParam = "";
+			string strFullMethodName = "";
 			string strSource = "SetDataUnit";
 			checked
 			{
 				try
 				{
-					text2 = text2 + "(" + string.Format("enDataUnit {0}", Enum.GetName(typeof(DataUnitEnum), enDataUnit));
-					text2 += ")";
-					DataUnitEnum dataUnitEnum = enDataUnit;
-					if (dataUnitEnum != DataUnitEnum.Unit_mm)
+					strParam = strParam + "(" + string.Format("enDataUnit {0}", Enum.GetName(typeof(DataUnitEnum), enDataUnit));
+					strParam += ")";
+					if (enDataUnit != DataUnitEnum.Unit_mm)
 					{
-						if (dataUnitEnum != DataUnitEnum.Unit_Inch)
+						if (enDataUnit != DataUnitEnum.Unit_Inch)
 						{
 							string strErrorMessage = string.Format("{0}", "Invalid Data Unit");
-							// The error source passed here is the empty text3, so the thrown error
+							// The error source passed here is the empty strFullMethodName, so the thrown error
 							// carries no method name.
-							this.ThrowNE(text3, strErrorMessage);
+							this.ThrowNE(strFullMethodName, strErrorMessage);
 						}
 						this.m_intDataUnit = 1;
 					}
@@ -51,14 +49,14 @@ namespace Lorvelio.CMDATAPI.DataAPI
 				}
 				catch (Exception ex)
 				{
-					flag = true;
-					this.AllExceptionHandler(strSource, text2, ex);
+					blnException = true;
+					this.AllExceptionHandler(strSource, strParam, ex);
 				}
 				finally
 				{
 					// Runs on success and on failure, and the monitor is released only after
 					// logging.
-					this.LogMessage(strSource, text2, text3, LoggingLevelEnum.logSet, flag);
+					this.LogMessage(strSource, strParam, strFullMethodName, LoggingLevelEnum.logSet, blnException);
 					Monitor.Exit(this.MonitorObject);
 				}
 			}

@@ -28,12 +28,12 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		private string m_strSettingValueIsOutOfRange;
 
 		/// <summary>
-		/// The PEC limits are set once here; if the try block fails before flag is set, the finally
+		/// The PEC limits are set once here; if the try block fails before blnSucceeded is set, the finally
 		/// disposes the half-built object.
 		/// </summary>
 		public CBallScrew() : base("005", "CBallScrew")
 		{
-			bool flag = false;
+			bool blnSucceeded = false;
 			checked
 			{
 				try
@@ -51,11 +51,11 @@ namespace Lorvelio.CMDATAPI.DataAPI
 					this.m_dblMaxPECStartingPosition = 9999.999;
 					this.m_dblMinPECStartingPosition = -9999.999;
 					this.m_strSettingValueIsOutOfRange = "Setting value is out of range";
-					flag = true;
+					blnSucceeded = true;
 				}
 				finally
 				{
-					if (!flag)
+					if (!blnSucceeded)
 					{
 						base.Dispose(true);
 					}
@@ -66,30 +66,25 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		public void SetDataUnit(DataUnitEnum enDataUnit)
 		{
 			Monitor.Enter(this.MonitorObject);
-			bool flag = false;
-			string text = "";
-			string text2 = text;
-			string text3 = text;
-			string text4 = text;
-			string text5 = text;
+			bool blnException = false;
+			string strParam = "";
+			string strFullMethodName = "";
 			string strSource = "SetDataUnit";
 			checked
 			{
 				try
 				{
-					text2 = text2 + "(" + string.Format("enDataUnit {0}", Enum.GetName(typeof(DataUnitEnum), enDataUnit));
-					text2 += ")";
+					strParam = strParam + "(" + string.Format("enDataUnit {0}", Enum.GetName(typeof(DataUnitEnum), enDataUnit));
+					strParam += ")";
 					// Here the error source is the method name plus its arguments, e.g.
 					// "SetDataUnit(enDataUnit Unit_mm)".
-					text5 = text5 + string.Format("{0}{1}", strSource, text2);
-					DataUnitEnum dataUnitEnum = enDataUnit;
-					if (dataUnitEnum != DataUnitEnum.Unit_mm)
+					strFullMethodName = strFullMethodName + string.Format("{0}{1}", strSource, strParam);
+					if (enDataUnit != DataUnitEnum.Unit_mm)
 					{
-						if (dataUnitEnum != DataUnitEnum.Unit_Inch)
+						if (enDataUnit != DataUnitEnum.Unit_Inch)
 						{
-							int num = (int)enDataUnit;
-							string strErrorMessage = string.Format("Invalid data unit value = {0}", num.ToString());
-							this.ThrowNE(text5, strErrorMessage);
+							string strErrorMessage = string.Format("Invalid data unit value = {0}", ((int)enDataUnit).ToString());
+							this.ThrowNE(strFullMethodName, strErrorMessage);
 						}
 						this.m_intDataUnit = 1;
 					}
@@ -100,12 +95,12 @@ namespace Lorvelio.CMDATAPI.DataAPI
 				}
 				catch (Exception ex)
 				{
-					flag = true;
-					this.AllExceptionHandler(strSource, text2, ex);
+					blnException = true;
+					this.AllExceptionHandler(strSource, strParam, ex);
 				}
 				finally
 				{
-					this.LogMessage(strSource, text2, text5, LoggingLevelEnum.logSet, flag);
+					this.LogMessage(strSource, strParam, strFullMethodName, LoggingLevelEnum.logSet, blnException);
 					Monitor.Exit(this.MonitorObject);
 				}
 			}
@@ -118,34 +113,33 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		private void ValidatePECData(int intValue, string strErrorSource, int intErrorCode)
 		{
 			Monitor.Enter(this.MonitorObject);
-			bool flag = false;
-			string text = "";
-			string text2 = text;
-			string str = text;
-			string str2 = text;
+			bool blnException = false;
+			string strParam = "";
+			string strErrorMessage = "";
+			string strLogMessage = "";
 			string strSource = "ValidatePECData";
 			checked
 			{
 				try
 				{
-					text2 = text2 + "(" + string.Format("intValue {0}", intValue.ToString());
+					strParam = strParam + "(" + string.Format("intValue {0}", intValue.ToString());
 					// strErrorSource must not be null, since ToString is called on it.
-					text2 = text2 + ", " + string.Format("strSource {0}", strErrorSource.ToString());
-					text2 += ") - ";
+					strParam = strParam + ", " + string.Format("strSource {0}", strErrorSource.ToString());
+					strParam += ") - ";
 					if (intValue < this.m_intMinPECData || intValue > this.m_intMaxPECData)
 					{
-						str = string.Format("{0}", this.m_strSettingValueIsOutOfRange);
-						this.ThrowNE(strErrorSource, str);
+						strErrorMessage = string.Format("{0}", this.m_strSettingValueIsOutOfRange);
+						this.ThrowNE(strErrorSource, strErrorMessage);
 					}
 				}
 				catch (Exception ex)
 				{
-					flag = true;
-					this.AllExceptionHandler(strSource, text2, ex);
+					blnException = true;
+					this.AllExceptionHandler(strSource, strParam, ex);
 				}
 				finally
 				{
-					this.LogMessage(strSource, text2, str2, LoggingLevelEnum.logAll, flag);
+					this.LogMessage(strSource, strParam, strLogMessage, LoggingLevelEnum.logAll, blnException);
 					Monitor.Exit(this.MonitorObject);
 				}
 			}

@@ -16,10 +16,9 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		{
 			CIOAddress cioaddress = null;
 			Monitor.Enter(this.MonitorObject);
-			bool flag = false;
-			string text = "";
-			string strArgs = text;
-			string text2 = text;
+			bool blnException = false;
+			string strArgs = "";
+			string strFullMethodName = "";
 			string currentMethod = MethodBase.GetCurrentMethod().ToString();
 			checked
 			{
@@ -28,7 +27,7 @@ namespace Lorvelio.CMDATAPI.DataAPI
 				{
 					strArgs = strArgs + "(" + string.Format("strLabel {0}", strLabel);
 					strArgs += ") - ";
-					text2 += string.Format("{0}{1}", currentMethod, strArgs);
+					strFullMethodName += string.Format("{0}{1}", currentMethod, strArgs);
 					cioaddress = this.LabelToIOAddress(strLabel);
 					// When the address is negative, no read is made and the object is returned
 					// without a value being read.
@@ -43,8 +42,8 @@ namespace Lorvelio.CMDATAPI.DataAPI
 								// read.
 								if (size != IOAddressSizeEnum.DWord)
 								{
-									string str = string.Format("{0}", "Invalid I/O size for this label: " + strLabel);
-									this.ThrowNE(text2, str);
+									string strErrorMessage = string.Format("{0}", "Invalid I/O size for this label: " + strLabel);
+									this.ThrowNE(strFullMethodName, strErrorMessage);
 								}
 								cioaddress.Value = this.GetLongWordIO(cioaddress.IOType, cioaddress.Address);
 							}
@@ -63,7 +62,7 @@ namespace Lorvelio.CMDATAPI.DataAPI
 				}
 				catch (Exception ex)
 				{
-					flag = true;
+					blnException = true;
 					this.AllExceptionHandler(currentMethod, strArgs, ex);
 				}
 				finally
@@ -72,17 +71,16 @@ namespace Lorvelio.CMDATAPI.DataAPI
 					// be resolved.
 					if (cioaddress != null)
 					{
-						text2 += string.Format("Return IO type  {0} - ", ((IOTypeEnum)cioaddress.IOType).ToString());
-						text2 += string.Format("Return IO Size  {0} - ", ((IOAddressSizeEnum)cioaddress.Size).ToString());
-						int address = cioaddress.Address;
-						text2 += string.Format("Return IO Address {0} - ", address.ToString());
-						text2 += string.Format("Return Bit  {0} - ", ((BitsEnum)cioaddress.Bit).ToString());
+						strFullMethodName += string.Format("Return IO type  {0} - ", cioaddress.IOType.ToString());
+						strFullMethodName += string.Format("Return IO Size  {0} - ", cioaddress.Size.ToString());
+						strFullMethodName += string.Format("Return IO Address {0} - ", cioaddress.Address.ToString());
+						strFullMethodName += string.Format("Return Bit  {0} - ", cioaddress.Bit.ToString());
 					}
 					else
 					{
-						text2 += string.Format("Return {0}, ", "Nothing");
+						strFullMethodName += string.Format("Return {0}, ", "Nothing");
 					}
-					this.LogMessage(currentMethod, strArgs, text2, LoggingLevelEnum.logGet, flag);
+					this.LogMessage(currentMethod, strArgs, strFullMethodName, LoggingLevelEnum.logGet, blnException);
 					Monitor.Exit(this.MonitorObject);
 				}
 				// Reached only after AllExceptionHandler has handled an exception without

@@ -26,33 +26,29 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		public int GetMaxMOPToolData()
 		{
 			Monitor.Enter(this.MonitorObject);
-			bool flag = false;
-			string text = "";
-			string text2 = text;
-			string text3 = text;
+			bool blnException = false;
+			string strParam = "";
+			string strFullMethodName = "";
 			string strSource = "GetMaxMOPToolData";
 			checked
 			{
-				int maxMOPToolNumber;
 				try
 				{
-					text2 = text2 + "(" + ") - ";
-					text3 += string.Format("{0}{1}", strSource, text2);
-					maxMOPToolNumber = this.m_intMaxMOPToolNumber;
-					return maxMOPToolNumber;
+					strParam = strParam + "(" + ") - ";
+					strFullMethodName += string.Format("{0}{1}", strSource, strParam);
+					return this.m_intMaxMOPToolNumber;
 				}
 				catch (Exception ex)
 				{
-					flag = true;
-					this.AllExceptionHandler(strSource, text2, ex);
+					blnException = true;
+					this.AllExceptionHandler(strSource, strParam, ex);
 				}
 				finally
 				{
 					// The finally logs the field itself, so the value in the log matches the value
 					// returned.
-					int intMaxMOPToolNumber = this.m_intMaxMOPToolNumber;
-					text3 += string.Format("Return {0} - ", intMaxMOPToolNumber.ToString());
-					this.LogMessage(strSource, text2, text3, LoggingLevelEnum.logGet, flag);
+					strFullMethodName += string.Format("Return {0} - ", this.m_intMaxMOPToolNumber.ToString());
+					this.LogMessage(strSource, strParam, strFullMethodName, LoggingLevelEnum.logGet, blnException);
 					Monitor.Exit(this.MonitorObject);
 				}
 				return 0;

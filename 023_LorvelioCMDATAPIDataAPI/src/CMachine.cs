@@ -21,7 +21,7 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		/// </summary>
 		public CMachine(string strLoggingName) : base("008", "CMachine", strLoggingName)
 		{
-			bool flag = false;
+			bool blnSucceeded = false;
 			checked
 			{
 				try
@@ -29,11 +29,11 @@ namespace Lorvelio.CMDATAPI.DataAPI
 					CBase.m_blnInit = false;
 					this.m_intMaxPowerOnTime = 359999999;
 					this.m_intMinPowerOnTime = 0;
-					flag = true;
+					blnSucceeded = true;
 				}
 				finally
 				{
-					if (!flag)
+					if (!blnSucceeded)
 					{
 						base.Dispose(true);
 					}
@@ -43,7 +43,7 @@ namespace Lorvelio.CMDATAPI.DataAPI
 
 		public CMachine() : base("008", "CMachine")
 		{
-			bool flag = false;
+			bool blnSucceeded = false;
 			checked
 			{
 				try
@@ -51,11 +51,11 @@ namespace Lorvelio.CMDATAPI.DataAPI
 					CBase.m_blnInit = false;
 					this.m_intMaxPowerOnTime = 359999999;
 					this.m_intMinPowerOnTime = 0;
-					flag = true;
+					blnSucceeded = true;
 				}
 				finally
 				{
-					if (!flag)
+					if (!blnSucceeded)
 					{
 						base.Dispose(true);
 					}
@@ -69,24 +69,22 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		public void SetDataUnit(DataUnitEnum enDataUnit)
 		{
 			Monitor.Enter(this.MonitorObject);
-			bool flag = false;
-			string text = "";
-			string text2 = text;
-			string text3 = text;
+			bool blnException = false;
+			string strParam = "";
+			string strFullMethodName = "";
 			string strSource = "SetDataUnit";
 			checked
 			{
 				try
 				{
-					text2 = text2 + "(" + string.Format("enDataUnit {0}", Enum.GetName(typeof(DataUnitEnum), enDataUnit));
-					text2 += ")";
-					DataUnitEnum dataUnitEnum = enDataUnit;
-					if (dataUnitEnum != DataUnitEnum.Unit_mm)
+					strParam = strParam + "(" + string.Format("enDataUnit {0}", Enum.GetName(typeof(DataUnitEnum), enDataUnit));
+					strParam += ")";
+					if (enDataUnit != DataUnitEnum.Unit_mm)
 					{
-						if (dataUnitEnum != DataUnitEnum.Unit_Inch)
+						if (enDataUnit != DataUnitEnum.Unit_Inch)
 						{
 							string strErrorMessage = string.Format("{0}", "Invalid Data Unit");
-							this.ThrowNE(text3, strErrorMessage);
+							this.ThrowNE(strFullMethodName, strErrorMessage);
 						}
 						this.m_intDataUnit = 1;
 					}
@@ -97,12 +95,12 @@ namespace Lorvelio.CMDATAPI.DataAPI
 				}
 				catch (Exception ex)
 				{
-					flag = true;
-					this.AllExceptionHandler(strSource, text2, ex);
+					blnException = true;
+					this.AllExceptionHandler(strSource, strParam, ex);
 				}
 				finally
 				{
-					this.LogMessage(strSource, text2, text3, LoggingLevelEnum.logSet, flag);
+					this.LogMessage(strSource, strParam, strFullMethodName, LoggingLevelEnum.logSet, blnException);
 					Monitor.Exit(this.MonitorObject);
 				}
 			}
@@ -115,22 +113,18 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		public void Close()
 		{
 			Monitor.Enter(this.MonitorObject);
-			bool flag = false;
-			string text = "";
-			string text2 = text;
-			string text3 = text;
+			bool blnException = false;
+			string strParam = "";
+			string strFullMethodName = "";
 			string strSource = "Close";
 			checked
 			{
-				Exception ex;
 				try
 				{
-					text2 += "(";
-					text2 += ") - ";
-					text3 += string.Format("{0}{1}", strSource, text2);
-					IntPtr intPtr = this.m_hDLL;
-					bool flag2 = intPtr != IntPtr.Zero;
-					if (flag2)
+					strParam += "(";
+					strParam += ") - ";
+					strFullMethodName += string.Format("{0}{1}", strSource, strParam);
+					if (this.m_hDLL != IntPtr.Zero)
 					{
 						CMachine.FreeLibrary(this.m_hDLL);
 						this.m_hDLL = IntPtr.Zero;
@@ -138,15 +132,14 @@ namespace Lorvelio.CMDATAPI.DataAPI
 					// Clears the static initialised flag shared by all CBase instances.
 					CBase.m_blnInit = false;
 				}
-				catch (Exception ex2)
+				catch (Exception ex)
 				{
-					ex = ex2;
-					flag = true;
-					this.AllExceptionHandler(strSource, text2, ex);
+					blnException = true;
+					this.AllExceptionHandler(strSource, strParam, ex);
 				}
 				finally
 				{
-					this.LogMessage(strSource, text2, text3, LoggingLevelEnum.logSet, flag);
+					this.LogMessage(strSource, strParam, strFullMethodName, LoggingLevelEnum.logSet, blnException);
 					Monitor.Exit(this.MonitorObject);
 				}
 			}

@@ -17,18 +17,18 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		/// </summary>
 		public CProgram() : base("017", "CProgram")
 		{
-			bool flag = false;
+			bool blnSucceeded = false;
 			checked
 			{
 				try
 				{
 					this.m_objSpec = new CSpec();
 					this.m_objOptionaParameter = new COptionalParameter();
-					flag = true;
+					blnSucceeded = true;
 				}
 				finally
 				{
-					if (!flag)
+					if (!blnSucceeded)
 					{
 						base.Dispose(true);
 					}

@@ -38,25 +38,23 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		public void SetDataUnit(DataUnitEnum enDataUnit)
 		{
 			Monitor.Enter(this.MonitorObject);
-			bool flag = false;
-			string text = "";
-			string text2 = text;
-			string text3 = text;
+			bool blnException = false;
+			string strParam = "";
+			string strFullMethodName = "";
 			string strSource = "SetDataUnit";
 			checked
 			{
 				try
 				{
-					text2 = text2 + "(" + string.Format("enDataUnit {0}", Enum.GetName(typeof(DataUnitEnum), enDataUnit));
-					text2 += ")";
-					text3 += string.Format("{0}{1}", strSource, text2);
-					DataUnitEnum dataUnitEnum = enDataUnit;
-					if (dataUnitEnum != DataUnitEnum.Unit_mm)
+					strParam = strParam + "(" + string.Format("enDataUnit {0}", Enum.GetName(typeof(DataUnitEnum), enDataUnit));
+					strParam += ")";
+					strFullMethodName += string.Format("{0}{1}", strSource, strParam);
+					if (enDataUnit != DataUnitEnum.Unit_mm)
 					{
-						if (dataUnitEnum != DataUnitEnum.Unit_Inch)
+						if (enDataUnit != DataUnitEnum.Unit_Inch)
 						{
 							string strErrorMessage = string.Format("{0}", "Invalid Data Unit");
-							this.ThrowNE(text3, strErrorMessage);
+							this.ThrowNE(strFullMethodName, strErrorMessage);
 						}
 						this.m_intDataUnit = 1;
 					}
@@ -67,12 +65,12 @@ namespace Lorvelio.CMDATAPI.DataAPI
 				}
 				catch (Exception ex)
 				{
-					flag = true;
-					this.AllExceptionHandler(strSource, text2, ex);
+					blnException = true;
+					this.AllExceptionHandler(strSource, strParam, ex);
 				}
 				finally
 				{
-					this.LogMessage(strSource, text2, text3, LoggingLevelEnum.logSet, flag);
+					this.LogMessage(strSource, strParam, strFullMethodName, LoggingLevelEnum.logSet, blnException);
 					Monitor.Exit(this.MonitorObject);
 				}
 			}
@@ -85,33 +83,28 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		/// </summary>
 		private int GetToolCompensationIndex(ToolCompensationEnum enValue, AxisIndexEnum enAxis)
 		{
-			int result;
 			checked
 			{
-				int num;
+				int intIndex;
 				if (enAxis >= AxisIndexEnum.X_Axis && enAxis <= AxisIndexEnum.Z_Axis)
 				{
-					num = 256 * (int)enAxis + (int)enValue;
+					intIndex = 256 * (int)enAxis + (int)enValue;
 				}
 				else
 				{
-					num = (int)enValue;
-					throw new NotSupportedException(string.Format("Invalid Tool compensation index - {0}", num.ToString()));
+					intIndex = (int)enValue;
+					throw new NotSupportedException(string.Format("Invalid Tool compensation index - {0}", intIndex.ToString()));
 				}
-				result = num;
+				return intIndex;
 			}
-			return result;
 		}
 
 		private void CheckConversionToolNumber(int intToolNo, string strSource)
 		{
-			int num = intToolNo;
-			string str;
-			if (num <= 0)
+			if (intToolNo <= 0)
 			{
-				int num2 = intToolNo;
-				str = string.Format("Invalid tool number - {0}", num2.ToString());
-				this.ThrowAE(strSource, str);
+				string strErrorMessage = string.Format("Invalid tool number - {0}", intToolNo.ToString());
+				this.ThrowAE(strSource, strErrorMessage);
 			}
 		}
 

@@ -30,31 +30,29 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		private int m_intMinToolLifeRemaining;
 
 		/// <summary>
-		/// Maps mm to 0 and inch to 1. Here text3 is assigned rather than appended, so it holds
+		/// Maps mm to 0 and inch to 1. Here strFullMethodName is assigned rather than appended, so it holds
 		/// only the method name and its arguments.
 		/// </summary>
 		public void SetDataUnit(DataUnitEnum enDataUnit)
 		{
 			Monitor.Enter(this.MonitorObject);
-			bool flag = false;
-			string text = "";
-			string text2 = text;
-			string text3 = text;
+			bool blnException = false;
+			string strParam = "";
+			string strFullMethodName = "";
 			string strSource = "SetDataUnit";
 			checked
 			{
 				try
 				{
-					text2 = text2 + "(" + string.Format("enDataUnit {0}", Enum.GetName(typeof(DataUnitEnum), enDataUnit));
-					text2 += ")";
-					text3 = string.Format("{0}{1}", strSource, text2);
-					DataUnitEnum dataUnitEnum = enDataUnit;
-					if (dataUnitEnum != DataUnitEnum.Unit_mm)
+					strParam = strParam + "(" + string.Format("enDataUnit {0}", Enum.GetName(typeof(DataUnitEnum), enDataUnit));
+					strParam += ")";
+					strFullMethodName = string.Format("{0}{1}", strSource, strParam);
+					if (enDataUnit != DataUnitEnum.Unit_mm)
 					{
-						if (dataUnitEnum != DataUnitEnum.Unit_Inch)
+						if (enDataUnit != DataUnitEnum.Unit_Inch)
 						{
 							string strErrorMessage = string.Format("{0}", "Invalid Data Unit");
-							this.ThrowNE(text3, strErrorMessage);
+							this.ThrowNE(strFullMethodName, strErrorMessage);
 						}
 						this.m_intDataUnit = 1;
 					}
@@ -65,12 +63,12 @@ namespace Lorvelio.CMDATAPI.DataAPI
 				}
 				catch (Exception ex)
 				{
-					flag = true;
-					this.AllExceptionHandler(strSource, text2, ex);
+					blnException = true;
+					this.AllExceptionHandler(strSource, strParam, ex);
 				}
 				finally
 				{
-					this.LogMessage(strSource, text2, text3, LoggingLevelEnum.logSet, flag);
+					this.LogMessage(strSource, strParam, strFullMethodName, LoggingLevelEnum.logSet, blnException);
 					Monitor.Exit(this.MonitorObject);
 				}
 			}

@@ -17,18 +17,17 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		/// </summary>
 		public CVariables() : base("023", "CVariable")
 		{
-			bool flag = false;
+			bool blnSucceeded = false;
 			checked
 			{
 				try
 				{
-					string str = "";
-					string str2 = "" + MethodBase.GetCurrentMethod().ToString();
+					string strParam = "";
+					string strSource = "" + MethodBase.GetCurrentMethod().ToString();
 					try
 					{
-						str = str + "(" + ")";
-						str += " - ";
-						string text = str2 + str;
+						strParam = strParam + "(" + ")";
+						strParam += " - ";
 						this.m_dblMinCommonVarirable = -99999.999;
 						this.m_dblMaxCommonVarirable = 99999.999;
 					}
@@ -36,21 +35,21 @@ namespace Lorvelio.CMDATAPI.DataAPI
 					{
 						throw;
 					}
-					catch (Exception ex2)
+					catch (Exception ex)
 					{
-						this.AllExceptionHandler(str2, str, ex2);
+						this.AllExceptionHandler(strSource, strParam, ex);
 					}
 					finally
 					{
-						this.LogMessage(str2, str, LoggingLevelEnum.logAll);
+						this.LogMessage(strSource, strParam, LoggingLevelEnum.logAll);
 					}
-					// flag is set only when the inner block ends without an exception escaping.
+					// blnSucceeded is set only when the inner block ends without an exception escaping.
 					// Otherwise the outer finally disposes the object.
-					flag = true;
+					blnSucceeded = true;
 				}
 				finally
 				{
-					if (!flag)
+					if (!blnSucceeded)
 					{
 						base.Dispose(true);
 					}
@@ -65,32 +64,30 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		public int GetCommonVariableCount()
 		{
 			Monitor.Enter(this.MonitorObject);
-			bool flag = false;
-			string text = "";
-			string text2 = text;
-			string text3 = text;
+			bool blnException = false;
+			string strParam = "";
+			string strFullMethodName = "";
 			string strSource = "GetCommonVariableCount";
 			int commonVariableCount = 0;
 			checked
 			{
 				try
 				{
-					text2 = text2 + "(" + ") - ";
-					text3 += string.Format("{0}{1}", strSource, text2);
+					strParam = strParam + "(" + ") - ";
+					strFullMethodName += string.Format("{0}{1}", strSource, strParam);
 					commonVariableCount = CBase.m_intMaxCommonVariables;
 					return commonVariableCount;
 				}
 				catch (Exception ex)
 				{
-					flag = true;
-					this.AllExceptionHandler(strSource, text2, ex);
+					blnException = true;
+					this.AllExceptionHandler(strSource, strParam, ex);
 				}
 				finally
 				{
 					// This logs the local value, which stays 0 if reading the limit failed.
-					int intMaxCommonVariables = commonVariableCount;
-					text3 += string.Format("Return {0} - ", intMaxCommonVariables.ToString());
-					this.LogMessage(strSource, text2, text3, LoggingLevelEnum.logGet, flag);
+					strFullMethodName += string.Format("Return {0} - ", commonVariableCount.ToString());
+					this.LogMessage(strSource, strParam, strFullMethodName, LoggingLevelEnum.logGet, blnException);
 					Monitor.Exit(this.MonitorObject);
 				}
 				return 0;
@@ -98,36 +95,32 @@ namespace Lorvelio.CMDATAPI.DataAPI
 		}
 
 		/// <summary>
-		/// Returns the shared optional common-variable limit. text3 is not given the method name
+		/// Returns the shared optional common-variable limit. strFullMethodName is not given the method name
 		/// before the return value is logged.
 		/// </summary>
 		public int GetOptionCommonVariableCount()
 		{
 			Monitor.Enter(this.MonitorObject);
-			bool flag = false;
-			string text = "";
-			string text2 = text;
-			string text3 = text;
+			bool blnException = false;
+			string strParam = "";
+			string strFullMethodName = "";
 			string strSource = "GetOptionCommonVariableCount";
 			checked
 			{
-				int maxOptionCommonVariables;
 				try
 				{
-					text2 = text2 + "(" + ") - ";
-					maxOptionCommonVariables = CBase.m_intMaxOptionCommonVariables;
-					return maxOptionCommonVariables;
+					strParam = strParam + "(" + ") - ";
+					return CBase.m_intMaxOptionCommonVariables;
 				}
 				catch (Exception ex)
 				{
-					flag = true;
-					this.AllExceptionHandler(strSource, text2, ex);
+					blnException = true;
+					this.AllExceptionHandler(strSource, strParam, ex);
 				}
 				finally
 				{
-					int intMaxOptionCommonVariables = CBase.m_intMaxOptionCommonVariables;
-					text3 += string.Format("Return {0} - ", intMaxOptionCommonVariables.ToString());
-					this.LogMessage(strSource, text2, text3, LoggingLevelEnum.logGet, flag);
+					strFullMethodName += string.Format("Return {0} - ", CBase.m_intMaxOptionCommonVariables.ToString());
+					this.LogMessage(strSource, strParam, strFullMethodName, LoggingLevelEnum.logGet, blnException);
 					Monitor.Exit(this.MonitorObject);
 				}
 				return 0;

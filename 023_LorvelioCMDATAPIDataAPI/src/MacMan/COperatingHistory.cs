@@ -7,17 +7,17 @@ namespace Lorvelio.CMDATAPI.DataAPI.MacMan
 		/// </summary>
 		public COperatingHistory() : base("013", "COperatingHistory")
 		{
-			bool flag = false;
+			bool blnSucceeded = false;
 			checked
 			{
 				try
 				{
 					this.m_nSubSystem = 1;
-					flag = true;
+					blnSucceeded = true;
 				}
 				finally
 				{
-					if (!flag)
+					if (!blnSucceeded)
 					{
 						base.Dispose(true);
 					}

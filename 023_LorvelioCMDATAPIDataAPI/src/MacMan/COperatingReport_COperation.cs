@@ -7,17 +7,17 @@ namespace Lorvelio.CMDATAPI.DataAPI.MacMan
 		/// </summary>
 		public COperatingReport() : base("014", "COperatingReport")
 		{
-			bool flag = false;
+			bool blnSucceeded = false;
 			checked
 			{
 				try
 				{
 					this.m_nSubSystem = 1;
-					flag = true;
+					blnSucceeded = true;
 				}
 				finally
 				{
-					if (!flag)
+					if (!blnSucceeded)
 					{
 						base.Dispose(true);
 					}
@@ -85,17 +85,17 @@ namespace Lorvelio.CMDATAPI.DataAPI.MacMan
 		/// </summary>
 		public COperationHistory() : base("016", "COperationHistory")
 		{
-			bool flag = false;
+			bool blnSucceeded = false;
 			checked
 			{
 				try
 				{
 					this.m_nSubSystem = 1;
-					flag = true;
+					blnSucceeded = true;
 				}
 				finally
 				{
-					if (!flag)
+					if (!blnSucceeded)
 					{
 						base.Dispose(true);
 					}
