@@ -1002,8 +1002,7 @@ Namespace DataAPI
 		''' <param name="enValue">The counter to set.</param>
 		''' <param name="intValue">The value to which the counter is set.</param>
 		Public Sub SetWorkpieceCounter(ByVal enValue As WorkpieceCounterEnum, ByVal intValue As Integer)
-			' Only the counter selector is checked. intValue goes to SetInt as given, and CInt on
-			' an Integer leaves it unchanged.
+			' Only the counter selector is checked. intValue goes to SetInt as given.
 			SyncLock Thread.CurrentThread
 				Const m_strErrorRoutine As String = "SetWorkpieceCounter"
 				Dim nStatus As Short
@@ -1037,7 +1036,7 @@ Namespace DataAPI
 					End If
 
 					'Make the API call.
-					nStatus = m_objApi.SetInt(UnitGenericKeyEnum._WORK_COUNTER, CShort(nValue), UnitData1Enum._OFFSET, CInt(intValue), m_nSubSystem)
+					nStatus = m_objApi.SetInt(UnitGenericKeyEnum._WORK_COUNTER, CShort(nValue), UnitData1Enum._OFFSET, intValue, m_nSubSystem)
 
 					'Check the error code from the API and throw an exception if there was a problem.
 					CheckErrorCode(nStatus, strMsg2)
@@ -1094,7 +1093,7 @@ Namespace DataAPI
 					End If
 
 					'Make the API call.
-					nStatus = m_objApi.AddInt(UnitGenericKeyEnum._WORK_COUNTER, CShort(nValue), UnitData1Enum._OFFSET, CInt(intValue), m_nSubSystem)
+					nStatus = m_objApi.AddInt(UnitGenericKeyEnum._WORK_COUNTER, CShort(nValue), UnitData1Enum._OFFSET, intValue, m_nSubSystem)
 
 					'Check the error code from the API and throw an exception if there was a problem.
 					CheckErrorCode(nStatus, strMsg2)
@@ -1151,7 +1150,7 @@ Namespace DataAPI
 					End If
 
 					'Make the API call.
-					nStatus = m_objApi.SetInt(UnitGenericKeyEnum._WORK_COUNTER_SET, CShort(nValue), UnitData1Enum._OFFSET, CInt(intValue), m_nSubSystem)
+					nStatus = m_objApi.SetInt(UnitGenericKeyEnum._WORK_COUNTER_SET, CShort(nValue), UnitData1Enum._OFFSET, intValue, m_nSubSystem)
 
 					'Check the error code from the API and throw an exception if there was a problem.
 					CheckErrorCode(nStatus, strMsg2)
@@ -1208,7 +1207,7 @@ Namespace DataAPI
 					End If
 
 					'Make the API call.
-					nStatus = m_objApi.AddInt(UnitGenericKeyEnum._WORK_COUNTER_SET, CShort(nValue), UnitData1Enum._OFFSET, CInt(intValue), m_nSubSystem)
+					nStatus = m_objApi.AddInt(UnitGenericKeyEnum._WORK_COUNTER_SET, CShort(nValue), UnitData1Enum._OFFSET, intValue, m_nSubSystem)
 
 					'Check the error code from the API and throw an exception if there was a problem.
 					CheckErrorCode(nStatus, strMsg2)
