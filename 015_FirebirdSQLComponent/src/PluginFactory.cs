@@ -21,14 +21,12 @@ namespace FirebirdSQLComponent {
         /// Bundles the name, details text and 64x64 icon from resources as a normal plugin.
         /// </summary>
         PluginInformation IPluginFactory.GetProtocolInformation() {
-            PluginInformation m_PluginInformation = new PluginInformation(
+            return new PluginInformation(
                 Resources.ProtocolName,
                 Resources.ProtocolDetails,
                 Resources.Firebird_64x64,
                 ProtocolStyle.NormalPlugin
             );
-
-            return m_PluginInformation;
         }
 
         #endregion

@@ -11,8 +11,7 @@ namespace FirebirdSQLComponent {
         /// Every PollState compares equal to any other, since the class holds no state to compare.
         /// </summary>
         bool IEquatable<PollState>.Equals( PollState other ) {
-            bool equals = true;
-            return equals;
+            return true;
         }
 
         #endregion
