@@ -16,9 +16,7 @@ namespace OkumaComponent_9
         object ICloneable.Clone()
         {
             // There is no state to copy, so a new empty instance is a full clone.
-            var t = new PollState();
-
-            return t;
+            return new PollState();
         }
     }
 }
