@@ -75,7 +75,7 @@ namespace VelvitraComponent {
     }
     
     public double GetProgramLine() {
-      double programNumber = double.NaN;
+      double lineNumber = double.NaN;
 
       try {
         m_ParentTerminal.OnLogTrace("Requesting Program Line Number");
@@ -89,7 +89,7 @@ namespace VelvitraComponent {
         string result = programLine.Substring(index+1, programLine.Length-index-2);
 
         m_ParentTerminal.OnLogTrace("Program Line Number Post-Parse: {0}", result);
-        bool parsed = double.TryParse(result, out programNumber);
+        bool parsed = double.TryParse(result, out lineNumber);
         if (!parsed) return double.NaN;
       }
       catch (Exception ex) {
@@ -97,7 +97,7 @@ namespace VelvitraComponent {
         return double.NaN;
       }
 
-      return programNumber;
+      return lineNumber;
     }
 
     public bool Connect () {
