@@ -68,10 +68,9 @@ namespace OPCWrap
         {
             short result = DLLConnect(machineID, serverName);
 
-            // Any code outside -3..1 returns -2, the same value UnknownError holds, so both names
-            // compare equal.
+            // Any code outside -3..1 returns UnknownError, which holds -2 as UnableToAddGroup does.
             if (result <= -4 || result >= 2)
-                return ConnectResult.UnableToAddGroup;
+                return ConnectResult.UnknownError;
 
             return (ConnectResult)result;
         }
@@ -83,7 +82,7 @@ namespace OPCWrap
             // Only -1, 0 and 1 pass through; every other code becomes -1, shared by
             // IDNotRegistered and UnknownError.
             if (result <= -2 || result >= 2)
-                return DisconnectResult.IDNotRegistered;
+                return DisconnectResult.UnknownError;
 
             return (DisconnectResult)result;
         }
@@ -101,15 +100,15 @@ namespace OPCWrap
             // Increase the buffer size if there are too many characters.
             if (result == (short)ReadTagResult.BufferSizeExceeded)
             {
-                // 32767 is the largest positive short; the read is retried once, and a second -5
-                // is returned as is.
-                buffer = new byte[32767];
+                // The read is retried once, and a second -5 is returned as is.
+                buffer = new byte[short.MaxValue];
                 result = DLLReadTag(machineID, tagName, buffer);
             }
 
-            // Codes -5..1 pass; anything else returns -4, the value UnknownError shares.
+            // Codes -5..1 pass; anything else returns UnknownError, which holds -4 as
+            // UnableToReadInitialValue does.
             if (result >= (short)ReadTagResult.AlsoSuccessful || result <= -6)
-                return ReadTagResult.UnableToReadInitialValue;
+                return ReadTagResult.UnknownError;
 
             // The whole buffer is decoded, so the text ends at the first null byte.
             var s = Encoding.UTF8.GetString(buffer);
@@ -127,7 +126,7 @@ namespace OPCWrap
             // Only -1, 0 and 1 pass through; other codes become 0, shared by NotConnected and
             // UnknownError.
             if (result >= 2 || result <= -2)
-                return IsConnectedResult.NotConnected;
+                return IsConnectedResult.UnknownError;
 
             return (IsConnectedResult)result;
         }
