@@ -336,7 +336,7 @@ namespace LorvelioComponent_21
         }
 
         /// <summary>
-        /// handle the pstate change by checking for the status tag
+        /// process the program line number
         /// </summary>
         void ProcessProgramLine()
         {
@@ -344,17 +344,17 @@ namespace LorvelioComponent_21
             {
                 return;
             }
-            int iState;
+            int lineNumber;
             try
             {
                 // Any read failure skips this value quietly for this poll.
-                iState = m_LorvelioConnector.GetProgramLineNumber();      //read the pstate
+                lineNumber = m_LorvelioConnector.GetProgramLineNumber();      //read the program line number
             }
             catch (Exception)
             {
                 return;
             }
-            string resultData = m_StateMachine.ProgramLineNumberState.ChangeStateTo(iState.ToString());
+            string resultData = m_StateMachine.ProgramLineNumberState.ChangeStateTo(lineNumber.ToString());
             OnMessageReceived(resultData);
         }
     
@@ -601,20 +601,20 @@ namespace LorvelioComponent_21
                 return;     //... get outta here
             }
             // The program number comes from the program name, not from a separate number read.
-            string partNumber = m_LorvelioConnector.GetProgramName();                          //get the program number
-            if (partNumber == null)
+            string programNumber = m_LorvelioConnector.GetProgramName();                          //get the program number
+            if (programNumber == null)
             {
                 return;     //... get outta there.
             }
             // The value is lowercased and every leading 'o' is stripped. For example, "O1234.LEFT"
             // becomes "1234.left" and then "1234".
-            partNumber = partNumber.ToLower().TrimStart('o');                               //move the "O" off the leading edge, if it's there
-            if (partNumber.EndsWith(".left"))
+            programNumber = programNumber.ToLower().TrimStart('o');                               //move the "O" off the leading edge, if it's there
+            if (programNumber.EndsWith(".left"))
             {
                 // Only a trailing ".left" suffix is removed.
-                partNumber = partNumber.Remove(partNumber.LastIndexOf(".left"));
+                programNumber = programNumber.Remove(programNumber.LastIndexOf(".left"));
             }
-            string resultData = m_StateMachine.ProgramNumberState.ChangeStateTo(partNumber);
+            string resultData = m_StateMachine.ProgramNumberState.ChangeStateTo(programNumber);
             OnMessageReceived(resultData);
         }
 

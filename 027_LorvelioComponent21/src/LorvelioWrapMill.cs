@@ -113,7 +113,7 @@ namespace LorvelioComponent_21
             return returnValue;
         }
 
-        bool ILorvelioAPI.Connect(bool isLeft)
+        bool ILorvelioAPI.Connect(bool isRightOrSingle)
         {
             try
             {

@@ -23,16 +23,13 @@ namespace LorvelioComponent_21
         {
             // The protocol style picks the terminal the service uses; it does not change the
             // choices listed under "Type".
-            var pluginInformation = new PluginInformation(Resources
+            return new PluginInformation(Resources
                 .ProtocolName, 
                 Resources.ProtocolDetails, 
                 Resources.Lorvelio_THINC_64x64_and_32x32, 
                 ProtocolStyle.MillingComm);//Predator's way of letting the service know what terminal to 
                                            //use with this plugin...does not control what shows up in the
                                            //enum in the "Type"!
-
-            // provide plugin information
-            return pluginInformation;
         }
     }
 }
