@@ -20,9 +20,7 @@ namespace PelveZo
         PluginInformation IPluginFactory.GetProtocolInformation()
         {
             // ProtocolStyle.Responsive declares a polled, request and reply device to the host.
-            PluginInformation info = new PluginInformation("Qualador", "Qualador Version 1", Resources.Qualador, ProtocolStyle.Responsive);
-
-            return info;
+            return new PluginInformation("Qualador", "Qualador Version 1", Resources.Qualador, ProtocolStyle.Responsive);
         }
     }
 }

@@ -293,11 +293,11 @@ namespace PelveZo
 
             // The handshake reply must carry a valid protocol version. If it does not, the
             // connection counts as failed even though the socket is open.
-            var versionFlag = new ProtocolVersionResponse(response);
-            if(!versionFlag.isVersionValid)
+            var versionResponse = new ProtocolVersionResponse(response);
+            if(!versionResponse.isVersionValid)
                 return ConnectResult.ConnectionFailure;
 
-            m_ProtocolVersion = versionFlag.ProtocolVersion;
+            m_ProtocolVersion = versionResponse.ProtocolVersion;
             
             return ConnectResult.Successful;
         }
@@ -580,8 +580,8 @@ namespace PelveZo
             name = name.Trim();
             try
             {
-                string serialString = GetPLCResponse(name);
-                if (serialString == "0" || serialString == string.Empty)
+                string bitResponse = GetPLCResponse(name);
+                if (bitResponse == "0" || bitResponse == string.Empty)
                     return false;
 
                 return true;

@@ -284,8 +284,8 @@ namespace PelveZo
             // Both values go to the error log so that they always appear, even though they are not
             // errors.
             OnLogError(SERIAL_TEXT, serialNumber);
-            const string set_VersionText = "CNC Machine Qualador Protocol Version: [{0}]";
-            OnLogError(set_VersionText, protocolVersion);
+            const string VERSION_TEXT = "CNC Machine Qualador Protocol Version: [{0}]";
+            OnLogError(VERSION_TEXT, protocolVersion);
         }
 
         private bool ProcessStatusChange()
