@@ -131,9 +131,7 @@ namespace PredatorMDC3GComponent
             {
                 // Any failure, including no connection, yields an empty list, so callers must
                 // check for two values before indexing.
-                ushort[] temp = m_Master.ReadHoldingRegisters(InitialHoldingAddress, 2);
-                List<ushort> result = new List<ushort>(temp);
-                return result;
+                return new List<ushort>(m_Master.ReadHoldingRegisters(InitialHoldingAddress, 2));
             }
             catch(Exception e)
             {
@@ -148,9 +146,7 @@ namespace PredatorMDC3GComponent
             {
                 // An empty list signals a failed read; a successful one returns 25 values in coil
                 // order matching InputCoilConfig indexes 0 to 24.
-                bool[] temp = m_Master.ReadCoils(InitialCoilAddress, 25);
-                List<bool> result = new List<bool>(temp);
-                return result;
+                return new List<bool>(m_Master.ReadCoils(InitialCoilAddress, 25));
             }
             catch (Exception e)
             {
