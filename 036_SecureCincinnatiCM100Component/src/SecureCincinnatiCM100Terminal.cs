@@ -322,8 +322,7 @@ namespace SecureCincinnatiCM100Component
             byte[] configResult = new byte[Int16.MaxValue];
             // The caller inside the m_ConfigSend action ignores this return value. A failed
             // configure shows up only through the next probe's status.
-            var result = SecureWrap.Configure(configResult, Int16.MaxValue);
-            return result;
+            return SecureWrap.Configure(configResult, Int16.MaxValue);
         }
         #region Private Configuration Method(s)
         private static bool ValidateConfiguration(DeviceConfig machineConfig)
