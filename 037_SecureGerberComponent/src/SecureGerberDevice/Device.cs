@@ -83,10 +83,10 @@ namespace SecureGerberComponent.SecureGerberDevice
             OnLogTrace(string.Format("Configuring with Gerber Types: {0}", m_Config.GerberType));
             // Elements have to be added before SecureWrap.Configure reads them.
             MachineStatusDataElements();
-            var responseBuffer = new byte[32767];
+            var responseBuffer = new byte[Int16.MaxValue];
 
             // The buffer size passed must match the array length, 32767 bytes.
-            bool result = SecureWrap.Configure(responseBuffer, 32767);
+            bool result = SecureWrap.Configure(responseBuffer, Int16.MaxValue);
 
             // Blocks the poll thread for five seconds after every configure.
             System.Threading.Thread.Sleep(TimeSpan.FromSeconds(5));
