@@ -378,7 +378,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 				m_intMinPECInterval = 2;
 				m_dblMaxPECDataPoint = 0.999;
 				m_dblMinPECDataPoint = -0.999;
-				m_dblMaxBAxisPECStartingPoint = (double)359.999;
+				m_dblMaxBAxisPECStartingPoint = 359.999;
 				m_dblMinBAxisPECStartingPoint = -359.999;
 				m_dblMaxBAxisPECInterval = 65;
 				m_dblMinBAxisPECInterval = 2;

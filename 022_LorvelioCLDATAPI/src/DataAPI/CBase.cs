@@ -931,7 +931,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 				strFunctionParameters = strFunctionParameters + string.Format("enSubSystem {0}",Enum.GetName(typeof(Enumerations.SubSystemEnum), (int)enSubSystem));
 				strFunctionParameters = strFunctionParameters + ") - ";
 
-				strFunctionParameters = strFunctionParameters + string.Format("Subsystem {0} - ",Enum.GetName(typeof(Enumerations.SubSystemEnum), (int)m_intCurrentSubSystem));
+				strFunctionParameters = strFunctionParameters + string.Format("Subsystem {0} - ",Enum.GetName(typeof(Enumerations.SubSystemEnum), m_intCurrentSubSystem));
 				strLogMessage = strLogMessage + string.Format("Is valid subsystem {0}",Enum.GetName(typeof(Enumerations.SubSystemEnum), (int)enSubSystem));
 
 				// The range check relies on the enum values from NC_RUN to NC_CR being contiguous
@@ -1261,13 +1261,10 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		/// </summary>
 		protected void SetMicronOption([MarshalAs(UnmanagedType.U1)]bool blnValue)
 		{
-			bool blnTemp;
-
-			blnTemp = true;
 	    	m_blnMicronOption = blnValue;
 			// Micron option: 4 metric and 5 inch decimals, 1 mm = 10000 units. Otherwise 3 and 4
 			// decimals, 1 mm = 1000 units.
-			if(m_blnMicronOption == blnTemp )
+			if(m_blnMicronOption == true )
 			{
 				m_intMetricDecimals = 4;
 				m_intInchDecimals = 5;
@@ -1296,22 +1293,22 @@ namespace Lorvelio.CLDATAPI.DataAPI
 				string strErrorCode;
 				strErrorCode = GetExceptionErrorCode(0);
 
-				Type blnExceptionType;
+				Type objExceptionType;
 				// The type test is exact, not an is-check. A subclass of ArgumentException, such
 				// as ArgumentNullException, falls to the generic branch, not the
 				// NotSupportedException branch.
-				blnExceptionType = ex.GetType();
-				if (blnExceptionType == typeof(ArgumentOutOfRangeException))
+				objExceptionType = ex.GetType();
+				if (objExceptionType == typeof(ArgumentOutOfRangeException))
 				{
 					LogExceptionMessage(strFunction,strParameters,ex.ToString());
 					throw(new ApplicationException(ex.Message,ex));
 				}
-				else if (blnExceptionType == typeof(ApplicationException))
+				else if (objExceptionType == typeof(ApplicationException))
 				{
 					LogExceptionMessage(strFunction,strParameters,ex.ToString());
 					throw(new ApplicationException(ex.Message,ex));
 				}
-				else if (blnExceptionType == typeof(NotSupportedException))
+				else if (objExceptionType == typeof(NotSupportedException))
 				{
 					LogExceptionMessage(strFunction,strParameters,ex.ToString());
 					throw(new NotSupportedException(ex.Message,ex));
@@ -1321,7 +1318,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 					strMessage = "";
 					// A plain ArgumentException is turned into NotSupportedException. Its message
 					// holds the exception-range code, class, function and parameters.
-					if (blnExceptionType == typeof(ArgumentException))
+					if (objExceptionType == typeof(ArgumentException))
 					{
 						strMessage = strMessage + string.Format("{0} Exception occurs in {1}:{2}",strErrorCode.ToString(), m_strClassName.ToString(), strFunction.ToString());
 						strMessage = strMessage + string.Format("{0} - {1}",strParameters.ToString(), ex.Message);
@@ -1370,7 +1367,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 			catch (Exception ex)
 			{
 				exOldLogging = ex;
-				throw(new Exception(string.Format("Failed to log for function name {0}, function parameters {1}, logging level {2} - {3})",strFunction,strParameters,((Enumerations.LoggingLevelEnum)Enumerations.LoggingLevelEnum.logException).ToString(), exOldLogging.Message),exOldLogging));
+				throw(new Exception(string.Format("Failed to log for function name {0}, function parameters {1}, logging level {2} - {3})",strFunction,strParameters,Enumerations.LoggingLevelEnum.logException.ToString(), exOldLogging.Message),exOldLogging));
 			}			
 		}
 
@@ -1398,7 +1395,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 			catch (Exception ex)
 			{
 				exOldLogging = ex;
-				throw(new Exception(string.Format("Failed to log for function name {0}, function parameters {1}, logging level {2} - {3})",strFunction,strParameters,((Enumerations.LoggingLevelEnum)enLoggingLevel).ToString(), exOldLogging.Message),exOldLogging));
+				throw(new Exception(string.Format("Failed to log for function name {0}, function parameters {1}, logging level {2} - {3})",strFunction,strParameters,enLoggingLevel.ToString(), exOldLogging.Message),exOldLogging));
 			}
 		}
 
@@ -1420,7 +1417,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 			catch (Exception ex)
 			{
 				exOldLogging = ex;
-				throw(new Exception(string.Format("Failed to log for function name {0}, function parameters {1}, logging level {2} - {3})",strFunction,strParameters,((Enumerations.LoggingLevelEnum)enLoggingLevel).ToString(), exOldLogging.Message),exOldLogging));
+				throw(new Exception(string.Format("Failed to log for function name {0}, function parameters {1}, logging level {2} - {3})",strFunction,strParameters,enLoggingLevel.ToString(), exOldLogging.Message),exOldLogging));
 			}		
 		}
 
@@ -1952,10 +1949,8 @@ namespace Lorvelio.CLDATAPI.DataAPI
 			}
 
 			string strErrorCode;
-			int intTemp = intErrorCode;
-			strErrorCode = string.Format("E{0}{1}{2:0000}","0100", m_strClassId, intTemp.ToString());
-			int enTemp = (int)enMachineSide;
-			throw(new NotSupportedException(string.Format("{0} Failed to {1} - {2}",strErrorCode.ToString(),strSource.ToString(),string.Format("machine side {0} is not valid ",enTemp.ToString())).ToString()));
+			strErrorCode = string.Format("E{0}{1}{2:0000}","0100", m_strClassId, intErrorCode.ToString());
+			throw(new NotSupportedException(string.Format("{0} Failed to {1} - {2}",strErrorCode.ToString(),strSource.ToString(),string.Format("machine side {0} is not valid ",((int)enMachineSide).ToString())).ToString()));
 		}
 
 		/// <summary>
@@ -1994,8 +1989,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		/// </summary>
 		protected string GetErrorCode(int intErrorCode)
 		{
-			int intTemp = intErrorCode;
-			return string.Format("E{0}{1}{2:0000}","0100", m_strClassId, intTemp.ToString());
+			return string.Format("E{0}{1}{2:0000}","0100", m_strClassId, intErrorCode.ToString());
 		}
 
 		/// <summary>
@@ -2004,16 +1998,13 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		/// </summary>
 		protected void CheckIntExtToolNo(int intToolNo, string strMessage)
 		{
-			int intToolNoTemp;
 			if (intToolNo<0)
 			{
-				intToolNoTemp = intToolNo;
-				ThrowNE(strMessage,string.Format("Unable to get internal/external tool - Tool is not registered with system yet - {0}",intToolNoTemp.ToString()));
+				ThrowNE(strMessage,string.Format("Unable to get internal/external tool - Tool is not registered with system yet - {0}",intToolNo.ToString()));
 			}
 			if (intToolNo==0)
 			{
-				intToolNoTemp=0;
-				ThrowNE(strMessage,string.Format("Unable to get internal/external tool - Tool is not mounted in the ATC/Turret yet - {0}",intToolNoTemp.ToString()));
+				ThrowNE(strMessage,string.Format("Unable to get internal/external tool - Tool is not mounted in the ATC/Turret yet - {0}",intToolNo.ToString()));
 			}
 		}
 
@@ -2025,7 +2016,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		{
 			if (m_enControlType <= Enumerations.ControlTypeEnum.P300M_P300MA_P300MB_P200MA_P200MB_P200MC)
 			{
-				ThrowNE(strMessage,string.Format("Function cannot be supported in current control type - {0}",((Enumerations.ControlTypeEnum)m_enControlType).ToString()));
+				ThrowNE(strMessage,string.Format("Function cannot be supported in current control type - {0}",m_enControlType.ToString()));
 			}
 		}
 
@@ -2037,7 +2028,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		{
 			if (m_enControlType > Enumerations.ControlTypeEnum.P300M_P300MA_P300MB_P200MA_P200MB_P200MC && m_blnSpecialControlType == false)
 			{
-				ThrowNE(strMessage,string.Format("Function cannot be supported in current control type - {0}",((Enumerations.ControlTypeEnum)m_enControlType).ToString()));
+				ThrowNE(strMessage,string.Format("Function cannot be supported in current control type - {0}",m_enControlType.ToString()));
 			}
 		}
 
@@ -2047,10 +2038,9 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		/// </summary>
 		protected void CheckStandardControlType(int intFunctionId, string strMessage)
 		{
-			bool blnTemp = true;
-			if (m_enControlType > Enumerations.ControlTypeEnum.P300M_P300MA_P300MB_P200MA_P200MB_P200MC && m_blnSpecialControlType == blnTemp)
+			if (m_enControlType > Enumerations.ControlTypeEnum.P300M_P300MA_P300MB_P200MA_P200MB_P200MC && m_blnSpecialControlType == true)
 			{
-				ThrowNE(strMessage,string.Format("Function cannot be supported in current control type - {0}",((Enumerations.ControlTypeEnum)m_enControlType).ToString()));
+				ThrowNE(strMessage,string.Format("Function cannot be supported in current control type - {0}",m_enControlType.ToString()));
 			}
 
 		}
@@ -2059,7 +2049,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		{
 			if (m_enControlType == enControlType) 
 			{
-				ThrowNE(strMessage,string.Format("Function cannot be supported in current control type - {0}",((Enumerations.ControlTypeEnum)m_enControlType).ToString()));
+				ThrowNE(strMessage,string.Format("Function cannot be supported in current control type - {0}",m_enControlType.ToString()));
 			}
 		}
 
@@ -2179,8 +2169,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		/// </summary>
 		private string GetExceptionErrorCode(int intErrorCode)
 		{
-			int intTemp = intErrorCode + 5000;
-			return string.Format("E{0:0000}{1:000}{2:0000}","0100", m_strClassId.ToString(), intTemp.ToString());
+			return string.Format("E{0:0000}{1:000}{2:0000}","0100", m_strClassId.ToString(), (intErrorCode + 5000).ToString());
 		}
 
 		/// <summary>
@@ -2345,10 +2334,9 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		private void RegisterOSPSpec(string strRegistryKey)
 		{
 			string strFunctionParameters = "";
-			RegistryKey blnKey = null;
+			RegistryKey objKey = null;
 			string strLogMessage = "";
 			string strFunctionName = MethodBase.GetCurrentMethod().ToString();
-			int intTemp;
 			Exception ex = null;
 			Monitor.Enter(MonitorObject);
 			bool blnError = false;
@@ -2359,18 +2347,17 @@ namespace Lorvelio.CLDATAPI.DataAPI
 				strFunctionParameters = strFunctionParameters + ") - ";
 				strLogMessage = strLogMessage + string.Format("write registry {0}",strRegistryKey);
 
-				blnKey = Registry.CurrentUser;
-				blnKey = blnKey.OpenSubKey(strRegistryKey,true);
-				if (blnKey == null)
+				objKey = Registry.CurrentUser;
+				objKey = objKey.OpenSubKey(strRegistryKey,true);
+				if (objKey == null)
 				{					
-					blnKey = Registry.CurrentUser.CreateSubKey(strRegistryKey);
+					objKey = Registry.CurrentUser.CreateSubKey(strRegistryKey);
 				}
-				intTemp = (int)m_enControlType;
 				// The control type is stored as its numeric value in string form.
-				blnKey.SetValue("OSPCONTROL", intTemp.ToString());
+				objKey.SetValue("OSPCONTROL", ((int)m_enControlType).ToString());
 
 				// A bool passed to SetValue is stored as the string "True" or "False".
-				blnKey.SetValue("MICRON",m_blnMicronOption);
+				objKey.SetValue("MICRON",m_blnMicronOption);
 				return;
 			}
 			catch (Exception ex1)

@@ -60,7 +60,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		public override void SetToolOffset(int intOffsetIndex, ToolOffsetAxisIndexEnum enAxisIndex, double dblValue, ToolSubSystemEnum enToolSubSystem, int intDataUnit)
 		{
 			// The offset index form is rejected on this control whatever arguments it gets.
-			throw new NotSupportedException(string.Format("Function cannot be supported by control type {0}", ((ControlTypeEnum)GetControlType()).ToString()));
+			throw new NotSupportedException(string.Format("Function cannot be supported by control type {0}", GetControlType().ToString()));
 		}
 		#endregion
 
@@ -199,7 +199,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		public override void AddToolOffset(int intOffsetIndex, ToolOffsetAxisIndexEnum enAxisIndex, double dblValue, ToolSubSystemEnum enToolSubSystem, int intDataUnit)
 		{
 			// The offset index form is not supported on this control.
-			throw new NotSupportedException(string.Format("Function cannot be supported by control type {0}", ((ControlTypeEnum)GetControlType()).ToString()));
+			throw new NotSupportedException(string.Format("Function cannot be supported by control type {0}", GetControlType().ToString()));
         }
 		#endregion
 
@@ -323,7 +323,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		public override void CalToolOffset(int intOffsetIndex, ToolOffsetAxisIndexEnum enAxisIndex, double dblValue, ToolSubSystemEnum enToolSubSystem, int intDataUnit)
 		{
 			// The offset index form is not supported on this control.
-			throw new NotSupportedException(string.Format("Function cannot be supported by control type {0}", ((ControlTypeEnum)GetControlType()).ToString()));
+			throw new NotSupportedException(string.Format("Function cannot be supported by control type {0}", GetControlType().ToString()));
 		}
         #endregion
 

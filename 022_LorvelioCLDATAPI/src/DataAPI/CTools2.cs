@@ -237,7 +237,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
             {
                 // When an exception is handled, the log records a return of 0 because intGetTool
                 // still holds its initial value.
-                strReturnMessage+=string.Format("Return {0} - ", (int)intGetTool);
+                strReturnMessage+=string.Format("Return {0} - ", intGetTool);
                 LogMessage(strMethod,strMessage,strReturnMessage,LoggingLevelEnum.logGet,blnExcep);
                 Monitor.Exit(MonitorObject);
             }
