@@ -23,11 +23,10 @@ namespace JSONComponent
         {
             // The logo comes from the JSON resource assembly; the name and details come from
             // ComponentResources.
-            PluginInformation jsonProtocolVersion = new PluginInformation(ComponentResources.ProtocolName,
-                                                                          ComponentResources.ProtocolDetails,
-                                                                          JSONComponent.JSONVersion.JSONResource.JSON_Logo,
-                                                                          ProtocolStyle.ProtocolStyle_Physical);
-            return jsonProtocolVersion;
+            return new PluginInformation(ComponentResources.ProtocolName,
+                                         ComponentResources.ProtocolDetails,
+                                         JSONComponent.JSONVersion.JSONResource.JSON_Logo,
+                                         ProtocolStyle.ProtocolStyle_Physical);
         }
     }
 }

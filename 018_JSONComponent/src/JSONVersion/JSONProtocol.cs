@@ -146,22 +146,22 @@ namespace JSONComponent.JSONVersion
             }
 
             // Some entries may exceed the standard limits, ignore them
-            foreach (TagEntryConfig machine in m_Configuration.TagConfiguration.Entries)
+            foreach (TagEntryConfig tagEntry in m_Configuration.TagConfiguration.Entries)
             {
                 // Index 11 and above is flagged here, but polling stops after list positions 0 to
                 // 9. Index and list position may be numbered differently.
-                if ((machine.Index >= 11) && (machine.Enabled == true))
+                if ((tagEntry.Index >= 11) && (tagEntry.Enabled == true))
                 {
-                    m_ParentTerminal.OnLogError("Enterprise feature enabled on non-enterprise install: Tag: '{0}' - {1}", machine.Index, machine.Tag);
+                    m_ParentTerminal.OnLogError("Enterprise feature enabled on non-enterprise install: Tag: '{0}' - {1}", tagEntry.Index, tagEntry.Tag);
                 }
             }
 
-            foreach (ThresholdTagEntryConfig pair in m_Configuration.ThresholdTagConfiguration.Entries)
+            foreach (ThresholdTagEntryConfig thresholdEntry in m_Configuration.ThresholdTagConfiguration.Entries)
             {
                 // Without enterprise every enabled threshold tag is over the limit.
-                if (pair.Enabled == true)
+                if (thresholdEntry.Enabled == true)
                 {
-                    m_ParentTerminal.OnLogError("Enterprise feature enabled on non-enterprise install: Threshold Tag: '{0}' - {1}", pair.Index, pair.Tag);
+                    m_ParentTerminal.OnLogError("Enterprise feature enabled on non-enterprise install: Threshold Tag: '{0}' - {1}", thresholdEntry.Index, thresholdEntry.Tag);
                 }
             }
         }
