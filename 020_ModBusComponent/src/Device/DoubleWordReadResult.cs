@@ -7,8 +7,8 @@ namespace ModBusComponent.Device
     public class DoubleWordReadResult
     {
         /// <summary>
-        /// Holds the two 16-bit registers as one 32-bit value, item2 in the upper half and item1 in
-        /// the lower half.
+        /// Holds the two 16-bit registers as one 32-bit value, highWord in the upper half and lowWord
+        /// in the lower half.
         /// </summary>
         private bool m_Success;
         private int m_Value;
@@ -17,15 +17,15 @@ namespace ModBusComponent.Device
         /// Initializes a new instance of the <see cref="DoubleWordReadResult" /> class.
         /// </summary>
         /// <param name="success">if set to <c>true</c> [success].</param>
-        /// <param name="item1">The item1.</param>
-        /// <param name="item2">The item2.</param>
-        public DoubleWordReadResult(bool success, ushort item1, ushort item2)
+        /// <param name="lowWord">The register read at the lower address.</param>
+        /// <param name="highWord">The register read at the next address.</param>
+        public DoubleWordReadResult(bool success, ushort lowWord, ushort highWord)
         {
             m_Success = success;
-            // item2 is shifted into the upper half, e.g. item1 = 0x1234 and item2 = 0x0001 give
-            // 0x00011234 = 70196. If item2 is 0x8000 or more, the sign bit is set and Value is
-            // negative.
-            m_Value = (item2 << 16) + item1;
+            // highWord is shifted into the upper half, e.g. lowWord = 0x1234 and highWord = 0x0001
+            // give 0x00011234 = 70196. If highWord is 0x8000 or more, the sign bit is set and Value
+            // is negative.
+            m_Value = (highWord << 16) + lowWord;
         }
 
         /// <summary>
