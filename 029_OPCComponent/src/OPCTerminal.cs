@@ -153,8 +153,8 @@ namespace OPCComponent
             {
                 if (tagConfig.Enabled)
                 {
-                    string errorFormath = "Enterprise feature enabled on non-enterprise install: Threshold Tag: '{0}' - {1}";
-                    OnLogError(errorFormath, tagConfig.Index, tagConfig.Tag);
+                    string errorFormat = "Enterprise feature enabled on non-enterprise install: Threshold Tag: '{0}' - {1}";
+                    OnLogError(errorFormat, tagConfig.Index, tagConfig.Tag);
                 }
             }
         }

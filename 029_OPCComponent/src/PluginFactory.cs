@@ -1,7 +1,6 @@
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_GUI;
 using OPCComponent;
-using System.Drawing;
 
 namespace OPCComponent
 {
@@ -29,7 +28,7 @@ namespace OPCComponent
             // resources.
             PluginInformation pluginInformation = new PluginInformation(Resources.ProtocolName,
                 Resources.ProtocolDetails,
-                (Image)Resources.OPC_DA_64x64,
+                Resources.OPC_DA_64x64,
                 ProtocolStyle.ETHERNET);
 
             return pluginInformation;
