@@ -359,36 +359,28 @@ namespace MTConnectComponent.Versions.Version1_4
 		/// </summary>
 		public ExecutionModeEnum GetExecutionMode(string path="")
 		{
-			var temp = m_Parser.IsReady(path);
-			if (temp)
+			if (m_Parser.IsReady(path))
 				return ExecutionModeEnum.Ready;
 
-			temp = m_Parser.IsActive(path);
-			if (temp)
+			if (m_Parser.IsActive(path))
 				return ExecutionModeEnum.Active;
 
-			temp = m_Parser.IsInterrupted(path);
-			if (temp)
+			if (m_Parser.IsInterrupted(path))
 				return ExecutionModeEnum.Interrupted;
 
-			temp = m_Parser.IsStopped(path);
-			if (temp)
+			if (m_Parser.IsStopped(path))
 				return ExecutionModeEnum.Stopped;
 
-			temp = m_Parser.IsFeedHold(path);
-			if (temp)
+			if (m_Parser.IsFeedHold(path))
 				return ExecutionModeEnum.FeedHold;
 
-			temp = m_Parser.IsPrgStopped(path);
-			if (temp)
+			if (m_Parser.IsPrgStopped(path))
 				return ExecutionModeEnum.PrgStopped;
 
-			temp = m_Parser.IsPrgOptionalStop(path);
-			if (temp)
+			if (m_Parser.IsPrgOptionalStop(path))
 				return ExecutionModeEnum.PrgOptionalStop;
 
-			temp = m_Parser.IsPrgCompleted(path);
-			if (temp)
+			if (m_Parser.IsPrgCompleted(path))
 				return ExecutionModeEnum.PrgCompleted;
 
 			var info = m_Parser.GetTagText("Execution", path);
@@ -400,24 +392,19 @@ namespace MTConnectComponent.Versions.Version1_4
 
 		private ControllerModeEnum GetControllerMode(string path="")
 		{
-			var temp = m_Parser.IsAutomatic(path);
-			if (temp)
+			if (m_Parser.IsAutomatic(path))
 				return ControllerModeEnum.Auto;
 
-			temp = m_Parser.IsManual(path);
-			if (temp)
+			if (m_Parser.IsManual(path))
 				return ControllerModeEnum.Manual;
 
-			temp = m_Parser.IsMDI(path);
-			if (temp)
+			if (m_Parser.IsMDI(path))
 				return ControllerModeEnum.MDI;
 
-			temp = m_Parser.IsSemiAutomatic(path);
-			if (temp)
+			if (m_Parser.IsSemiAutomatic(path))
 				return ControllerModeEnum.SemiAuto;
 
-			temp = m_Parser.IsEdit(path);
-			if (temp)
+			if (m_Parser.IsEdit(path))
 				return ControllerModeEnum.Edit;
 
 			var info = m_Parser.GetTagText("ControllerMode", path);
