@@ -426,11 +426,11 @@ namespace MTConnectComponent.Versions.Version1_3
 		/// </summary>
 		public string XPathEvaluate(string xpath)
 		{
-			var xPath2NodeIterator = this.Navigator.XPath2Evaluate(xpath, this.NameManager);
-            var xPath2NodeIter = xPath2NodeIterator as XPath2NodeIterator;
-			if (xPath2NodeIterator != null && xPath2NodeIter != null && xPath2NodeIter.Count != 0)
+			var result = this.Navigator.XPath2Evaluate(xpath, this.NameManager);
+            var iterator = result as XPath2NodeIterator;
+			if (result != null && iterator != null && iterator.Count != 0)
 			{
-				return xPath2NodeIterator.ToString();
+				return result.ToString();
 			}
 			var evaluatedStrings = this.Navigator.XPath2Evaluate(xpath, this.NameManager) as IEnumerable<string>;
 			if (evaluatedStrings != null)
@@ -484,7 +484,7 @@ namespace MTConnectComponent.Versions.Version1_3
 				}
 				if (node3.NodeType == XmlNodeType.Element)
 				{
-                    var element = (XElement)node3 as XElement;
+                    var element = node3 as XElement;
                     return element.Value;
 				}
 				if (node3.NodeType == XmlNodeType.Attribute)
@@ -754,9 +754,9 @@ namespace MTConnectComponent.Versions.Version1_3
 		/// </summary>
 		public bool NodeExists(string xpath)
 		{
-            var xPath2NodeIterator = this.Navigator.XPath2Evaluate(xpath, this.NameManager);
-            var xPath2NodeIter = xPath2NodeIterator as XPath2NodeIterator;
-            if (xPath2NodeIterator != null && xPath2NodeIter != null && xPath2NodeIter.Count != 0)
+            var result = this.Navigator.XPath2Evaluate(xpath, this.NameManager);
+            var iterator = result as XPath2NodeIterator;
+            if (result != null && iterator != null && iterator.Count != 0)
 			{
 				return true;
 			}
@@ -789,11 +789,11 @@ namespace MTConnectComponent.Versions.Version1_3
 
 		public string SelectFirstNodeText(string xpath)
 		{
-			var xPath2NodeIterator = this.Navigator.XPath2Evaluate(xpath, this.NameManager);
-            var xPath2NodeIter = xPath2NodeIterator as XPath2NodeIterator;
-            if (xPath2NodeIterator != null && xPath2NodeIter != null && xPath2NodeIter.Count == 1)
+			var result = this.Navigator.XPath2Evaluate(xpath, this.NameManager);
+            var iterator = result as XPath2NodeIterator;
+            if (result != null && iterator != null && iterator.Count == 1)
 			{
-				return xPath2NodeIterator.ToString();
+				return result.ToString();
 			}
 			var evaluatedStrings = this.Navigator.XPath2Evaluate(xpath, this.NameManager) as IEnumerable<string>;
 			if (evaluatedStrings != null)
@@ -847,7 +847,7 @@ namespace MTConnectComponent.Versions.Version1_3
 				}
 				if (node3.NodeType == XmlNodeType.Element)
 				{
-					var element = (XElement)node3 as XElement;
+					var element = node3 as XElement;
 					return element.Value;
 				}
 				if (node3.NodeType == XmlNodeType.Attribute)
