@@ -91,8 +91,8 @@ namespace MTConnectComponent.GUIComponents
                         try
                         {
                             WebClient = new Predator.Net.WebClient(5000);
-                            var sceneeXML = WebClient.DownloadString(addressToCheck);
-                            m_Machines = MachineDescriptorParser.Parse(addressToCheck, sceneeXML); //< Sets up the list of machines.
+                            var probeXml = WebClient.DownloadString(addressToCheck);
+                            m_Machines = MachineDescriptorParser.Parse(addressToCheck, probeXml); //< Sets up the list of machines.
                             if (m_Machines.Count > 0)
                                 return; // The address is valid.
                         }
@@ -121,8 +121,8 @@ namespace MTConnectComponent.GUIComponents
                             try
                             {
                                 WebClient = new Predator.Net.WebClient(5000);
-                                var sceneeXML = WebClient.DownloadString(addressToCheck); //< Throws an exception when the address is invalid.
-                                m_Machines = MachineDescriptorParser.Parse(addressToCheck, sceneeXML); //< Sets up the list of machines.
+                                var probeXml = WebClient.DownloadString(addressToCheck); //< Throws an exception when the address is invalid.
+                                m_Machines = MachineDescriptorParser.Parse(addressToCheck, probeXml); //< Sets up the list of machines.
                                 if (m_Machines.Count > 0)
                                 {
                                     // Address is rewritten only when a trimmed form succeeded, so
