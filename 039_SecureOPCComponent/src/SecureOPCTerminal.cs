@@ -91,10 +91,10 @@ namespace SecureOPCComponent
                             // byte, and the text is cut at the first '\0'. If no zero byte is
                             // present, IndexOf returns -1 and Substring throws, so the whole poll
                             // lands in the catch block.
-                            var movedError = new byte[32767];
-                            SecureWrap.Configure(movedError, 32767);
+                            var configResult = new byte[short.MaxValue];
+                            SecureWrap.Configure(configResult, short.MaxValue);
                             Thread.Sleep(TimeSpan.FromSeconds(5));
-                            var configError = Encoding.ASCII.GetString(movedError);
+                            var configError = Encoding.ASCII.GetString(configResult);
                             configError = configError.Substring(0, configError.IndexOf('\0'));
                             OnLogTrace("Configuring result: {0}", configError);
                         });
@@ -103,8 +103,8 @@ namespace SecureOPCComponent
                 // minute, and the third busy in a row reports the machine as unresponsive, so one
                 // poll can block for about three minutes.
                 var retries = 0;
-                var movedProbeResult = false;
-                var movedString = "";
+                var busyWait = false;
+                var responseOutput = "";
                 string[] probeResult;
                 do
                 {
@@ -117,7 +117,7 @@ namespace SecureOPCComponent
                     {
                         // The probe result has failed here, so the status text is read back only
                         // to decide between reconfiguring, waiting or giving up.
-                        ResponseStatusEnum rsResult = SecureWrap.GetResponseStatus(out movedString, out string status, out string message);
+                        ResponseStatusEnum rsResult = SecureWrap.GetResponseStatus(out responseOutput, out string status, out string message);
                         OnLogTrace("Probe Failed - Status:'{0}' Message: '{1}'", status, message);
                         this.ReportGetResponseStatus(rsResult);
                         // If the probe failed since it has NOT been configured, we want to try to configure
@@ -144,7 +144,7 @@ namespace SecureOPCComponent
                                     return;
                             }
 
-                            movedProbeResult = true;
+                            busyWait = true;
                             continue;
                         }
 
@@ -170,9 +170,9 @@ namespace SecureOPCComponent
                         return;
                     }
 
-                    movedProbeResult = false;
+                    busyWait = false;
                 }
-                while (movedProbeResult);
+                while (busyWait);
 
                 // Recovery to Connected happens only from Unresponsive; a CommunicationIssue state
                 // is not changed here.
