@@ -72,10 +72,9 @@ namespace SecureSiemensComponent.SecureSiemensDevice
             // channel to apply.
             MachineStatusDataElements();
 
-            byte[] buff = new byte[32767];
-            short length = 32767;
+            byte[] buff = new byte[short.MaxValue];
 
-            bool result = SecureWrap.Configure(buff, length);
+            bool result = SecureWrap.Configure(buff, short.MaxValue);
 
             // Blocks the calling thread for a fixed 5 seconds after configuring.
             System.Threading.Thread.Sleep(TimeSpan.FromSeconds(5));
