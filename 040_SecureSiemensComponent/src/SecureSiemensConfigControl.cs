@@ -74,8 +74,8 @@ namespace SecureSiemensComponent
                 do
                 {
                     handler = eventHandler;
-                    EventHandler handler2 = (EventHandler) Delegate.Combine(handler, value);
-                    eventHandler = System.Threading.Interlocked.CompareExchange<EventHandler>(ref SettingsChangedEvent, handler2, handler);
+                    EventHandler newHandler = (EventHandler) Delegate.Combine(handler, value);
+                    eventHandler = System.Threading.Interlocked.CompareExchange<EventHandler>(ref SettingsChangedEvent, newHandler, handler);
                 } while ((object) eventHandler != handler);
             }
             remove
@@ -85,8 +85,8 @@ namespace SecureSiemensComponent
                 do
                 {
                     handler = eventHandler;
-                    EventHandler handler3 = (EventHandler) Delegate.Remove(handler, value);
-                    eventHandler = System.Threading.Interlocked.CompareExchange<EventHandler>(ref SettingsChangedEvent, handler3, handler);
+                    EventHandler newHandler = (EventHandler) Delegate.Remove(handler, value);
+                    eventHandler = System.Threading.Interlocked.CompareExchange<EventHandler>(ref SettingsChangedEvent, newHandler, handler);
                 } while ((object) eventHandler != handler);
             }
         }
