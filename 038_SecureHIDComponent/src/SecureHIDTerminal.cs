@@ -343,8 +343,8 @@ namespace SecureHIDComponent
 
 			// 32 * 1024 - 1 = 32767 bytes, which is exactly short.MaxValue, so the length cast on
 			// the next line does not overflow.
-			var _Reserved = new byte[32 * 1024 - 1]; // a 32kB wrapper call limitation, but minus one so a trailing 0 can fit
-			SecureWrap.Configure(_Reserved, (short)_Reserved.Length);
+			var configResult = new byte[32 * 1024 - 1]; // a 32kB wrapper call limitation, but minus one so a trailing 0 can fit
+			SecureWrap.Configure(configResult, (short)configResult.Length);
 		}
 
 		private void ProcessHIDMessages(string[] predatorHIDMessages)
