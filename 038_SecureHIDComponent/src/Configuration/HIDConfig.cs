@@ -56,7 +56,7 @@ namespace SecureHIDComponent.Configuration
 
             // Entries
             for (int outer = 0; outer < entryCount; outer++)
-                foreach (string entry in Entries[(int)outer].EntriesSaveSlots())
+                foreach (string entry in Entries[outer].EntriesSaveSlots())
                 {
                     // Each entry adds four keys, so entryCount 50 yields 11 + 200 = 211 keys; an
                     // entryCount above Entries.Count throws ArgumentOutOfRangeException.
