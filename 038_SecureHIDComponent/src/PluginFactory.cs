@@ -21,11 +21,9 @@ namespace SecureHIDComponent
         PluginInformation IPluginFactory.GetProtocolInformation()
         {
             // Name, details and icon come from the resource file.
-            PluginInformation pInfo = new PluginInformation
+            return new PluginInformation
                 (Resources.ProtocolName, Resources.ProtocolDetails,
                 Resources.SecureHID_64, ProtocolStyle.HTTP);
-
-            return pInfo;
         }
     }
 }

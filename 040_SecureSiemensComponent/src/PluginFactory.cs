@@ -22,14 +22,11 @@ namespace SecureSiemensComponent
 
         PluginInformation IPluginFactory.GetProtocolInformation()
         {
-            PluginInformation pluginInformation =
-                new PluginInformation(
+            return new PluginInformation(
                     SecureSiemensResources.ProtocolName,
                     SecureSiemensResources.ProtocolDetails,
                     SecureSiemensResources.Secure_Siemens_MDC_64x64,
                     ProtocolStyle.Eshed);
-
-            return pluginInformation;
         }
     }
 }

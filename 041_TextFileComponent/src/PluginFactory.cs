@@ -39,12 +39,10 @@ namespace TextFileComponent
         {
             // Marked as a Collector style protocol. The name, details and icon are read from the
             // assembly resources on every call.
-            PluginInformation ret = new PluginInformation(Resources.ProtocolName,
-                                                          Resources.ProtocolDetails,
-                                                          Resources.TextFileIcon,
-                                                          ProtocolStyle.Collector);
-
-            return ret;
+            return new PluginInformation(Resources.ProtocolName,
+                                         Resources.ProtocolDetails,
+                                         Resources.TextFileIcon,
+                                         ProtocolStyle.Collector);
         }
     }
 }
