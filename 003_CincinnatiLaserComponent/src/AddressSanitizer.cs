@@ -10,8 +10,6 @@ namespace CincinnatiLaserComponent
     {
         public static string Sanitize(string location)
         {            
-            var result = string.Empty;
-
             // A trailing backslash is added only when missing, so the date never fuses onto the
             // folder name.
             if (!location.EndsWith("\\"))
@@ -21,9 +19,7 @@ namespace CincinnatiLaserComponent
 
             var now = DateTime.Now;
             
-            result = location + now.ToString("yyyyMMdd") + ".xml";
-
-            return result;
+            return location + now.ToString("yyyyMMdd") + ".xml";
         }
     }
 }

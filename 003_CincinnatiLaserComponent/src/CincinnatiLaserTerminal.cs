@@ -45,8 +45,8 @@ namespace CincinnatiLaserComponent
             // parsing is skipped for this poll.
             if (loaderResponse.Item1 != MachineState.None)
             {
-                string idleMessage = m_StatusStateMachine.StatusState.ChangeStateTo(loaderResponse.Item1);
-                OnMessageReceived(idleMessage);
+                string loaderStateMessage = m_StatusStateMachine.StatusState.ChangeStateTo(loaderResponse.Item1);
+                OnMessageReceived(loaderStateMessage);
                 return;
             }
 
