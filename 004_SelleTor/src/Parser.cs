@@ -134,10 +134,10 @@ namespace SelleTor
             List<string> strings = new List<string>();
             for (int n = 0; n < items.Count; n++)
             {
-                string surrogate = items[n].InnerText;
-                if (!string.IsNullOrWhiteSpace(surrogate))
+                string innerText = items[n].InnerText;
+                if (!string.IsNullOrWhiteSpace(innerText))
                 {
-                    strings.Add(surrogate);
+                    strings.Add(innerText);
                 }
             }
 

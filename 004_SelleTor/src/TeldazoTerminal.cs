@@ -385,7 +385,7 @@ namespace SelleTor
         /// Returns State_Program_Override when the running program's name matches an enabled entry;
         /// otherwise the given state is passed through unchanged.
         /// </summary>
-        private Tuple<MachineState, string> GetProgramOverrideState(MachineState apiState)
+        private Tuple<MachineState, string> GetProgramOverrideState(MachineState machineState)
         {
             var enabledCheck = false;
             foreach (var entry in m_Configuration.ProgramOverride.Entries)
@@ -400,7 +400,7 @@ namespace SelleTor
             // No enabled entries means the program name is not read at all.
             if (!enabledCheck)
             {
-                return new Tuple<MachineState, string>(apiState, null);
+                return new Tuple<MachineState, string>(machineState, null);
             }
 
             var machineProgramName = string.Empty;
@@ -408,14 +408,14 @@ namespace SelleTor
             {
                 if (!m_Device.Parser.HasProgramName())
                 {
-                    return new Tuple<MachineState, string>(apiState, null);
+                    return new Tuple<MachineState, string>(machineState, null);
                 }
 
                 machineProgramName = m_Device.Parser.ProgramName();
             }
             catch
             {
-                return new Tuple<MachineState, string>(apiState, null);
+                return new Tuple<MachineState, string>(machineState, null);
             }
 
             for (var iterator = 0; iterator < m_Configuration.ProgramOverride.Entries.Count; iterator++)
@@ -429,7 +429,7 @@ namespace SelleTor
                 }
             }
 
-            return new Tuple<MachineState, string>(apiState, null);
+            return new Tuple<MachineState, string>(machineState, null);
         }
 
         private string ProcessProgramNameStateVariable(string result)
@@ -857,8 +857,7 @@ namespace SelleTor
                 {
                     // Strips any directory part, so "C:\progs\PART1.NC" becomes "PART1.NC";
                     // invalid path characters throw and are logged.
-                    var sanitizedPath = System.IO.Path.GetFileName(programName);
-                    fileName = sanitizedPath;
+                    fileName = System.IO.Path.GetFileName(programName);
                 }
                 catch
                 {
