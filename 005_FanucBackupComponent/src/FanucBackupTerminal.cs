@@ -464,7 +464,6 @@ namespace FanucBackupComponent
         {
             handle = 0;
             short output = 0;
-            HandleResult hResult;
             try
             {
                 // The node must be set as the default before cnc_allclibhndl, because that call
@@ -474,11 +473,9 @@ namespace FanucBackupComponent
                 switch (output)
                 {
                     case (short)HandleResult.ResouceAllocationFailure:
-                        hResult = HandleResult.ResouceAllocationFailure;
-                        return hResult;
+                        return HandleResult.ResouceAllocationFailure;
                     case (short)HandleResult.BindFailure:
-                        hResult = HandleResult.BindFailure;
-                        return hResult;
+                        return HandleResult.BindFailure;
                     default:
                         output = FWLIB32.cnc_allclibhndl(ref handle);
                         OnLogTrace("cnc_allclibhndl(ref handle) = {0}\r\n", output);
@@ -637,7 +634,7 @@ namespace FanucBackupComponent
                             OnLogTrace("Succeeded connecting to Fanuc machine");
                             return true;
                         default:
-                            OnLogTrace("API error. Error Code {0}", (int)handleResult);
+                            OnLogTrace("API error. Error Code {0}", handleResult);
                             continue;
                     }
                 }

@@ -42,7 +42,7 @@ namespace FanucBackupComponent
                 {
                     results.Add(parsedValue);
                 }
-                foundIndex = parseText.IndexOf(baseSearch, foundIndex + +baseSearch.Length + variableLengthSearch);
+                foundIndex = parseText.IndexOf(baseSearch, foundIndex + baseSearch.Length + variableLengthSearch);
                 variableLengthSearch = 1;
             }
 
