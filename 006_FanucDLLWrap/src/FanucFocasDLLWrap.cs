@@ -589,12 +589,12 @@ namespace FanucDLLWrap
                 sysInfo.cnc_type[1] = '\0';
                 return MachineSeries.Unknown;
             }
-            string axis;
+            string cncType;
             try
             {
                 // The code string is taken before control characters are replaced below. A " 0"
                 // match therefore comes from a real space sent by the controller.
-                axis = sysInfo.cnc_type[0].ToString() + sysInfo.cnc_type[1];
+                cncType = sysInfo.cnc_type[0].ToString() + sysInfo.cnc_type[1];
             }
             catch (Exception)
             {
@@ -620,7 +620,7 @@ namespace FanucDLLWrap
             }
 
             // Several codes map to the same series enum value. Any code not listed gives Unknown.
-            switch (axis)
+            switch (cncType)
             { 
                 case "15":
                     return MachineSeries.Series_150i;
@@ -724,11 +724,10 @@ namespace FanucDLLWrap
 
             // The byte is stored inverted. For example, a raw 0x9B (155) inverts to 100.
             byte foRaw = (byte)~g012;
-            var value = (short)foRaw;
             // The value is rounded to the nearest 5, with midpoints going up. For example, 102
             // becomes 20.4, rounds to 20, and gives 100. A value of 103 becomes 20.6, rounds to
             // 21, and gives 105.
-            return Convert.ToInt16(Math.Round(value / 5.0, MidpointRounding.AwayFromZero) * 5.0);
+            return Convert.ToInt16(Math.Round(foRaw / 5.0, MidpointRounding.AwayFromZero) * 5.0);
         }
 
         [HandleProcessCorruptedStateExceptions]
