@@ -48,7 +48,7 @@ namespace FanucRobotComponent
 		public static Tuple<bool, string> DownloadRegisterPage(string address, IPredatorWebClient webClient = null)
 		{
 			Tuple<bool, string> result = new Tuple<bool, string>(false, string.Empty);
-			string statusPageContent = "";
+			string registerPageContent = "";
 			string addressCorrected = "";
 
 			if (webClient == null)
@@ -62,8 +62,8 @@ namespace FanucRobotComponent
 				{
 					addressCorrected = AddressSanitizer.SanitizeRegisterAddress(address);
 					webClient.Timeout = 90 * 1000;
-					statusPageContent = webClient.DownloadString(addressCorrected);
-					result = new Tuple<bool, string>(true, statusPageContent);
+					registerPageContent = webClient.DownloadString(addressCorrected);
+					result = new Tuple<bool, string>(true, registerPageContent);
 				}
 				catch (Exception)
 				{
