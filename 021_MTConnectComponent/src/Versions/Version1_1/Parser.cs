@@ -219,16 +219,12 @@ namespace MTConnectComponent.Versions.Version1_1
         {
             // Ensure that there is a controller mode tag and it's not in 
             // an UNAVAILABLE state
-            if (IsTagValid("ControllerMode", path, "Events", "") ||
-                IsTagValid("Mode", path, "Events", ""))
+            // A missing tag yields empty text, which is not UNAVAILABLE, so each tag counts
+            // only when it is present and not UNAVAILABLE.
+            if ((IsTagValid("ControllerMode", path, "Events", "") && !IsTagUnAvailable("ControllerMode", path)) ||
+                (IsTagValid("Mode", path, "Events", "") && !IsTagUnAvailable("Mode", path)))
             {
-                // A missing tag yields empty text, which is not UNAVAILABLE, so each tag counts
-                // only when it is present and not UNAVAILABLE.
-                if ((IsTagValid("ControllerMode", path, "Events", "") && !IsTagUnAvailable("ControllerMode", path)) ||
-                    (IsTagValid("Mode", path, "Events", "") && !IsTagUnAvailable("Mode", path)))
-                {
-                    return true;
-                }
+                return true;
             }
 
             return false;

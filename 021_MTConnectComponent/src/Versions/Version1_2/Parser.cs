@@ -203,15 +203,12 @@ namespace MTConnectComponent.Versions.Version1_2
 
         public bool IsControllerModeValid(string path="")
         {
-            if (IsTagValid("ControllerMode", path) || IsTagValid("Mode", path))
+            // Either tag name is accepted. A missing tag reads as empty rather than
+            // UNAVAILABLE, so each tag counts only when it is present and not UNAVAILABLE.
+            if ((IsTagValid("ControllerMode", path) && !IsTagUnAvailable("ControllerMode", path))
+                || (IsTagValid("Mode", path) && !IsTagUnAvailable("Mode", path)))
             {
-                // Either tag name is accepted. A missing tag reads as empty rather than
-                // UNAVAILABLE, so each tag counts only when it is present and not UNAVAILABLE.
-                if ((IsTagValid("ControllerMode", path) && !IsTagUnAvailable("ControllerMode", path))
-                    || (IsTagValid("Mode", path) && !IsTagUnAvailable("Mode", path)))
-                {
-                    return true;
-                }
+                return true;
             }
             
             return false;

@@ -98,15 +98,12 @@ namespace MTConnectComponent.Versions.Version1_3
 
 		public bool IsControllerModeValid(string path = "")
 		{
-			if (this.IsTagValid("ControllerMode", path) || this.IsTagValid("Mode", path))
+			// Either tag may be present, because controllers report the mode as ControllerMode
+			// or as Mode. Since a missing tag reads as not UNAVAILABLE, each tag counts only
+			// when it is present and not UNAVAILABLE.
+			if ((this.IsTagValid("ControllerMode", path) && !this.IsTagUnAvailable("ControllerMode", path)) || (this.IsTagValid("Mode", path) && !this.IsTagUnAvailable("Mode", path)))
 			{
-				// Either tag may be present, because controllers report the mode as ControllerMode
-				// or as Mode. Since a missing tag reads as not UNAVAILABLE, each tag counts only
-				// when it is present and not UNAVAILABLE.
-				if ((this.IsTagValid("ControllerMode", path) && !this.IsTagUnAvailable("ControllerMode", path)) || (this.IsTagValid("Mode", path) && !this.IsTagUnAvailable("Mode", path)))
-				{
-					return true;
-				}
+				return true;
 			}
 			return false;
 		}
