@@ -49,6 +49,9 @@ Public Class LorvelioIOReader
     Public Function GetLorvelioIOList() As IEnumerable(Of LorvelioIOPointInfo)
         _OkIoContext = New CsvContext
         If SimMode Then
+            ' An earlier stream and reader from a previous call are released before they are replaced.
+            If _IOFileStreamReader IsNot Nothing Then _IOFileStreamReader.Dispose()
+            If _testIOCsv IsNot Nothing Then _testIOCsv.Dispose()
             ' The resource name is the root namespace plus the file name from settings.
             _testIOCsv = System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("Lorvelio_IO." & My.Settings.SimFile)
             ' The stream and reader stay in fields until Dispose releases them.
