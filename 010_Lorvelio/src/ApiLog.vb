@@ -8,6 +8,7 @@ Imports macman
 Public Class ApiLog  'singleton class
 
     Private Shared m_LockObject As Object
+    Private Shared ReadOnly m_InstanceLock As New Object
 
     Private monitor As RegistryUtils.RegistryMonitor
 
@@ -191,11 +192,20 @@ Public Class ApiLog  'singleton class
             initConnection()
             'delete all records more than 100,000 in one bulk.
             Dim trans As FbTransaction = connection.BeginTransaction()
-            ' This keeps roughly the newest 100,000 rows by seq_id. If max is 250000, rows below
-            ' 150000 go. On an empty table the subquery is NULL, so nothing is deleted.
-            command = New FbCommand("delete from logging where seq_id < (select max(seq_id)-100000 from logging)", connection, trans)
-            command.ExecuteNonQuery()
-            trans.Commit()
+            Try
+                ' This keeps roughly the newest 100,000 rows by seq_id. If max is 250000, rows below
+                ' 150000 go. On an empty table the subquery is NULL, so nothing is deleted.
+                command = New FbCommand("delete from logging where seq_id < (select max(seq_id)-100000 from logging)", connection, trans)
+                command.ExecuteNonQuery()
+                trans.Commit()
+            Catch
+                Try
+                    trans.Rollback()
+                Finally
+                    connection.Close()
+                End Try
+                Throw
+            End Try
 
             FbConnection.ClearAllPools()
             command.Dispose() 'don't need this command any more
@@ -295,27 +305,31 @@ Public Class ApiLog  'singleton class
     Public Shared Function GetInstance(ByVal pathToDB As String) As ApiLog
         ' Only the first call creates the instance. Later calls ignore pathToDB and return the
         ' existing object.
-        If flag = False Then 'new flag
-            dbPath = pathToDB
-            myInstance = New ApiLog
-            flag = True
-            Return myInstance
-        Else
-            Return myInstance
-        End If
+        SyncLock m_InstanceLock
+            If flag = False Then 'new flag
+                dbPath = pathToDB
+                myInstance = New ApiLog
+                flag = True
+                Return myInstance
+            Else
+                Return myInstance
+            End If
+        End SyncLock
     End Function
 
     
     Public Shared Function GetInstance() As ApiLog
         ' Without a path, the database is taken from the assembly folder, unless an earlier call
         ' already set dbPath.
-        If flag = False Then ' new flag
-            myInstance = New ApiLog
-            flag = True
-            Return myInstance
-        Else
-            Return myInstance
-        End If
+        SyncLock m_InstanceLock
+            If flag = False Then ' new flag
+                myInstance = New ApiLog
+                flag = True
+                Return myInstance
+            Else
+                Return myInstance
+            End If
+        End SyncLock
     End Function
 
     Public Shared Event logLevelChanged()
@@ -332,9 +346,14 @@ Public Class ApiLog  'singleton class
                 Dim trans As FbTransaction = connection.BeginTransaction
                 ' The 100,000 limit is written into the SQL text here. MAX_LOGGING_RECORDS_ is not
                 ' read.
-                delCommand = New FbCommand("delete from logging where seq_id < (select max(seq_id)-100000 from logging)", connection, trans)
-                delCommand.ExecuteNonQuery()
-                trans.Commit()
+                Try
+                    delCommand = New FbCommand("delete from logging where seq_id < (select max(seq_id)-100000 from logging)", connection, trans)
+                    delCommand.ExecuteNonQuery()
+                    trans.Commit()
+                Catch
+                    trans.Rollback()
+                    Throw
+                End Try
                 delCommand.Dispose()
                 m_intLoggingRecords = 0 ' ..Reset for next round of counting 
             End If

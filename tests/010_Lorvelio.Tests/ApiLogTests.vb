@@ -54,4 +54,28 @@ Public Class ApiLogTests
         Assert.Equal(10, CInt(Query(strFolder, "select min(seq_id) from logging")))
     End Sub
 
+    <Fact>
+    Public Sub LogGoesOnAfterATrimThatFails()
+        Dim strFolder As String = CreateLogDatabase()
+        Dim objLog As ApiLog = ApiLog.GetInstance(strFolder)
+        Query(strFolder, "alter table logging alter seq_id restart with 200000")
+        Query(strFolder, "insert into logging (seq_id, logging_level) values (1, 2)")
+
+        ' Another connection holds an old row, so the trim after the 1001st row fails.
+        Using objConnection As New FbConnection(ApiLogDatabase.ConnectionString(strFolder))
+            objConnection.Open()
+            Using objTransaction As FbTransaction = objConnection.BeginTransaction()
+                Using objCommand As New FbCommand("update logging set logging_level = 1 where seq_id = 1", objConnection, objTransaction)
+                    objCommand.ExecuteNonQuery()
+                End Using
+                For intRow As Integer = 1 To 1001
+                    objLog.log("TestApp", "Method", "CApiLogTest", "(io)", "message", ApiLog.loggingRequestType.logSet)
+                Next
+            End Using
+        End Using
+
+        objLog.log("TestApp", "After", "CApiLogTest", "(io)", "message", ApiLog.loggingRequestType.logSet)
+        Assert.Equal(1, CInt(Query(strFolder, "select count(*) from logging where method_name = 'After'")))
+    End Sub
+
 End Class
