@@ -20,6 +20,7 @@ Namespace CommandAPI
         ''' Shared by all instances; it guards changes to the logging level.
         ''' </summary>
         Protected Shared m_objBaseLock As Object
+        Private Shared ReadOnly m_objInitLock As New Object
 
         Private Const m_strOCJCommandAPILib As String = "C:\OSP-P\VOLANTE\CRAD\GCMDAPI.EXE"
         Private Const m_strOCJSoftswitchILib As String = "C:\OSP-P\VOLANTE\Softswitch.EXE"
@@ -67,7 +68,7 @@ Namespace CommandAPI
 
         Public Sub New(ByVal strClassId As String, ByVal strClassName As String)
 
-            SyncLock Threading.Thread.CurrentThread
+            SyncLock m_objInitLock
 
                 Dim blnError As Boolean
 
@@ -204,7 +205,7 @@ Namespace CommandAPI
 
         Public Sub New(ByVal strClassId As String, ByVal strClassName As String, ByVal strLoggingName As String)
 
-            SyncLock Threading.Thread.CurrentThread
+            SyncLock m_objInitLock
 
                 Dim blnError As Boolean
 
@@ -635,7 +636,7 @@ Namespace CommandAPI
 
             Catch ex As Exception
 
-                Throw New Exception(String.Format("Failed to log for function name 0, function parameters 1, logging level 2 - 3)", strFunctionName, strParameters, enLoggingLevel.ToString(), ex.Message), ex)
+                Throw New Exception(String.Format("Failed to log for function name {0}, function parameters {1}, logging level {2} - {3})", strFunctionName, strParameters, enLoggingLevel.ToString(), ex.Message), ex)
             End Try
 
         End Sub
@@ -1029,7 +1030,7 @@ Namespace CommandAPI
 
             ' The code is "E", then LIBRARY_ID, then the class id given to the constructor, then
             ' the function id.
-            strErrorCode = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode.ToString)
+            strErrorCode = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
 
             GetErrorCode = strErrorCode
 
@@ -1054,7 +1055,7 @@ Namespace CommandAPI
             ' Exception codes are offset by 5000, so function id 12 yields 5012 in the code.
             intErrorCode = intErrorCode + 5000
 
-            strExceptionCode = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode.ToString)
+            strExceptionCode = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
 
             GetExceptionErrorCode = strExceptionCode
 
