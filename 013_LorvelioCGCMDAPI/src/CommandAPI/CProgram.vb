@@ -12,7 +12,7 @@ Namespace CommandAPI
         ''' The lock is Shared, so controller calls from every CProgram instance are serialized on
         ''' one object, not one lock per instance.
         ''' </summary>
-        Shared m_objLock As Object
+        Shared m_objLock As Object = New Object
 
 #End Region
 
@@ -30,7 +30,7 @@ Namespace CommandAPI
             Dim strExternalMessage As String = ""
             Dim blnError As Boolean = False
             Try
-                ' Only the first construction creates the lock. Later instances reuse it, so their
+                ' The lock is created once with the class. Every instance reuses it, so their
                 ' calls share the same serialization.
                 If m_objLock Is Nothing Then m_objLock = New Object()
 
