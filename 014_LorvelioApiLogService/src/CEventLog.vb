@@ -82,23 +82,24 @@ Friend Class CEventLog
         ' If the key is missing or any read fails, both Exception and Info are logged, wider than
         ' the field default of Exception only.
         Try
-            Dim progRegKey As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\OAC\Thinc-API", False)
+            Using progRegKey As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\OAC\Thinc-API", False)
 
-            If Not (progRegKey Is Nothing) Then
-                ' A missing value converts to False, so an existing key without it turns logging
-                ' off.
-                LoggingEnabled = CBool(progRegKey.GetValue("loggingEnabled"))
-                Dim strType As String = CStr(progRegKey.GetValue("loggingType"))
-                Dim enType As LoggingTypeEnum
-                ' The value is a bit mask, for example "3" = Exception + Info and "7" adds Debug.
-                ' A non-numeric value throws, and the Catch then also replaces the loggingEnabled
-                ' read just above.
-                enType = CType(CInt(strType), LoggingTypeEnum)
-                LoggingType = enType
-            Else
-                LoggingEnabled = True
-                LoggingType = LoggingTypeEnum.Exception Or LoggingTypeEnum.Info
-            End If
+                If Not (progRegKey Is Nothing) Then
+                    ' A missing value converts to False, so an existing key without it turns logging
+                    ' off.
+                    LoggingEnabled = CBool(progRegKey.GetValue("loggingEnabled"))
+                    Dim strType As String = CStr(progRegKey.GetValue("loggingType"))
+                    Dim enType As LoggingTypeEnum
+                    ' The value is a bit mask, for example "3" = Exception + Info and "7" adds Debug.
+                    ' A non-numeric value throws, and the Catch then also replaces the loggingEnabled
+                    ' read just above.
+                    enType = CType(CInt(strType), LoggingTypeEnum)
+                    LoggingType = enType
+                Else
+                    LoggingEnabled = True
+                    LoggingType = LoggingTypeEnum.Exception Or LoggingTypeEnum.Info
+                End If
+            End Using
         Catch
 
             LoggingEnabled = True
