@@ -156,8 +156,8 @@ Public Class CLogService
     End Sub
 
     ''' <summary>
-    ''' The writer loop is the only consumer of the queue. It runs until m_blnLogging is False
-    ''' or an exception ends it.
+    ''' The writer loop is the only consumer of the queue. It runs until m_blnLogging is False;
+    ''' after an exception a new writer thread takes over.
     ''' </summary>
     Private Sub ThreadLog()
         Dim objLogRecord As CLogRecord
@@ -189,7 +189,7 @@ Public Class CLogService
                         End If
                         ' All inserts in a batch share one transaction. If an insert throws,
                         ' Commit is never reached, disposing the transaction rolls the batch
-                        ' back, and the outer Catch ends the writer loop.
+                        ' back, and the outer Catch starts a new writer thread.
                         Using objSQLiteConnection As New System.Data.SQLite.SQLiteConnection(m_strDataSource)
                             objSQLiteConnection.Open()
                             Using transaction As SQLiteTransaction = objSQLiteConnection.BeginTransaction()
@@ -199,7 +199,9 @@ Public Class CLogService
                                     ' this thread dequeues in the shown code, so every Dequeue
                                     ' here has a record.
                                     For intIndex = 1 To intNumberRecordsOnConnection
-                                        objLogRecord = m_queLogRecords.Dequeue()
+                                        SyncLock m_LockObject
+                                            objLogRecord = m_queLogRecords.Dequeue()
+                                        End SyncLock
                                         AddCommandParametersValues(dbCmd, objLogRecord)
                                         dbCmd.ExecuteNonQuery()
                                         m_intLoggingRecords = m_intLoggingRecords + 1
@@ -222,7 +224,9 @@ Public Class CLogService
                             Using transaction As SQLiteTransaction = objSQLiteConnection.BeginTransaction()
                                 Using dbCmd As System.Data.SQLite.SQLiteCommand = objSQLiteConnection.CreateCommand()
                                     Call CreateCommandParameters(dbCmd)
-                                    objLogRecord = m_queLogRecords.Dequeue()
+                                    SyncLock m_LockObject
+                                        objLogRecord = m_queLogRecords.Dequeue()
+                                    End SyncLock
                                     AddCommandParametersValues(dbCmd, objLogRecord)
                                     dbCmd.ExecuteNonQuery()
                                     objLogRecord = Nothing
@@ -247,6 +251,10 @@ Public Class CLogService
         Catch ex As Exception
             CEventLog.LogInfoMessage("ThreadLog is abnormal: " & ex.Message & ControlChars.NewLine & _
                                      ex.ToString, EventLogEntryType.Information, CEventLog.LoggingTypeEnum.Info)
+            Thread.Sleep(m_intSleepTime)
+            If m_blnLogging Then
+                Call CreateLoggingThread()
+            End If
         End Try
     End Sub
 

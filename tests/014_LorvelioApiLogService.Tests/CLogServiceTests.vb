@@ -28,6 +28,15 @@ Public Class CLogServiceTests
         Return lstLogs
     End Function
 
+    Private Sub Execute(ByVal strSql As String)
+        Using objConnection As New SQLiteConnection("datasource=" & m_strDatabase)
+            objConnection.Open()
+            Using objCommand As New SQLiteCommand(strSql, objConnection)
+                objCommand.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Log_QueuedCallIsStoredByWriterThread()
         Dim objService As New CLogService()
@@ -41,6 +50,18 @@ Public Class CLogServiceTests
         Assert.Equal("done", objRecord.Message)
         Assert.Equal(1, objRecord.LoggingLevel)
         Assert.InRange(objRecord.DateLogged, Now.AddMinutes(-1), Now)
+    End Sub
+
+    <Fact>
+    Public Sub Log_RecordsAreStoredAfterAFailedWrite()
+        Dim objService As New CLogService()
+        Execute("ALTER TABLE Logging RENAME TO Held")
+        objService.Log("App", "CMachine", "GetName", "", "while missing", 1)
+        Thread.Sleep(2500)
+        Execute("ALTER TABLE Held RENAME TO Logging")
+        objService.Log("App", "CMachine", "GetName", "", "after", 1)
+
+        Assert.Contains("after", WaitForLogs(objService, 1).Select(Function(objRecord) objRecord.Message))
     End Sub
 
     <Fact>
