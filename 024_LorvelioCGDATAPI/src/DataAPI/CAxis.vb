@@ -53,7 +53,7 @@ Namespace DataAPI
         Private Function GetCurrentAxisCoordinate() As AxisCoordinateEnum
 
             'Data lock
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim nRet As Short
                 Dim nValue As SByte
                 Dim enAxisCoordinate As AxisCoordinateEnum
@@ -128,7 +128,7 @@ Namespace DataAPI
         Public Function GetActualFeedrate(ByVal enAxisIndex As AxisIndexEnum) As Double
 
             'Data lock
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim nRet As Short
                 Dim strReturn As String
                 Dim dblValue As Double
@@ -162,7 +162,7 @@ Namespace DataAPI
                     strError = String.Format("{0}{1}", strMethodName, strEnter)
 
                     'Get Actual Feedrate
-                    nRet = m_objApi.GetByString(3007, 0, 0, nRead, strReturn, m_nSubSystem)
+                    nRet = m_objApi.GetByString(3007, 0, sAxisIndex, nRead, strReturn, m_nSubSystem)
 
                     'Check for error return
                     CheckErrorCode(nRet, strError)
@@ -200,7 +200,7 @@ Namespace DataAPI
         Public Function GetCommandFeedrate() As Double
 
             'Data lock
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim nRet As Short
                 Dim dblValue As Double
                 Dim nRead As Short
@@ -264,7 +264,7 @@ Namespace DataAPI
         Public Function GetActualFeedrate() As Double
 
             'Data lock
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim nRet As Short
                 Dim dblValue As Double
                 Dim nRead As Short
@@ -330,7 +330,7 @@ Namespace DataAPI
         Public Function GetFeedrateType() As FeedrateTypeEnum
 
             'Data lock
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim nRet As Short
                 Dim strReturn As String
                 Dim enFeedRate As FeedrateTypeEnum
@@ -409,7 +409,7 @@ Namespace DataAPI
             Dim bHasThrownException As Boolean
 
             'Data lock
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 'Initialize process flags
                 strReturn = ""
                 ' The override is returned exactly as the controller reports it, with no range
@@ -461,7 +461,7 @@ Namespace DataAPI
         Public Function GetActualPositionProgramCoord(ByVal enAxisIndex As AxisIndexEnum) As Double
 
             'Data lock()
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim nRet As Short
                 Dim strReturn As String
                 Dim dblValue As Double
@@ -530,7 +530,7 @@ Namespace DataAPI
         Public Function GetActualPositionMachineCoord(ByVal enAxisIndex As AxisIndexEnum) As Double
 
             'Data lock()
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim nRet As Short
                 Dim strReturn As String
                 Dim dblValue As Double
@@ -599,7 +599,7 @@ Namespace DataAPI
         Public Function GetAxisLoad(ByVal enAxisIndex As AxisIndexEnum) As Double
 
             'Data lock()
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim nRet As Short
                 Dim strReturn As String
                 Dim dblValue As Double
@@ -672,7 +672,7 @@ Namespace DataAPI
         Public Function GetActualPositionWheelCoord(ByVal enAxisIndex As WheelAxisIndexEnum) As Double
 
             'Data lock()
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim nRet As Short
                 Dim strReturn As String
                 Dim dblValue As Double
@@ -749,7 +749,7 @@ Namespace DataAPI
 
             Dim nValue As Integer = enValue
 
-            SyncLock Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Try
                     ' Add the method enter message to the log.
                     strEnter = "("
