@@ -17,7 +17,7 @@ Namespace DataAPI
         ''' </summary>
         Friend Shared m_objApi As CApi
 
-        Protected Shared m_objBaseLock As Object
+        Protected Shared ReadOnly m_objBaseLock As New Object
         Protected Shared m_intMetricDecimals As Integer
         Protected Shared m_intInchDecimals As Integer
 
@@ -127,10 +127,8 @@ Namespace DataAPI
         ' strClassId - String value of class ID
         ' strClassName - String value of class name
         Public Sub New(ByVal strClassId As String, ByVal strClassName As String)
-            ' Get current thread to ramp lock 
             ' The lock is required to give some time to let object application know it is 
             ' initial create only once. Otherwise, there will be exceptions for the application.
-            Dim objThread As Thread = Thread.CurrentThread
             Dim blnLockFlag As Boolean = False
 
             ' Declare variable
@@ -144,8 +142,8 @@ Namespace DataAPI
             Dim blnCreated As Boolean
 
             Try
-                ' Lock current thread
-                Monitor.Enter(objThread, blnLockFlag)
+                ' Take the shared lock
+                Monitor.Enter(m_objBaseLock, blnLockFlag)
 
                 ' Initial local variable before logging & initial
                 strParametersBuffer = ""
@@ -160,10 +158,6 @@ Namespace DataAPI
                 Try
                     ' Set logging level to logSet
                     m_enLoggingLevel = LoggingLevelEnum.logSet
-                    ' Setup logging parameters
-                    If (m_objBaseLock Is Nothing) Then
-                        m_objBaseLock = New Object
-                    End If
                     ' Initial other object instance variable
                     m_objLock = New Object
 
@@ -308,7 +302,7 @@ Namespace DataAPI
                 ' Calling Exit for a monitor not held would throw SynchronizationLockException, so
                 ' Exit runs only when Enter succeeded.
                 If (blnLockFlag = True) Then
-                    Monitor.Exit(objThread)
+                    Monitor.Exit(m_objBaseLock)
                 Else
                     ' Do nothing, no need to do anything.
                 End If
@@ -321,10 +315,8 @@ Namespace DataAPI
         ' strClassId - String value of class ID
         ' strClassName - String value of class name
         Public Sub New(ByVal strClassId As String, ByVal strClassName As String, ByVal strLoggingName As String)
-            ' Get current thread to ramp lock 
             ' The lock is required to give some time to let object application know it is 
             ' initial create only once. Otherwise, there will be exceptions for the application.
-            Dim objThread As Thread = Thread.CurrentThread
             Dim blnLockFlag As Boolean = False
 
             ' Declare variable
@@ -334,8 +326,8 @@ Namespace DataAPI
             Dim strLogMessage As String
 
             Try
-                ' Lock current thread
-                Monitor.Enter(objThread, blnLockFlag)
+                ' Take the shared lock
+                Monitor.Enter(m_objBaseLock, blnLockFlag)
 
                 ' Initial local variable before logging & initial
                 strParametersBuffer = ""
@@ -352,10 +344,6 @@ Namespace DataAPI
                 Try
                     ' Set logging level to logSet
                     m_enLoggingLevel = LoggingLevelEnum.logSet
-                    ' Setup logging parameters
-                    If (m_objBaseLock Is Nothing) Then
-                        m_objBaseLock = New Object
-                    End If
                     ' Initial other object instance variable
                     m_objLock = New Object
 
@@ -507,7 +495,7 @@ Namespace DataAPI
             Finally
                 ' The monitor is released only if Enter took it, as in the other constructor.
                 If (blnLockFlag = True) Then
-                    Monitor.Exit(objThread)
+                    Monitor.Exit(m_objBaseLock)
                 Else
                     ' Do nothing, no need to do anything.
                 End If
@@ -634,8 +622,8 @@ Namespace DataAPI
         ' Return
         '       Position in Metric
         Protected Function MicronToMM(ByVal intValue As Integer) As Double
-            ' Lock current thread
-            SyncLock Thread.CurrentThread
+            ' Take the shared lock
+            SyncLock m_objBaseLock
                 ' Declare variable
                 Dim dblReturnValue As Double = 0
 
@@ -955,7 +943,7 @@ Namespace DataAPI
             ' Return flag
             Dim blnResult As Boolean = False
 
-            SyncLock Thread.CurrentThread
+            SyncLock m_objBaseLock
                 blnResult = False
                 ' An unknown value leaves m_intDataUnit unchanged and returns False, so the
                 ' previous unit keeps applying.
@@ -982,7 +970,7 @@ Namespace DataAPI
         ' Return :
         '   Double value
         Protected Function ConvertUnitToInch(ByVal dblValue As Double) As Double
-            SyncLock Thread.CurrentThread
+            SyncLock m_objBaseLock
                 ' Any data unit above Metric is treated as inch. Example with 4 inch decimals: 10
                 ' mm / 25.4 = 0.393700…, rounded to 0.3937.
                 If m_intDataUnit > CInt(DataUnitEnum.Metric) Then
@@ -1000,7 +988,7 @@ Namespace DataAPI
         '   Double - convert value
         Protected Function ConvertUnitToInch2(ByVal dblValue As Double, intPrecision As Integer) As Double
             ' Same rule as ConvertUnitToInch, with a caller-chosen precision and without the
-            ' thread lock.
+            ' lock.
             If m_intDataUnit > CInt(DataUnitEnum.Metric) Then
                 ' Convert to inch
                 dblValue = RoundToLarger((dblValue / 25.4), intPrecision)
@@ -1152,12 +1140,10 @@ Namespace DataAPI
         ' Return :
         '   rounded value based on precision intPrecision
         Protected Function RoundToLarger(ByVal dblValue As Double, ByVal intPrecision As Integer) As Double
-            ' Get current thread to ramp lock 
             ' The lock is required to give some time to
             ' let object application know it is 
             ' initial create only once. Otherwise, 
             ' there will be exceptions for the application.
-            Dim objThread As Thread = Thread.CurrentThread
             Dim blnLockFlag As Boolean = False
             Dim blnNegativeFlag As Boolean
             Dim dblUnit, dblUnitTemp, dblRoundTemp As Double
@@ -1168,8 +1154,8 @@ Namespace DataAPI
             Dim strLogMessage As String
 
             Try
-                ' Lock current thread
-                Monitor.Enter(objThread, blnLockFlag)
+                ' Take the shared lock
+                Monitor.Enter(m_objBaseLock, blnLockFlag)
 
                 blnNegativeFlag = False
 
@@ -1208,7 +1194,7 @@ Namespace DataAPI
                 ' Check for thread block.
                 If (blnLockFlag = True) Then
                     ' Release lock
-                    Monitor.Exit(objThread)
+                    Monitor.Exit(m_objBaseLock)
                 Else
 
                 End If
@@ -1381,17 +1367,15 @@ Namespace DataAPI
         ''' NullReferenceException at IndexOf.
         ''' </summary>
         Protected Function GetDoubleDataValue(ByRef strData As String, Optional ByVal intAxisIndex As Integer = 0) As Double
-            ' Get current thread to ramp lock 
             ' The lock is required to give some time to
             ' let object application know it is 
             ' initial create only once. Otherwise, 
             ' there will be exceptions for the application.
-            Dim objThread As Thread = Thread.CurrentThread
             Dim blnLockFlag As Boolean = False
 
             Try
-                ' Lock current thread
-                Monitor.Enter(objThread, blnLockFlag)
+                ' Take the shared lock
+                Monitor.Enter(m_objBaseLock, blnLockFlag)
 
                 ' ------ Initialize ------
                 GetDoubleDataValue = 0
@@ -1419,7 +1403,7 @@ Namespace DataAPI
                 If blnLockFlag = True Then
                     ' This thread was not lock before
                     ' Release it now
-                    Monitor.Exit(objThread)
+                    Monitor.Exit(m_objBaseLock)
                 Else
                     ' Do nothing
                 End If
@@ -1435,17 +1419,15 @@ Namespace DataAPI
         '       Non numeric data returns the positive overflow value when it
         '       contains a plus sign, otherwise the negative overflow value.
         Protected Function GetDoubleDataValue_2(ByRef strData As String) As Double
-            ' Get current thread to ramp lock 
             ' The lock is required to give some time to
             ' let object application know it is 
             ' initial create only once. Otherwise, 
             ' there will be exceptions for the application.
-            Dim objThread As Thread = Thread.CurrentThread
             Dim blnLockFlag As Boolean = False
 
             Try
-                ' Lock current thread
-                Monitor.Enter(objThread, blnLockFlag)
+                ' Take the shared lock
+                Monitor.Enter(m_objBaseLock, blnLockFlag)
 
                 ' ------ Initialize ------
                 GetDoubleDataValue_2 = 0
@@ -1469,7 +1451,7 @@ Namespace DataAPI
                 If blnLockFlag = True Then
                     ' This thread was not lock before
                     ' Release it now
-                    Monitor.Exit(objThread)
+                    Monitor.Exit(m_objBaseLock)
                 Else
                     ' Do nothing
                 End If
@@ -1579,7 +1561,7 @@ Namespace DataAPI
                         ' Special attension for rotary
                         If intAxisIndex = 18 Then
                             dblLowerLimit = -99999.999
-                            dblUpperLimit = 9999.9999
+                            dblUpperLimit = 99999.999
                         End If
                     End If
 
@@ -1797,9 +1779,9 @@ Namespace DataAPI
         Private Function GetErrorCode(ByVal intFunctionErrorCodeId As Integer) As String
             Dim strErrorCode As String = ""
 
-            ' The 0000 and 000 specifiers pad only numeric arguments. m_strClassId and the
-            ' ToString result are strings and are inserted as they are, without padding.
-            strErrorCode = String.Format("E{0:0000}{1:000}{2:0000}", LIBRARY_ID, m_strClassId, intFunctionErrorCodeId.ToString)
+            ' The 0000 and 000 specifiers pad only numeric arguments. m_strClassId is a
+            ' string and is inserted as it is, without padding.
+            strErrorCode = String.Format("E{0:0000}{1:000}{2:0000}", LIBRARY_ID, m_strClassId, intFunctionErrorCodeId)
             Return strErrorCode
         End Function
 
@@ -1829,7 +1811,7 @@ Namespace DataAPI
             ' Exception codes sit 5000 above function codes, e.g. 12 becomes 5012. The two ranges
             ' stay apart only while function codes are below 5000.
             intErrorCode = intErrorCode + 5000
-            strErrorCode = String.Format("E{0:0000}{1:000}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode.ToString)
+            strErrorCode = String.Format("E{0:0000}{1:000}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
             Return strErrorCode
 
         End Function
@@ -1974,7 +1956,6 @@ Namespace DataAPI
         ''' </summary>
         Private Function GetAPIErrorMessage(ByVal nErrorCode As Int16) As String
             Dim intError As Integer
-            ' Get current thread to ramp lock
             ' The lock is required to give some time to let object application know it is 
             ' initial create only once. Otherwise, there will be exceptions for the application.
             SyncLock m_objBaseLock
