@@ -48,7 +48,7 @@ Public Class CIO
         Dim enTemp As OnOffStateEnum
         Dim strFunctionName As String
 
-        SyncLock Threading.Thread.CurrentThread
+        SyncLock m_objBaseLock
             strMsg = ""
             strHdr = ""
             strRet = ""
@@ -168,7 +168,7 @@ Public Class CIO
         Dim strFunctionName As String
 
 
-        SyncLock Threading.Thread.CurrentThread
+        SyncLock m_objBaseLock
             strMsg = ""
             strHdr = ""
             strRet = ""
@@ -261,7 +261,7 @@ Public Class CIO
         Dim strFunctionName As String
 
 
-        SyncLock Threading.Thread.CurrentThread
+        SyncLock m_objBaseLock
             strMsg = ""
             strHdr = ""
             strRet = ""
@@ -349,7 +349,7 @@ Public Class CIO
         Dim strFunctionName As String
 
 
-        SyncLock Threading.Thread.CurrentThread
+        SyncLock m_objBaseLock
             strMsg = ""
             strHdr = ""
             strRet = ""
@@ -405,7 +405,7 @@ Public Class CIO
                 AllExceptionHandler(strFunctionName, strMsg, ex)
             Finally
 
-                strRet &= String.Format("Return: {0} ", intIOType)
+                strRet &= String.Format("Return: {0} ", strLabel)
                 LogMessage(strFunctionName, strMsg, strRet, LoggingLevelEnum.logGet, blnErr)
 
             End Try
@@ -444,7 +444,7 @@ Public Class CIO
         Dim blnErr As Boolean
         Dim strFunctionName As String
 
-        SyncLock Threading.Thread.CurrentThread
+        SyncLock m_objBaseLock
 
             strMsg = ""
             strHdr = ""
