@@ -36,7 +36,7 @@ Friend Class CLoader
         Dim blnErr As Boolean
         Dim strFunctionName As String
 
-        SyncLock Threading.Thread.CurrentThread
+        SyncLock m_objBaseLock
 
             strMsg = ""
             strHdr = ""
@@ -95,7 +95,7 @@ Friend Class CLoader
         Dim blnErr As Boolean
         Dim strFunctionName As String
 
-        SyncLock Threading.Thread.CurrentThread
+        SyncLock m_objBaseLock
 
             strMsg = ""
             strHdr = ""
@@ -160,7 +160,7 @@ Friend Class CLoader
         Dim blnErr As Boolean
         Dim strFunctionName As String
 
-        SyncLock Threading.Thread.CurrentThread
+        SyncLock m_objBaseLock
 
             strMsg = ""
             strHdr = ""
@@ -212,7 +212,7 @@ Friend Class CLoader
         Dim blnErr As Boolean
         Dim strFunctionName As String
 
-        SyncLock Threading.Thread.CurrentThread
+        SyncLock m_objBaseLock
 
             strMsg = ""
             strHdr = ""
@@ -269,7 +269,7 @@ Friend Class CLoader
         Dim blnErr As Boolean
         Dim strFunctionName As String
 
-        SyncLock Threading.Thread.CurrentThread
+        SyncLock m_objBaseLock
 
             strMsg = ""
             strHdr = ""
@@ -333,7 +333,7 @@ Friend Class CLoader
         Dim blnErr As Boolean
         Dim strFunctionName As String
 
-        SyncLock Threading.Thread.CurrentThread
+        SyncLock m_objBaseLock
 
             strMsg = ""
             strHdr = ""
