@@ -47,7 +47,7 @@ Public Class CMachine
     ''' </remarks>
     Public Function GetCurrentAlarmMessage() As String
         ' ---- Declaration
-        SyncLock (System.Threading.Thread.CurrentThread)
+        SyncLock (CBase.m_objBaseLock)
             ' --- Error Handling
             Dim nStatus As Short                 ' API Status
             Dim strException As String = ""
@@ -98,7 +98,7 @@ Public Class CMachine
     ''' </remarks>
     Public Function GetOperationMode() As OperationModeEnum
         ' ---- Declaration
-        SyncLock (System.Threading.Thread.CurrentThread)
+        SyncLock (CBase.m_objBaseLock)
             ' --- Error Handling
             Dim nStatus As Short                ' API Status
             Dim strException As String = ""
@@ -166,7 +166,7 @@ Public Class CMachine
     ''' </remarks>
     Public Function GetExecutionMode() As ExecutionModeEnum
         ' ---- Declaration
-        SyncLock (System.Threading.Thread.CurrentThread)
+        SyncLock (CBase.m_objBaseLock)
             ' --- Error Handling
             Dim nStatus As Short                ' API Status
             Dim strException As String = ""
@@ -221,7 +221,7 @@ Public Class CMachine
     ''' </summary>
     Public Function GetSingleBlockState() As OnOffStateEnum
         ' ---- Declaration
-        SyncLock (System.Threading.Thread.CurrentThread)
+        SyncLock (CBase.m_objBaseLock)
             ' --- Error Handling
             Dim nStatus As Short                ' API Status
             Dim strException As String = ""
@@ -276,7 +276,7 @@ Public Class CMachine
     ''' </summary>
     Public Function GetMachineLockState() As OnOffStateEnum
         ' ---- Declaration
-        SyncLock (System.Threading.Thread.CurrentThread)
+        SyncLock (CBase.m_objBaseLock)
             ' --- Error Handling
             Dim nStatus As Short                ' API Status
             Dim strException As String = ""
@@ -331,7 +331,7 @@ Public Class CMachine
     ''' </summary>
     Public Function GetDryRunState() As OnOffStateEnum
         ' ---- Declaration
-        SyncLock (System.Threading.Thread.CurrentThread)
+        SyncLock (CBase.m_objBaseLock)
             ' --- Error Handling
             Dim nStatus As Short                ' API Status
             Dim strException As String = ""
@@ -383,7 +383,7 @@ Public Class CMachine
     ''' </summary>
     Public Function GetNCStatus(ByVal enNCStatus As NCStatusEnum) As OnOffStateEnum
         ' ---- Declaration
-        SyncLock (System.Threading.Thread.CurrentThread)
+        SyncLock (CBase.m_objBaseLock)
             ' --- Error Handling
             Dim nStatus As Short                ' API Status
             Dim strException As String = ""
@@ -445,7 +445,7 @@ Public Class CMachine
     ''' </remarks>
     Public Function GetCuttingTime() As String
         ' ---- Declaration
-        SyncLock (System.Threading.Thread.CurrentThread)
+        SyncLock (CBase.m_objBaseLock)
             ' --- Error Handling
             Dim nStatus As Short                 ' API Status
             Dim strException As String = ""
@@ -493,7 +493,7 @@ Public Class CMachine
     ''' </remarks>
     Public Function GetHourMeterCount(ByVal enValue As HourMeterEnum) As Integer
         ' ---- Declaration
-        SyncLock (System.Threading.Thread.CurrentThread)
+        SyncLock (CBase.m_objBaseLock)
             ' --- Error Handling
             Dim nStatus As Short                ' API Status
             Dim strException As String = ""
@@ -563,7 +563,7 @@ Public Class CMachine
     ''' </remarks>
     Public Function GetHourMeterSet(ByVal enValue As HourMeterEnum) As Integer
         ' ---- Declaration
-        SyncLock (System.Threading.Thread.CurrentThread)
+        SyncLock (CBase.m_objBaseLock)
             ' --- Error Handling
             Dim nStatus As Short                ' API Status
             Dim strException As String = ""
@@ -623,7 +623,7 @@ Public Class CMachine
     ''' Get Operation Unit System Display
     ''' </summary>
     Public Function GetOperationUnitSystemDisplay() As Integer
-        SyncLock (System.Threading.Thread.CurrentThread)
+        SyncLock (CBase.m_objBaseLock)
             ' --- Error Handling
             Dim nStatus As Short                ' API Status
             Dim strException As String = ""
@@ -788,7 +788,7 @@ Public Class CMachine
     ''' </remarks>
     Public Sub AddHourMeterCount(ByVal enValue As HourMeterEnum, ByVal intValue As Integer)
         ' ---- Declaration
-        SyncLock (System.Threading.Thread.CurrentThread)
+        SyncLock (CBase.m_objBaseLock)
             ' --- Error Handling
             Dim nStatus As Short                ' API Status
             Dim strException As String = ""
@@ -851,7 +851,7 @@ Public Class CMachine
     ''' </remarks>
     Public Sub SetHourMeterCount(ByVal enValue As HourMeterEnum, ByVal intValue As Integer)
         ' ---- Declaration
-        SyncLock (System.Threading.Thread.CurrentThread)
+        SyncLock (CBase.m_objBaseLock)
             ' --- Error Handling
             Dim nStatus As Short                ' API Status
             Dim strException As String = ""
@@ -914,7 +914,7 @@ Public Class CMachine
     ''' </remarks>
     Public Sub AddHourMeterSet(ByVal enValue As HourMeterEnum, ByVal intValue As Integer)
         ' ---- Declaration
-        SyncLock (System.Threading.Thread.CurrentThread)
+        SyncLock (CBase.m_objBaseLock)
             ' --- Error Handling
             Dim nStatus As Short                ' API Status
             Dim strException As String = ""
@@ -977,7 +977,7 @@ Public Class CMachine
     ''' </remarks>
     Public Sub SetHourMeterSet(ByVal enValue As HourMeterEnum, ByVal intValue As Integer)
         ' ---- Declaration
-        SyncLock (System.Threading.Thread.CurrentThread)
+        SyncLock (CBase.m_objBaseLock)
             ' --- Error Handling
             Dim nStatus As Short                ' API Status
             Dim strException As String = ""
@@ -1038,7 +1038,7 @@ Public Class CMachine
     ''' </summary>
     Public Function GetNCReset() As Lorvelio.CGDATAPI.Enumerations.OnOffStateEnum
         ' ---- Declaration
-        SyncLock (System.Threading.Thread.CurrentThread)
+        SyncLock (CBase.m_objBaseLock)
             ' --- Error Handling
             Dim nStatus As Short                ' API Status
             Dim strException As String = ""
