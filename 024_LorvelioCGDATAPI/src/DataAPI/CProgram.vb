@@ -30,7 +30,7 @@ Public Class CProgram
     ''' return after a handled error carry a defined value.
     ''' </summary>
     Public Function GetExecutedSequenceNumber() As String
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             Dim cRet As Short
             Dim strRet As String
             Dim strErrorMessage As String = ""
@@ -71,7 +71,7 @@ Public Class CProgram
     ''' before it is assigned, and 0 is then both logged and returned.
     ''' </summary>
     Public Function GetCurrentBlockNumber() As Integer
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             Dim cRet As Short
             Dim intOut As Integer
             Dim strErrorMessage As String = ""
@@ -108,7 +108,7 @@ Public Class CProgram
     ''' Maps the raw running-state byte onto ProgramRunningStateEnum.
     ''' </summary>
     Public Function GetProgramRunningState() As ProgramRunningStateEnum
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             Dim cRet As Short
             ' nOut is signed. Any value other than 0 or 1, including a negative one, reaches Case
             ' Else.
@@ -159,7 +159,7 @@ Public Class CProgram
     ''' handled error.
     ''' </summary>
     Public Function GetActiveIndexProgram() As String
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             Dim cRet As Short
             Dim strErrorMessage As String = ""
             Dim strLogMessage As String = ""
@@ -197,7 +197,7 @@ Public Class CProgram
     ''' argument of the read.
     ''' </summary>
     Public Function GetCycleSelectProgramName(ByVal enProgramCycle As ProgramCycleEnum) As String
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             Dim cRet As Short
             Dim strErrorMessage As String = ""
             Dim strLogMessage As String = ""
@@ -243,7 +243,7 @@ Public Class CProgram
     ''' instead of the program name.
     ''' </summary>
     Public Function GetCycleSelectProgramFileName(ByVal enProgramCycle As ProgramCycleEnum) As String
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             Dim cRet As Short
             Dim strErrorMessage As String = ""
             Dim strLogMessage As String = ""
@@ -284,7 +284,7 @@ Public Class CProgram
     ''' Returns the active program file name for the current subsystem.
     ''' </summary>
     Public Function GetActiveProgramFileName() As String
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             Dim cRet As Short
             Dim strErrorMessage As String = ""
             Dim strLogMessage As String = ""
@@ -322,7 +322,7 @@ Public Class CProgram
     ''' Returns the active program name for the current subsystem.
     ''' </summary>
     Public Function GetActiveProgramName() As String
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             Dim cRet As Short
             Dim strErrorMessage As String = ""
             Dim strLogMessage As String = ""
@@ -360,7 +360,7 @@ Public Class CProgram
     ''' Returns the active schedule program file name for the current subsystem.
     ''' </summary>
     Public Function GetActiveScheduleProgramFileName() As String
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             Dim cRet As Short
             Dim strErrorMessage As String = ""
             Dim strLogMessage As String = ""
@@ -400,7 +400,7 @@ Public Class CProgram
     Public Function GetCurrentCycleSelection() As ProgramCycleEnum
         ' Only the three raw values handled below are accepted. Any other value is reported
         ' through ThrowNE.
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             Dim cRet As Short
             Dim nOut As Short
             Dim strErrorMessage As String = ""
@@ -449,7 +449,7 @@ Public Class CProgram
     ''' </summary>
     Public Function GetMCodes(ByVal enMCodes As MCodesEnum) As String
         'Get m-code from cnc.
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             Dim cRet As Short
             Dim intIn As Integer ' m-code line
             Dim nMcodeType As Integer
@@ -529,7 +529,7 @@ Public Class CProgram
         Dim strFunctionParams As String = ""
         Dim strFunctionName As String
         Dim bWasErrr As Boolean
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             'Initialize
             strFunctionName = "CycleComplete"
             ' Sets the SByte to 0 before the read.
@@ -572,7 +572,7 @@ Public Class CProgram
     ''' Returns the text of the executed block, or an empty string if nothing was written.
     ''' </summary>
     Public Function GetExecuteBlock() As String
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             Dim cRet As Short
             Dim strErrorMessage As String = ""
             Dim strLogMessage As String = ""
