@@ -42,7 +42,7 @@ Namespace DataAPI
 
             ' Reads the spindle speed override as a Short. The Short widens to the Integer return
             ' type without loss, and a failed read returns 0.
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
 
                 Dim nRc As Short
                 Dim sRc As Short
@@ -117,7 +117,7 @@ Namespace DataAPI
 
             ' nValue has no explicit starting value. Visual Basic initializes locals to 0, so a
             ' failed read logs and returns 0.
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
 
                 Dim nValue As Short
                 Dim sRc As Short
@@ -190,7 +190,7 @@ Namespace DataAPI
 
             ' Reads the nominal spindle speed as an Integer and returns it after passing it
             ' through ConvertMetricToFeet.
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
 
                 Dim sRc As Short
                 Dim strProcedureName As String
@@ -263,7 +263,7 @@ Namespace DataAPI
         Public Function GetSpindleLoad() As Double
 
             ' Reads the load percentage as text from the control and parses it into a Double.
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
 
                 Dim nValue As Double
                 Dim sRc As Short
@@ -342,7 +342,7 @@ Namespace DataAPI
 
             ' Returns the RPM used for an S code. The write range accepted by
             ' SetCommandSpindlerate is 0 to 30000.
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
 
                 Dim nValue As Short
                 Dim sRc As Short
@@ -410,7 +410,7 @@ Namespace DataAPI
 
             ' Selects metric or inch units through SetUnit. Failures are passed to
             ' AllExceptionHandler and are logged at the set level.
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim bErr As Boolean
                 Dim nValue As Integer
                 Dim strProcedureName As String
@@ -482,7 +482,7 @@ Namespace DataAPI
 
             ' Writes the commanded RPM. The accepted range is 0 to 30000 inclusive, and values
             ' outside it are rejected before anything is sent.
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim bErr As Boolean
                 Dim nRc As Short
                 Dim strProcedureName As String
@@ -560,7 +560,7 @@ Namespace DataAPI
 
             ' Adds intValue to the commanded RPM on the control. Only increments from 0 to 30000
             ' pass the check.
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim bErr As Boolean
                 Dim nRc As Short
                 Dim strProcedureName As String
