@@ -38,7 +38,7 @@ Public Class CTools
     ''' characters long. Returns 1 when the tool field is not numeric.
     ''' </summary>
     Public Function GetCurrentToolNumber() As Integer
-        SyncLock (Thread.CurrentThread)
+        SyncLock (m_objBaseLock)
 
             Dim sEntryParams As String = ""
             Dim sFxName As String = ""
@@ -101,7 +101,7 @@ Public Class CTools
     Public Function GetToolOffset(ByVal intOffsetIndex As Integer, ByVal enAxisIndex As AxisIndexEnum) _
              As Double
 
-        SyncLock (Thread.CurrentThread)
+        SyncLock (m_objBaseLock)
 
             Dim sEntryParams As String = ""
             Dim sFxName As String = ""
@@ -156,7 +156,7 @@ Public Class CTools
     Public Function GetNoseRCompensation(ByVal intOffsetIndex As Integer, ByVal enAxisIndex As AxisIndexEnum) _
         As Double
 
-        SyncLock (Thread.CurrentThread)
+        SyncLock (m_objBaseLock)
 
             Dim sEntryParams As String = ""
             Dim sFxName As String = ""
@@ -206,7 +206,7 @@ Public Class CTools
     ''' </summary>
     Public Sub SetDataUnit(ByVal enValue As DataUnitEnum)
 
-        SyncLock (Thread.CurrentThread)
+        SyncLock (m_objBaseLock)
 
             Dim sEntryParams As String = ""
             Dim sFxName As String = ""
@@ -246,7 +246,7 @@ Public Class CTools
     Public Sub SetToolOffset(ByVal intOffsetIndex As Integer, ByVal enAxisIndex As AxisIndex2Enum, _
                              ByVal dblValue As Double)
 
-        SyncLock (Thread.CurrentThread)
+        SyncLock (m_objBaseLock)
 
             Dim sEntryParams As String = ""
             Dim sFxName As String = ""
@@ -301,7 +301,7 @@ Public Class CTools
     Public Sub AddToolOffset(ByVal intOffsetIndex As Integer, ByVal enAxisIndex As AxisIndex2Enum, _
                              ByVal dblValue As Double)
 
-        SyncLock (Thread.CurrentThread)
+        SyncLock (m_objBaseLock)
 
             Dim sEntryParams As String = ""
             Dim sFxName As String = ""
@@ -351,7 +351,7 @@ Public Class CTools
     Public Sub SetNoseRCompensation(ByVal intOffsetIndex As Integer, ByVal enAxisIndex As AxisIndex2Enum, _
                                     ByVal dblValue As Double)
 
-        SyncLock (Thread.CurrentThread)
+        SyncLock (m_objBaseLock)
 
             Dim sEntryParams As String = ""
             Dim sFxName As String = ""
@@ -400,7 +400,7 @@ Public Class CTools
     Public Sub AddNoseRCompensation(ByVal intOffsetIndex As Integer, ByVal enAxisIndex As AxisIndex2Enum, _
                                     ByVal dblValue As Double)
 
-        SyncLock (Thread.CurrentThread)
+        SyncLock (m_objBaseLock)
 
             Dim sEntryParams As String = ""
             Dim sFxName As String = ""
