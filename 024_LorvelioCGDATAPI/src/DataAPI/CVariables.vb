@@ -22,7 +22,7 @@ Public Class CVariables
     ''' GetCommonVariableValues checks a requested range against.
     ''' </summary>
     Public Function GetCommonVariableCount() As Integer
-        SyncLock (Thread.CurrentThread)
+        SyncLock (m_objBaseLock)
 
             Dim sEntryParams As String = ""
             Dim sFxName As String = ""
@@ -58,7 +58,7 @@ Public Class CVariables
     ''' </summary>
     Public Function GetCommonVariableValue(ByVal intIndex As Integer) As Double
 
-        SyncLock (Thread.CurrentThread)
+        SyncLock (m_objBaseLock)
 
             Dim sEntryParams As String = ""
             Dim sFxName As String = ""
@@ -103,7 +103,7 @@ Public Class CVariables
     Public Function GetCommonVariableValues(ByVal intFromIndex As Integer, ByVal intToIndex As Integer) _
         As Double()
 
-        SyncLock (Thread.CurrentThread)
+        SyncLock (m_objBaseLock)
 
             Dim sEntryParams As String = ""
             Dim sFxName As String = ""
@@ -132,7 +132,7 @@ Public Class CVariables
                 ' A range is accepted only if it holds at least one variable and no more than
                 ' m_intMaxCommonVarialbeCount.
                 If (nNumOfVars > 0) And (nNumOfVars <= m_intMaxCommonVarialbeCount) Then
-                    nError = m_objApi.GetFloat(4001, CShort(intFromIndex), CShort(intToIndex), 0, aryValues, _
+                    nError = m_objApi.GetFloat(4001, CShort(intFromIndex - 1), CShort(intToIndex - 1), 0, aryValues, _
                                                m_nSubSystem)
                     CheckErrorCode(nError, sFxName)
                 Else
@@ -179,7 +179,7 @@ Public Class CVariables
     ''' </summary>
     Public Sub SetCommonVariableValue(ByVal intIndex As Integer, ByVal dblValue As Double)
 
-        SyncLock (Thread.CurrentThread)
+        SyncLock (m_objBaseLock)
 
             Dim sEntryParams As String = ""
             Dim sFxName As String = ""
@@ -219,7 +219,7 @@ Public Class CVariables
     ''' </summary>
     Public Sub AddCommonVariableValue(ByVal intIndex As Integer, ByVal dblValue As Double)
 
-        SyncLock (Thread.CurrentThread)
+        SyncLock (m_objBaseLock)
 
             Dim sEntryParams As String = ""
             Dim sFxName As String = ""
