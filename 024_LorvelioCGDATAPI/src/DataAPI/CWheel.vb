@@ -25,9 +25,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <returns>Returns the maximum number of wheels that can be registered</returns>
         Function GetMaxWheels() As Integer
-            ' The lock object is the calling thread itself. Calls from the same thread can
-            ' re-enter, and calls from different threads do not wait for each other.
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -78,7 +76,7 @@ Namespace DataAPI
         ''' Gets the maximum number of data items that can be registered for one wheel part
         ''' </summary>
         Function GetMaxWheelData() As Integer
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -121,7 +119,7 @@ Namespace DataAPI
         ''' </returns>
         Function GetWheelType(ByVal intWheelDataNumber As Integer) As WheelTypeEnum
 
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -166,7 +164,7 @@ Namespace DataAPI
                     bErrorOccur = True
                     AllExceptionHandler(strMethodName, strMeth, ex)
                 Finally
-                    strOutMessage += String.Format("Return = {0}", nErrCode)
+                    strOutMessage += String.Format("Return = {0}", nRet)
                     LogMessage(strMethodName, strMeth, strOutMessage, LoggingLevelEnum.logGet, bErrorOccur)
                 End Try
                 Return nRet
@@ -174,7 +172,7 @@ Namespace DataAPI
         End Function
 
         Function GetWheelShape(ByVal intWheelDataNumber As Integer) As Integer
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -211,7 +209,7 @@ Namespace DataAPI
         ''' <param name="intWheelDataNumber">Wheel data No.</param>
         ''' <returns>Structure containing the wheel data</returns>
         Function GetWheelData(ByVal intWheelDataNumber As Integer) As CWheelData
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -381,7 +379,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <returns>The setup wheel rate</returns>
         Function GetWheelrateOverride() As Integer
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -416,7 +414,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <returns>The number of the data number on the wheel currently being controlled</returns>
         Function GetCurrentWheelDataNumber() As Integer
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -451,7 +449,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <returns>The current wheel wheelrate appropriate dressing speed</returns>
         Function GetCommandWheelrate() As Integer
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -488,7 +486,7 @@ Namespace DataAPI
         ''' <param name="enValue">Wheel load</param>
         ''' <returns>The active value of the wheel load rate</returns>
         Function GetWheelLoad(ByVal enValue As WheelLoadEnum) As Double
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -556,7 +554,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <returns>the wheel current reference position number</returns>
         Function GetWheelReferencePosition() As Integer
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -592,7 +590,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <returns>The number of diamond tool offset data being used currently for the wheel</returns>
         Function GetCurrentDiamondToolOffsetNumber() As Integer
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -628,7 +626,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <returns>The actual wheel rate</returns>
         Function GetActualWheelrate() As Integer
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -664,7 +662,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <returns>The surface speed of the wheel</returns>
         Function GetWheelSurfaceSpeed() As Integer
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -703,7 +701,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <returns>surface speed setup of the wheel</returns>
         Function GetWheelSurfaceSpeedSetup() As Integer
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -741,7 +739,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <param name="enValue">unit of measurements, the Inch or Metric Unit</param>
         Sub SetDataUnit(ByVal enValue As DataUnitEnum)
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -779,7 +777,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <param name="intWheelDataNumber">The number of the data item of the wheel registered</param>
         Sub SetCurrentWheelDataNumber(ByVal intWheelDataNumber As Integer)
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -820,7 +818,7 @@ Namespace DataAPI
         ''' stops or other conditions, so the system lists the number of those data item, next time when
         ''' the surface speed control gets to execute, it will continue to execute those data item</remarks>
         Sub AddCurrentWheelDataNumber(ByVal intWheelDataNumber As Integer)
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -857,7 +855,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <param name="intPosition">The reference position number</param>
         Sub SetWheelReferencePosition(ByVal intPosition As Integer)
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -894,7 +892,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <param name="intPosition">The reference position number</param>
         Sub AddWheelReferencePosition(ByVal intPosition As Integer)
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -929,7 +927,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <param name="intDiamondToolOffsetNumber">The number of the diamond tool offset data</param>
         Sub SetCurrentDiamondToolOffsetNumber(ByVal intDiamondToolOffsetNumber As Integer)
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -966,7 +964,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <param name="intDiamondToolOffsetNumber">The number of the diamond tool offset data</param>
         Sub AddCurrentDiamondToolOffsetNumber(ByVal intDiamondToolOffsetNumber As Integer)
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -1002,7 +1000,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <param name="intValue">Value of the setup</param>
         Sub SetWheelSurfaceSpeedSetup(ByVal intValue As Integer)
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
@@ -1036,7 +1034,7 @@ Namespace DataAPI
         ''' </summary>
         ''' <param name="intValue">Value of the setup</param>
         Sub AddWheelSurfaceSpeedSetup(ByVal intValue As Integer)
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strMeth As String = ""
                 Dim strMessage As String = ""
                 Dim strOutMessage As String = ""
