@@ -70,7 +70,7 @@ Namespace DataAPI
 		Public Function GetZeroOffset(ByVal enAxisIndex As AxisIndexEnum) As Double
 			' The lock is held through the Finally logging and the Return, so the log entry is
 			' written before the value leaves the method.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "GetZeroOffset"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -149,7 +149,7 @@ Namespace DataAPI
 		''' <param name="enAxisIndex">The axis index.</param>
 		''' <returns>The zero shift.</returns>
 		Public Function GetZeroShift(ByVal enAxisIndex As AxisIndexEnum) As Double
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "GetZeroShift"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -212,7 +212,7 @@ Namespace DataAPI
 		''' <param name="enValue">The counter to get back.</param>
 		''' <returns>The number of workpieces completed with the current program.</returns>
 		Public Function GetWorkpieceCounter(ByVal enValue As WorkpieceCounterEnum) As Integer
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "GetWorkpieceCounter"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -287,7 +287,7 @@ Namespace DataAPI
 		''' <param name="enValue">The counter to get back.</param>
 		''' <returns>The target number of workpieces for the current program.</returns>
 		Public Function GetWorkpieceCounterSet(ByVal enValue As Enumerations.WorkpieceCounterEnum) As Integer
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "GetWorkpieceCounterSet"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -353,7 +353,7 @@ Namespace DataAPI
 		''' <param name="enAxisIndex">The axis index. (Rotary tables are not allowed.)</param>
 		''' <returns>The work locator offset.</returns>
 		Public Function GetWorkLocatorOffsetNegativeSideEndFace(ByVal enAxisIndex As AxisIndex2Enum) As Double
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "GetWorkLocatorOffsetNegativeSideEndFace"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -412,7 +412,7 @@ Namespace DataAPI
 		''' <param name="enAxisIndex">The axis index. (Rotary tables are not allowed.)</param>
 		''' <returns>The work locator offset.</returns>
 		Public Function GetWorkLocatorOffsetPositiveSideEndFace(ByVal enAxisIndex As AxisIndex2Enum) As Double
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "GetWorkLocatorOffsetPositiveSideEndFace"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -468,7 +468,7 @@ Namespace DataAPI
 		''' <param name="enAxisIndex">The axis index.</param>
 		''' <returns>The master workpeice dimension.</returns>
 		Public Function GetWorkpieceMasterWork(ByVal enAxisIndex As AxisIndexEnum) As Double
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "GetWorkpieceMasterWork"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -529,7 +529,7 @@ Namespace DataAPI
 		''' <param name="enAxisIndex">The axis index.</param>
 		''' <returns>The workpiece compensation measure.</returns>
 		Public Function GetWorkpieceCompensationMeasure(ByVal enAxisIndex As AxisIndexEnum) As Double
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "GetWorkpieceCompensationMeasure"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -597,7 +597,7 @@ Namespace DataAPI
 		Public Sub SetDataUnit(ByVal enValue As DataUnitEnum)
 			' Nothing is sent to the control here. The only work is SetUnit in the base class, and
 			' a False result is turned into an exception through ThrowNE.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "SetDataUnit"
 
 				Dim strMsg As String
@@ -651,7 +651,7 @@ Namespace DataAPI
 		''' <param name="dblValue">Data Value</param>
 		Public Sub SetZeroOffset(ByVal enAxisIndex As AxisIndexEnum, ByVal dblValue As Double)
 			' Writes through _ZEROSHIFT_STD, the same key GetZeroOffset reads.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "SetZeroOffset"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -717,7 +717,7 @@ Namespace DataAPI
 		Public Sub AddZeroOffset(ByVal enAxisIndex As AxisIndexEnum, ByVal dblValue As Double)
 			' AddByString sends only the increment. IsValidRange therefore checks the increment,
 			' not the total the control ends up holding after the addition.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "AddZeroOffset"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -777,7 +777,7 @@ Namespace DataAPI
 		Public Sub SetZeroShift(ByVal enAxisIndex As AxisIndexEnum, ByVal dblValue As Double)
 			' Writes through _ZEROSHIFT_USER, the same key GetZeroShift reads. Validation and
 			' conversion are the same as in SetZeroOffset.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "SetZeroShift"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -836,7 +836,7 @@ Namespace DataAPI
 		Public Sub AddZeroShift(ByVal enAxisIndex As AxisIndexEnum, ByVal dblValue As Double)
 			' As in AddZeroOffset, the range check applies to the increment passed to AddByString
 			' and not to the resulting zero shift.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "AddZeroShift"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -894,7 +894,7 @@ Namespace DataAPI
 		Private Sub CalZeroShift(ByVal enAxisIndex As AxisIndexEnum, ByVal dblValue As Double)
 			' Unlike the Set and Add paths, no IsValidRange check runs before the conversion. The
 			' value goes straight to CalByString on the _ZEROSHIFT_USER key.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "CalZeroShift"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -949,7 +949,7 @@ Namespace DataAPI
 		Private Sub CalZeroOffset(ByVal enAxisIndex As AxisIndexEnum, ByVal dblValue As Double)
 			' Same steps as CalZeroShift, but on the _ZEROSHIFT_STD key. No range check runs
 			' before CalByString.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "CalZeroOffset"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -1003,7 +1003,7 @@ Namespace DataAPI
 		''' <param name="intValue">The value to which the counter is set.</param>
 		Public Sub SetWorkpieceCounter(ByVal enValue As WorkpieceCounterEnum, ByVal intValue As Integer)
 			' Only the counter selector is checked. intValue goes to SetInt as given.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "SetWorkpieceCounter"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -1062,7 +1062,7 @@ Namespace DataAPI
 		Public Sub AddWorkpieceCounter(ByVal enValue As WorkpieceCounterEnum, ByVal intValue As Integer)
 			' AddInt receives the increment, which may be negative. Only the selector is validated
 			' here; the size of the increment is not.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "AddWorkpieceCounter"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -1118,7 +1118,7 @@ Namespace DataAPI
 		Public Sub SetWorkpieceCounterSet(ByVal enValue As Enumerations.WorkpieceCounterEnum, ByVal intValue As Integer)
 			' Writes the target count through _WORK_COUNTER_SET and accepts the same four selector
 			' values as the counter methods.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "SetWorkpieceCounterSet"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -1176,7 +1176,7 @@ Namespace DataAPI
 		Public Sub AddWorkpieceCounterSet(ByVal enValue As Enumerations.WorkpieceCounterEnum, ByVal intValue As Integer)
 			' Adds intValue to the stored target count. As in AddWorkpieceCounter, only the
 			' selector is checked.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "AddWorkpieceCounterSet"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -1233,7 +1233,7 @@ Namespace DataAPI
 		Public Sub SetWorkLocatorOffsetNegativeSideEndFace(ByVal enAxisIndex As AxisIndex2Enum, ByVal dblValue As Double)
 			' The range kind here is WorkLocatorOffset, not WorkpieceOffset. The locator calls
 			' always pass the fixed style 3.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "SetWorkLocatorOffsetNegativeSideEndFace"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -1289,7 +1289,7 @@ Namespace DataAPI
 		Public Sub AddWorkLocatorOffsetNegativeSideEndFace(ByVal enAxisIndex As AxisIndex2Enum, ByVal dblValue As Double)
 			' The WorkLocatorOffset range check applies to the increment sent to AddByString, not
 			' to the resulting offset.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "AddWorkLocatorOffsetNegativeSideEndFace"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -1344,7 +1344,7 @@ Namespace DataAPI
 		Public Sub SetWorkLocatorOffsetPositiveSideEndFace(ByVal enAxisIndex As AxisIndex2Enum, ByVal dblValue As Double)
 			' Writes the positive-side locator key _STOPPER_OFFSET_POS with the fixed style 3,
 			' after the WorkLocatorOffset range check.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "SetWorkLocatorOffsetPositiveSideEndFace"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -1399,7 +1399,7 @@ Namespace DataAPI
 		Public Sub AddWorkLocatorOffsetPositiveSideEndFace(ByVal enAxisIndex As AxisIndex2Enum, ByVal dblValue As Double)
 			' The WorkLocatorOffset range check applies to the increment, not to the sum stored on
 			' the positive side.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "AddWorkLocatorOffsetPositiveSideEndFace"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -1454,7 +1454,7 @@ Namespace DataAPI
 		Public Sub SetWorkpieceMasterWork(ByVal enAxisIndex As AxisIndexEnum, ByVal dblValue As Double)
 			' Uses the WorkpieceMasterWork range and the fixed style 3 for every axis, so this
 			' matches what GetWorkpieceMasterWork reads back.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "SetWorkpieceMasterWork"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -1513,7 +1513,7 @@ Namespace DataAPI
 		Public Sub AddWorkpieceMasterWork(ByVal enAxisIndex As AxisIndexEnum, ByVal dblValue As Double)
 			' The range check covers only the increment added to the master work dimension, not
 			' the resulting dimension.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "AddWorkpieceMasterWork"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -1571,7 +1571,7 @@ Namespace DataAPI
 		Public Sub SetWorkpieceCompensationMeasure(ByVal enAxisIndex As AxisIndexEnum, ByVal dblValue As Double)
 			' Uses the WorkpieceCompensationMeasure range. The style comes from
 			' GetStyleForAxisIndexEnum, as in GetWorkpieceCompensationMeasure.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "SetWorkpieceCompensationMeasure"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -1629,7 +1629,7 @@ Namespace DataAPI
 		Public Sub AddWorkpieceCompensationMeasure(ByVal enAxisIndex As AxisIndexEnum, ByVal dblValue As Double)
 			' The range check applies to the increment sent to AddByString, not to the
 			' compensation value that results.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "AddWorkpieceCompensationMeasure"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -1691,7 +1691,7 @@ Namespace DataAPI
 		Private Sub CalWorkLocatorOffsetNegativeSideEndFace(ByVal enAxisIndex As AxisIndex2Enum, ByVal dblValue As Double)
 			' No IsValidRange check runs before the CalByString call on _STOPPER_OFFSET_NEG. The
 			' style is the fixed 3 used by the other locator calls.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "CalWorkLocatorOffsetNegativeSideEndFace"
 				Dim nStatus As Short
 				Dim strMsg As String
@@ -1743,7 +1743,7 @@ Namespace DataAPI
 		Private Sub CalWorkLocatorOffsetPositiveSideEndFace(ByVal enAxisIndex As AxisIndex2Enum, ByVal dblValue As Double)
 			' Same as the negative-side calibration, but on the _STOPPER_OFFSET_POS key, again
 			' with no range check before CalByString.
-			SyncLock Thread.CurrentThread
+			SyncLock m_objBaseLock
 				Const m_strErrorRoutine As String = "CalWorkLocatorOffsetPositiveSideEndFace"
 				Dim nStatus As Short
 				Dim strMsg As String
