@@ -96,7 +96,7 @@ Namespace DataAPI.MacMan
         ''' </summary>
         ''' <returns>Integer - Return Max Record count</returns>
         Public Function GetMaxCount() As Integer
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strInput As String = ""
                 Dim strLogInfo As String = ""
                 Dim strResult As String = ""
@@ -132,7 +132,7 @@ Namespace DataAPI.MacMan
         ''' </summary>
         ''' <returns>Integer - Current Record Count</returns>
         Public Function GetCount() As Integer
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strInput As String = ""
                 Dim strLogInfo As String = ""
                 Dim strResult As String = ""
@@ -170,7 +170,7 @@ Namespace DataAPI.MacMan
         ''' <param name="intToAlarmIndex">Alarm Index Obtained, Alarm History Index is 1 base</param>
         ''' <returns>ArrayList(of CAlarm) - List of Alarm History Items</returns>
         Public Function GetAlarms(ByVal intFromAlarmIndex As Integer, ByVal intToAlarmIndex As Integer) As ArrayList
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strInput As String = ""
                 Dim strLogInfo As String = ""
                 Dim strResult As String = ""
@@ -214,8 +214,8 @@ Namespace DataAPI.MacMan
                     If intToAlarmIndex < intFromAlarmIndex Then
                         ThrowNE(strLogInfo, String.Format("Invalid from/to record index: FromIndex = {0}, ToIndex = {1}", intFromAlarmIndex, intToAlarmIndex))
                     End If
-                    ' Both indices must be at least 1 because the history is 1-based.
-                    If ((intToAlarmIndex <= 0) Or (intFromAlarmIndex <= 0)) Then
+                    ' Both indices are 1-based: at least 1 and at most the count.
+                    If ((intToAlarmIndex <= 0) Or (intFromAlarmIndex <= 0) Or (intToAlarmIndex > intMaxCount)) Then
                         ThrowNE(strLogInfo, String.Format("Invalid from/to record index: FromIndex = {0}, ToIndex = {1}", intFromAlarmIndex, intToAlarmIndex))
                     End If
 
@@ -295,7 +295,7 @@ Namespace DataAPI.MacMan
         ''' <param name="intAlarmIndex">Alarm Index Obtained, Alarm History Index is 1 base</param>
         ''' <returns>CAlarm - Alarm History Item</returns>
         Public Function GetAlarm(ByVal intAlarmIndex As Integer) As CAlarm
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
                 Dim strInput As String = ""
                 Dim strLogInfo As String = ""
                 Dim strResult As String = ""
