@@ -135,9 +135,7 @@ Public Class CMachiningReport
     ''' </summary>
     Public Function GetMaxCount(ByVal enReportPeriod As ReportPeriodEnum) As Integer
 
-        ' The lock object is the calling thread's own Thread object, so each thread takes a
-        ' different lock and calls from two threads are not kept apart by it.
-        SyncLock System.Threading.Thread.CurrentThread
+        SyncLock m_objBaseLock
 
             Dim bException As Boolean
 
@@ -207,7 +205,7 @@ Public Class CMachiningReport
     ''' </summary>
     Public Function GetCount(ByVal enReportPeriod As ReportPeriodEnum) As Integer
 
-        SyncLock System.Threading.Thread.CurrentThread
+        SyncLock m_objBaseLock
 
             Dim bException As Boolean
 
@@ -270,7 +268,7 @@ Public Class CMachiningReport
     ''' </summary>
     Public Function GetMachiningReport(ByVal intIndex As Integer, ByVal enReportPeriod As ReportPeriodEnum) As CMachining
 
-        SyncLock System.Threading.Thread.CurrentThread
+        SyncLock m_objBaseLock
 
             Dim bException As Boolean
 
@@ -451,7 +449,7 @@ Public Class CMachiningReport
     ''' </summary>
     Public Function GetMachiningReports(ByVal intFromIndex As Integer, ByVal intToIndex As Integer, ByVal enReportPeriod As ReportPeriodEnum) As ArrayList
 
-        SyncLock System.Threading.Thread.CurrentThread
+        SyncLock m_objBaseLock
 
             Dim bException As Boolean
 
@@ -504,9 +502,10 @@ Public Class CMachiningReport
                     ThrowNE(strMessage2, String.Format("Invalid from/to record index: FromIndex = {0}, ToIndex = {1}", intFromIndex, intToIndex))
                 End If
 
-                ' Zero and negative indexes are rejected only here, after the two checks above.
-                ' From 0 to 0 passes both of them whenever the count is at least 1.
-                If (intToIndex <= 0) Or (intFromIndex <= 0) Then
+                ' Zero and negative indexes, and a to index past the count, are rejected only here,
+                ' after the two checks above. From 0 to 0 passes both of them whenever the count is
+                ' at least 1.
+                If (intToIndex <= 0) Or (intFromIndex <= 0) Or (intToIndex > intTotalCount) Then
                     ThrowNE(strMessage2, String.Format("Invalid from/to record index: FromIndex = {0}, ToIndex = {1}", intFromIndex, intToIndex))
                 End If
 
@@ -653,7 +652,7 @@ Public Class CMachiningReport
                     i = 0
 
                     If alReturn.Count > 0 Then
-                        For intCount = intFromIndex To intToIndex
+                        For intCount = intFromIndex To intFromIndex + alReturn.Count - 1
                             enReturn = CType(alReturn.Item(i), CMachining)
 
                             sb.Append(String.Format("Report Index {0}: ", intCount.ToString))
