@@ -47,7 +47,7 @@ Public Class COperationHistory
     Public Function GetMaxCount() As Int32
 
         ' Enter Synchronization Region
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             Dim cRet As Short
             ' The count is read as a Short and widened to Int32 on return.
             Dim intOut As Short
@@ -103,7 +103,7 @@ Public Class COperationHistory
     Public Function GetCount() As Int32
 
         ' Enter Synchronization Region
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             Dim cRet As Short
             Dim intOut As Short
             Dim strErrorMessage As String = ""
@@ -165,7 +165,7 @@ Public Class COperationHistory
     Public Function GetOperationHistory(ByVal intIndex As Integer) As Lorvelio.CGDATAPI.DataAPI.MacMan.COperation
 
         ' Enter Synchronization Region
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             Dim cRet As Short
             Dim objRet As Lorvelio.CGDATAPI.DataAPI.MacMan.COperation
             Dim strErrorMessage As String = ""
@@ -253,7 +253,7 @@ Public Class COperationHistory
     Public Function GetOperationHistory(ByVal intFromIndex As Integer, ByVal intToIndex As Integer) As System.Collections.ArrayList
 
         ' Enter Synchronization Region
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
             Dim cRet As Short
             Dim objRet As Lorvelio.CGDATAPI.DataAPI.MacMan.COperation
             Dim strErrorMessage As String = ""
@@ -299,8 +299,8 @@ Public Class COperationHistory
                     ThrowNE(strErrorMessage, String.Format("Invalid from/to record index: FromIndex = {0}, ToIndex = {1}", intFromIndex, intToIndex))
                 End If
 
-                ' Both indexes are 1-based and must be at least 1.
-                If (intToIndex <= 0 Or intFromIndex <= 0) Then
+                ' Both indexes are 1-based: at least 1 and at most the record count.
+                If (intToIndex <= 0 Or intFromIndex <= 0 Or intToIndex > intCount) Then
                     ThrowNE(strErrorMessage, String.Format("Invalid from/to record index: FromIndex = {0}, ToIndex = {1}", intFromIndex, intToIndex))
                 End If
 
