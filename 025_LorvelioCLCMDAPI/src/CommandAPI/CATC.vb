@@ -17,7 +17,7 @@ Public Class CATC
     ''' all CATC objects, not only within one. The m_objFCommand methods lock m_objBaseLock instead,
     ''' so the two groups do not exclude each other.
     ''' </summary>
-    Private Shared m_objLock As Object
+    Private Shared m_objLock As Object = New Object
 
 #Region "Constructor"
 
@@ -25,7 +25,7 @@ Public Class CATC
     ''' Constructor
     ''' </summary>
     Public Sub New()
-        ' Both constructors create the shared lock and the FCommand object. A failure is passed to
+        ' Both constructors create the FCommand object. A failure is passed to
         ' the handler with code 1000 here and 1010 in the other constructor, and is logged either
         ' way.
         MyBase.New(modMain.CATC_CLASS_ID, m_strClassName)
@@ -39,7 +39,7 @@ Public Class CATC
         Dim bolErrOccoured As Boolean = False
 
         Try
-            ' Only the first constructor creates the lock and later instances reuse it. A new
+            ' The lock is created once when the class is initialized and every instance reuses it. A new
             ' object here while another thread holds the old one would let two threads run these
             ' commands at once.
             If m_objLock Is Nothing Then
