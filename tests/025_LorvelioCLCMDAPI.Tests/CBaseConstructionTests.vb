@@ -40,6 +40,10 @@ Public Class CBaseConstructionTests
                 Assert.Equal(3, arMessages.Length)
                 Assert.StartsWith("System.ApplicationException: " & Refusal, arMessages(2))
             End Using
+            ' Each entry names its class, also for CProgram, built without a logging name.
+            Using objCommand As New FbCommand("select list(class_name, '|') from (select class_name from logging where logging_level = 1 order by seq_id)", objConnection)
+                Assert.Equal("CMachine|CProgram|CMachine", objCommand.ExecuteScalar().ToString())
+            End Using
         End Using
     End Sub
 

@@ -84,14 +84,15 @@ Public MustInherit Class CBase
     Protected m_intDataUnit As Integer
 
     'Keep number of decimals
-    Protected m_intMetricDecimals As Integer
-    Protected m_intInchDecimals As Integer
+    Protected Shared m_intMetricDecimals As Integer
+    Protected Shared m_intInchDecimals As Integer
 
     ''' <summary>
     ''' Created by the first constructor call. Every SyncLock on it before then throws, because
     ''' SyncLock does not accept Nothing.
     ''' </summary>
     Protected Shared m_objBaseLock As Object
+    Private Shared ReadOnly m_objConstructorLock As New Object
 
 #Region " License "
     Private m_strFeatureName As String = "Lorvelio.CLCMDAPI.All"
@@ -150,7 +151,7 @@ Public MustInherit Class CBase
 
 #Region " New "
     Public Sub New(ByVal strClassId As String, ByVal strClassName As String)
-        SyncLock System.Threading.Thread.CurrentThread
+        SyncLock m_objConstructorLock
             Const strFunctionName As String = "New"
             Dim strParameters As String
             Dim intFunctionErrorCode As Integer = 1
@@ -173,6 +174,9 @@ Public MustInherit Class CBase
                 strParameters += ") - "
 
                 Dim strComment As String = String.Format("create an instance of CBase for Class ID = '{0}', Class Name = '{1}'", strClassId, strClassName)
+
+                m_strClassId = strClassId
+                m_strClassName = strClassName
 
                 Try
                     ' GetEntryAssembly returns Nothing when the host is not a managed executable,
@@ -278,7 +282,7 @@ Public MustInherit Class CBase
     End Sub
 
     Public Sub New(ByVal strClassId As String, ByVal strClassName As String, ByVal strLoggingName As String)
-        SyncLock System.Threading.Thread.CurrentThread
+        SyncLock m_objConstructorLock
             Const strFunctionName As String = "New"
             Dim strParameters As String
             Const strError As String = "()"
@@ -1410,7 +1414,7 @@ Public MustInherit Class CBase
         Dim strError As String = ""
         ' m_strClassId is part of the code, so the same number yields different codes in different
         ' classes.
-        strError = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode.ToString)
+        strError = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
 
         Return strError
     End Function
@@ -1428,7 +1432,7 @@ Public MustInherit Class CBase
         ' Offsets exception codes by 5000 so they stay apart from codes built by GetErrorCode for
         ' the same function: function code 8 becomes 5008.
         intErrorCode += 5000
-        strError = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode.ToString)
+        strError = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
 
         Return strError
     End Function
@@ -1543,8 +1547,6 @@ Public MustInherit Class CBase
         Dim strError As String = ""
         Dim blnFail As Boolean = False
         Dim blnOk As Boolean = False
-        Dim dblCurrentVersion As Double = 0
-        Dim dblInputVersion As Double = 0
 
         Dim strComment As String
 
@@ -1569,13 +1571,7 @@ Public MustInherit Class CBase
 
             strComment = String.Format("Check function version {0} with NC version {1}", strInputVersion, strCurrentVersion)
 
-            strInputVersion = String.Format("{0}.{1}", intMajorVersion.ToString(), intMinorVersion.ToString())
-            dblCurrentVersion = CType(strInputVersion, Double)
-
-            strInputVersion = String.Format("{0}.{1}", intBuild.ToString(), intRevision.ToString())
-            dblInputVersion = CType(strInputVersion, Double)
-
-            If m_dblNCMajorVersion > dblCurrentVersion Or (m_dblNCMajorVersion = dblCurrentVersion And m_dblNCMinorVersion >= dblInputVersion) Then
+            If New Version(m_intNCMajor, m_intNCMinor, m_intNCBuild, m_intNCRevision).CompareTo(New Version(intMajorVersion, intMinorVersion, intBuild, intRevision)) >= 0 Then
                 blnOk = True
             End If
 
@@ -1599,8 +1595,6 @@ Public MustInherit Class CBase
         Dim strError As String = ""
         Dim blnFail As Boolean = False
         Dim blnOk As Boolean = False
-        Dim dblCurrentVersion As Double = 0
-        Dim dblInputVersion As Double = 0
 
         Dim strComment As String
 
@@ -1625,13 +1619,7 @@ Public MustInherit Class CBase
 
             strComment = String.Format("Check function version {0} with SoftSwitch version {1}", strInputVersion, strCurrentVersion)
 
-            strInputVersion = String.Format("{0}.{1}", intMajorVersion.ToString(), intMinorVersion.ToString())
-            dblCurrentVersion = CType(strInputVersion, Double)
-
-            strInputVersion = String.Format("{0}.{1}", intBuild.ToString(), intRevision.ToString())
-            dblInputVersion = CType(strInputVersion, Double)
-
-            If m_dblSWMajorVersion > dblCurrentVersion Or (m_dblSWMajorVersion = dblCurrentVersion And m_dblSWMinorVersion >= dblInputVersion) Then
+            If New Version(m_intSWMajor, m_intSWMinor, m_intSWBuild, m_intSWRevision).CompareTo(New Version(intMajorVersion, intMinorVersion, intBuild, intRevision)) >= 0 Then
                 blnOk = True
             End If
 
@@ -1773,8 +1761,8 @@ Public MustInherit Class CBase
 
             'Set number decimals
             If m_blnMicronSpec Then
-                ' These decimal counts are instance fields, so only the instance whose constructor
-                ' ran this method gets them.
+                ' These decimal counts are shared, so later instances, which skip this
+                ' method, use them too.
                 m_intMetricDecimals = 4
                 m_intInchDecimals = 5
             Else
