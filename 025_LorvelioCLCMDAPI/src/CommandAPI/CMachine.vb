@@ -22,7 +22,7 @@ Namespace CommandAPI
         ''' Shared by every CMachine instance, so calls through separate objects are serialized on
         ''' one lock and wait on each other while the controller call runs.
         ''' </summary>
-        Private Shared m_objLock As Object
+        Private Shared m_objLock As Object = New Object
 
         Public Sub New()
             MyBase.New(CMACHINE_CLASS_ID, _
@@ -163,7 +163,7 @@ Namespace CommandAPI
                     ' The range checks above keep both values well inside Short, so these CShort
                     ' conversions cannot overflow.
                     nErrorCode = CType(m_objCommand, Lorvelio.Interop.LCMDAPI.INCLCommand).GenerateThincAlarmWithSystem(CShort(enAlarm), strAlarmMessage.Trim, CShort(nSubSystemValue))
-                    CheckErrorCode(nErrorCode, nMyNEOffset + 1, strMessage)
+                    CheckErrorCode(nErrorCode, nMyNEOffset + 3, strMessage)
 
                 End SyncLock
 
