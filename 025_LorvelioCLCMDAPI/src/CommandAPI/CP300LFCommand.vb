@@ -378,6 +378,13 @@ Friend Class CP300LFCommand
                     ThrowNE(intLoggingCount + 6, strApiLogEntry, strMsg)
                 End If
 
+                ' A target of 0 registers the tool without attaching it. A negative target is
+                ' refused before the tool is created.
+                If (intTargetNo < 0) Then
+                    strMsg = String.Format("Target number {0} is out of range.", intTargetNo.ToString)
+                    ThrowNE(intLoggingCount + 10, strApiLogEntry, strMsg)
+                End If
+
                 intReturnCode = m_objP300FCommand.LockApi
                 CheckErrorCodeP300L(intReturnCode, intLoggingCount + 7, strApiLogEntry)
                 'Create the tool.
@@ -399,14 +406,6 @@ Friend Class CP300LFCommand
                     ' The attach follows the same rule: the Catch detaches only when this flag
                     ' shows the attach went through.
                     blnToolAttached = True
-                Else
-                    ' A target of 0 registers the tool without attaching it. A negative target
-                    ' fails only after the tool already exists, so the Catch removes that tool
-                    ' again.
-                    If (intTargetNo < 0) Then
-                        strMsg = String.Format("Target number {0} is out of range.", intTargetNo.ToString)
-                        ThrowNE(intLoggingCount + 10, strApiLogEntry, strMsg)
-                    End If
                 End If
 
             Catch ex As Exception
@@ -611,7 +610,7 @@ Friend Class CP300LFCommand
 
                 ' The same Short ranges hold here as in RegisterToolEdge: tool number at most 9999
                 ' and edge at most 12.
-                intReturnCode = m_objP300FCommand.RegisterSimplePosition(CShort(intToolNo), CShort(iToolEdgeNo), CShort(0) _
+                intReturnCode = m_objP300FCommand.RegisterSimplePosition(CShort(intToolNo), CShort(iToolEdgeNo), GetToolCuttingPosition(enToolCuttingPosition) _
                         , GetBasePositionSpindle(iPrincipalAxis), CShort(0), "")
                 CheckErrorCodeP300L(intReturnCode, intLoggingCount + 7, strApiLogEntry)
 
