@@ -532,6 +532,15 @@ Namespace CommandAPI
                         ThrowNE(intCurrentControlNo + 1, strLoggingInformation, strMessage)
                     End If
 
+                    If intTargetNo < 0 Then
+                        'Negative target value is not allowed
+                        Dim strMessage As String
+                        strMessage = String.Format("Target number {0} is out of range.", intTargetNo.ToString)
+                        ' A negative target is rejected before the tool is registered. A target of
+                        ' 0 means register without attaching.
+                        ThrowNE(intCurrentControlNo + 4, strLoggingInformation, strMessage)
+                    End If
+
                     'Lock API
                     intErrorCode = m_objP300FCommand.LockApi()
                     ' If LockApi fails, bolIsToolAdded is still False, so the Catch performs no
@@ -558,14 +567,6 @@ Namespace CommandAPI
                         ' This flag is set only after AttachTool returns normally. The rollback
                         ' below therefore detaches only when this call got past the attach step.
                         bolIsAttach = True
-                    ElseIf intTargetNo < 0 Then
-                        'Negative target value is not allowed
-                        Dim strMessage As String
-                        strMessage = String.Format("Target number {0} is out of range.", intTargetNo.ToString)
-                        ' A negative target is rejected only after the tool has been registered.
-                        ' This throw therefore takes the rollback path and deletes the new tool
-                        ' again. A target of 0 means register without attaching.
-                        ThrowNE(intCurrentControlNo + 4, strLoggingInformation, strMessage)
                     End If
 
                 Catch ex As Exception
@@ -1149,6 +1150,9 @@ Namespace CommandAPI
 
                     'Define Logging Information
                     strLoggingInformation = String.Format("{0}-{1}", strCurrentMethodName, strInputParameters)
+
+                    'Validate Control Type
+                    ValidateControlType(2, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
 
                     'Validate Tool Number
                     If ((intToolNo < 1) Or (intToolNo > 9999)) Then
