@@ -13,7 +13,7 @@ Public Class CProgram
     Inherits CBase
 
     'use this lock object for anything requiring thread sync (like reads and writes to member variables modified by other threads)
-    Private Shared m_objLock As Object
+    Private Shared m_objLock As Object = New Object
 
     Public Sub New()
         MyBase.New(CPROGRAM_CLASS_ID, "CProgram")
