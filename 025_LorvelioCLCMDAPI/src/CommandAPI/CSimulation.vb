@@ -11,11 +11,11 @@ Namespace CommandAPI
         Inherits CBase
 
         ' objLock is used to serialize threads so that only one command is execute at a time
-        Private Shared m_objLock As Object
+        Private Shared m_objLock As Object = New Object()
 
 
         ''' <summary>
-        ''' Both constructors create the shared lock only when no earlier instance has created it.
+        ''' The shared lock is created once with the class, so both constructors find it already set.
         ''' Later instances reuse that object, so commands from every CSimulation instance go to the
         ''' controller one at a time. CSpec keeps its own separate lock, so a CSpec call is not
         ''' serialized against these.
@@ -580,14 +580,19 @@ Namespace CommandAPI
 
                     ' CShort overflow here is reported under 3080. The select step at 529 has then
                     ' already run.
-                    intReturn = m_objCommand.GraphWideScaleSet(CShort(i_EnlargeScaleFrame))
+                    Try
+                        intReturn = m_objCommand.GraphWideScaleSet(CShort(i_EnlargeScaleFrame))
 
-                    ' Check to see if the command has worked successfully
-                    CheckErrorCode(intReturn, lErrorCodeOffset + 2, strAfterCommandExecution)
+                        ' Check to see if the command has worked successfully
+                        CheckErrorCode(intReturn, lErrorCodeOffset + 2, strAfterCommandExecution)
+                    Catch
+                        m_objCommand.GraphScaleEnd()
+                        Throw
+                    End Try
 
 
-                    ' If CheckErrorCode raises an exception on an earlier step, control jumps to
-                    ' the Catch and this closing call does not run.
+                    ' If the set step raises an exception, the closing call is made before the
+                    ' exception is passed on to the Catch.
                     intReturn = m_objCommand.GraphScaleEnd()
 
                     ' Check to see if the command has worked successfully
@@ -664,12 +669,17 @@ Namespace CommandAPI
 
                     ' CShort overflow here is reported under 3090, after the select step at 604
                     ' has already run.
-                    intReturn = m_objCommand.GraphScaleShift(CShort(i_EnlargeScaleFrameShift))
+                    Try
+                        intReturn = m_objCommand.GraphScaleShift(CShort(i_EnlargeScaleFrameShift))
 
-                    ' Check to see if the command has worked successfully
-                    CheckErrorCode(intReturn, lErrorCodeOffset + 2, strAfterCommandExecution)
+                        ' Check to see if the command has worked successfully
+                        CheckErrorCode(intReturn, lErrorCodeOffset + 2, strAfterCommandExecution)
+                    Catch
+                        m_objCommand.GraphScaleEnd()
+                        Throw
+                    End Try
 
-                    ' If an earlier step raises an exception, this end call is skipped.
+                    ' If the shift step raises an exception, the end call is made before it is passed on.
                     intReturn = m_objCommand.GraphScaleEnd()
 
                     ' Check to see if the command has worked successfully
