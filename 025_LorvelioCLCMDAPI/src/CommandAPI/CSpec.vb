@@ -9,7 +9,7 @@ Namespace CommandAPI
         Inherits CBase
 
         ' objLock is used to serialize threads so that only one command is execute at a time
-        Private Shared m_objLock As Object
+        Private Shared m_objLock As Object = New Object()
 
         ''' <summary>
         ''' Sysytem Spec情報を取得するコマンド処理クラス<para>
