@@ -10,7 +10,7 @@ Namespace CommandAPI
 
     Public Class CTools : Inherits CBase
 
-        Private Shared m_objLock As Object
+        Private Shared m_objLock As Object = New Object
 
 #Region "New Sub..."
 
@@ -192,7 +192,7 @@ Namespace CommandAPI
                     End If
                     Dim intOption As Integer = 3
                     intRet = DirectCast(m_objCommand, LCMDAPI.INCLCommand).ToolOffsetAddConstant(CType(intOption, SByte), CType(intOffsetNo - 1, Short), CSByte(intOffsetAxis), CSByte(GetSubSystem(enSubSystem)))
-                    CheckErrorCode(intRet, INT_SOURCE + 1, strLogMessage)
+                    CheckErrorCode(intRet, INT_SOURCE + 2, strLogMessage)
                 End SyncLock
             Catch ex As Exception
                 blnError = True
