@@ -12,9 +12,9 @@ Public Class CViews
 
     ''' <summary>
     ''' Shared by all instances, so calls from different CViews objects also wait on each other. It
-    ''' is created by whichever constructor runs first.
+    ''' is created once, when the class is first used.
     ''' </summary>
-    Private Shared m_objLock As Object
+    Private Shared m_objLock As Object = New Object
     ''' <summary>
     ''' Initializes a new instance of the <see cref="CViews"/> class.
     ''' </summary>
