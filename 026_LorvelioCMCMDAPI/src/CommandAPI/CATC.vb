@@ -33,10 +33,9 @@ Public Class CATC
     Private m_arToolAttributes(20) As String
     ''' <summary>
     ''' This lock is Shared, so calls from all CATC instances serialise on the same object. It is
-    ''' created in Init. SyncLock on Nothing throws, so every instance must pass through Init before
-    ''' any method locks on it.
+    ''' created once with the class, so it exists before any method locks on it.
     ''' </summary>
-    Private Shared m_objLock As Object
+    Private Shared m_objLock As Object = New Object
 
     ''' <summary>
     ''' Read only by SetActualTool. When True, it sends newer controls through the legacy string
@@ -90,7 +89,7 @@ Public Class CATC
 
         Try
 
-            ' The lock is created once and then shared by every later instance.
+            ' The shared lock is created once with the class, so this check does not find it unset.
             If m_objLock Is Nothing Then
                 m_objLock = New Object
             End If
@@ -347,7 +346,7 @@ Public Class CATC
                 Case ToolAttributeEnum.HeavyTool
                     RegisterTool(intToolNo, intPotNo, ToolKind2Enum.None, DiameterKindEnum.None, WeightKindEnum.HeavyTool, HeightKindEnum.None, False, 0, False)
                 Case ToolAttributeEnum.LargeDiameterAttachHeavyTool
-                    RegisterTool(intToolNo, intPotNo, ToolKind2Enum.None, DiameterKindEnum.LargeDiameterTool, WeightKindEnum.HeavyTool, HeightKindEnum.None, False, 0, False)
+                    RegisterTool(intToolNo, intPotNo, ToolKind2Enum.AttachmentTool, DiameterKindEnum.LargeDiameterTool, WeightKindEnum.HeavyTool, HeightKindEnum.None, False, 0, False)
                 Case ToolAttributeEnum.LargeDiameterAttachTool
                     RegisterTool(intToolNo, intPotNo, ToolKind2Enum.AttachmentTool, DiameterKindEnum.LargeDiameterTool, WeightKindEnum.None, HeightKindEnum.None, False, 0, False)
                 Case ToolAttributeEnum.LargeDiameterHeavyTool
@@ -364,7 +363,7 @@ Public Class CATC
                 Case ToolAttributeEnum.LargeDiameterToolWithLid
                     RegisterTool(intToolNo, intPotNo, ToolKind2Enum.ToolWithLid, DiameterKindEnum.LargeDiameterTool, WeightKindEnum.None, HeightKindEnum.None, False, 0, False)
                 Case ToolAttributeEnum.LargeDiameterUAxisHeavyTool
-                    RegisterTool(intToolNo, intPotNo, ToolKind2Enum.UAxisTool, DiameterKindEnum.None, WeightKindEnum.HeavyTool, HeightKindEnum.None, False, 0, False)
+                    RegisterTool(intToolNo, intPotNo, ToolKind2Enum.UAxisTool, DiameterKindEnum.LargeDiameterTool, WeightKindEnum.HeavyTool, HeightKindEnum.None, False, 0, False)
                 Case ToolAttributeEnum.LargeDiameterUAxisTool
                     RegisterTool(intToolNo, intPotNo, ToolKind2Enum.UAxisTool, DiameterKindEnum.LargeDiameterTool, WeightKindEnum.None, HeightKindEnum.None, False, 0, False)
                 Case ToolAttributeEnum.ManualAttachTool
