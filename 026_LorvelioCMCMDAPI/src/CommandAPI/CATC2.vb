@@ -23,10 +23,9 @@ Namespace CommandAPI
         ''' </summary>
         Const m_strClassName As String = "CATC2"
         ''' <summary>
-        ''' Assigned only in a constructor. An instance must be constructed before any method runs,
-        ''' because SyncLock on Nothing throws.
+        ''' Created once with the class, so every instance locks on the same object.
         ''' </summary>
-        Private Shared m_objLock As Object
+        Private Shared m_objLock As Object = New Object
 
         ''' <summary>
         ''' Constructor of the class
@@ -48,8 +47,8 @@ Namespace CommandAPI
             Try
                 'Initialise the code area dedicated to the whole module
                 If m_objLock Is Nothing Then
-                    ' Only the first construction creates the lock. Later instances reuse it,
-                    ' which keeps all instances locking on one object.
+                    ' The shared lock is created once with the class, so this check does not
+                    ' find it unset.
                     m_objLock = New Object
                 End If
 
@@ -652,7 +651,7 @@ Namespace CommandAPI
                     '------------------
                     'Check pot number
                     If intPotNo < 1 Or intToolNo < 1 Then
-                        strDescription = String.Format("Tool/Pot number {0} is out of range.", intPotNo.ToString)
+                        strDescription = String.Format("Tool number {0} / Pot number {1} is out of range.", intToolNo.ToString, intPotNo.ToString)
                         ThrowNE(strLogMessage, strDescription)
                     End If
 
