@@ -24,7 +24,7 @@ Namespace CommandAPI
         ''' This lock is separate from the one in CATC2. Panel calls do not serialize against ATC
         ''' tool calls.
         ''' </summary>
-        Private Shared m_objLock As Object
+        Private Shared m_objLock As Object = New Object
 
         ''' <summary>
         ''' Constructor of the class
@@ -46,8 +46,8 @@ Namespace CommandAPI
             Try
                 'Initialise the code area dedicated to the whole module
                 If m_objLock Is Nothing Then
-                    ' As in CATC2, a panel instance must be constructed before any method runs,
-                    ' because SyncLock on Nothing throws.
+                    ' The shared lock is created once with the class, so this check does not
+                    ' find it unset.
                     m_objLock = New Object
                 End If
 
