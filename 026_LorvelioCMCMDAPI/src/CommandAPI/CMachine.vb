@@ -16,7 +16,7 @@ Namespace CommandAPI
         ''' instances run one at a time. CMOPTool has its own separate shared lock, so a CMachine
         ''' call and a CMOPTool call do not exclude each other.
         ''' </summary>
-        Private Shared m_objLock As Object
+        Private Shared m_objLock As Object = New Object
 
 #Region " Constructors "
         '*********************************************************************
@@ -590,7 +590,7 @@ Namespace CommandAPI
         ''' </summary>
         Private m_arToolAttributes(20) As String
 
-        Private Shared m_objLock As Object
+        Private Shared m_objLock As Object = New Object
 
 #Region " Constructors "
         '*********************************************************************
