@@ -11,7 +11,7 @@ Partial Public Class CProgram
     ''' </summary>
     Private Const m_strClassName As String = "CProgram"
     'Centralize all lock objects here...
-    Private Shared m_objLock As Object
+    Private Shared m_objLock As Object = New Object
     ''' <summary> 
     ''' Constructor
     ''' </summary>
@@ -26,8 +26,8 @@ Partial Public Class CProgram
 
         Try
             ' Every method locks on m_objLock, and SyncLock on Nothing throws, so the lock must
-            ' exist before any method runs. The first instance creates it and later instances
-            ' reuse it.
+            ' exist before any method runs. It is created once when the class is first used and
+            ' all instances reuse it.
             If m_objLock Is Nothing Then
                 'Initialization...
                 m_objLock = New Object
