@@ -1069,7 +1069,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 					string strLastError = "";
 					string strErrorCode = "";
 					int intControlType = (int)m_enControlType;
-				    strErrorCode = string.Format("E{0}{1}{2:0000}","0100", m_strClassId, intFunctionErrorCode.ToString());
+				    strErrorCode = string.Format("E{0}{1}{2:0000}","0100", m_strClassId, intFunctionErrorCode);
 					strLastError = strLastError + string.Format ("{0} Failed to {1} - {2}", strErrorCode.ToString(), strSource.ToString(), string.Format("Invalid operation - Function cannot be supported by current control type {0}",Enum.GetName(typeof(Enumerations.ControlTypeEnum), intControlType)));
 					throw new NotSupportedException(strLastError.ToString());
 				}
@@ -1087,7 +1087,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 				string strErrorCode = "";
 				int intControlType = (int)m_enControlType;
 				int intErrorCode = intFunctionErrorCode;
-				strErrorCode = string.Format("E{0}{1}{2:0000}","0100", m_strClassId, intErrorCode.ToString());
+				strErrorCode = string.Format("E{0}{1}{2:0000}","0100", m_strClassId, intErrorCode);
 				strLastError = strLastError + string.Format ("{0} Failed to {1} - {2}", strErrorCode.ToString(), strSource.ToString(), string.Format("Invalid operation - Function cannot be supported by current control type {0}",Enum.GetName(typeof(Enumerations.ControlTypeEnum), intControlType)));
 				throw new NotSupportedException(strLastError.ToString());
 			}
@@ -1104,7 +1104,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 				string strLastError = "";
 				string strErrorCode = "";
 				int intErrorCode = intFunctionErrorCode;
-				strErrorCode = string.Format("E{0}{1}{2:0000}","0100", m_strClassId, intErrorCode.ToString());
+				strErrorCode = string.Format("E{0}{1}{2:0000}","0100", m_strClassId, intErrorCode);
 				strLastError = strLastError + string.Format ("{0} Failed to {1} - {2}", strErrorCode.ToString(), strSource.ToString(), string.Format("Invalid operation - Function cannot be supported by current NC version"));
 				throw new NotSupportedException(strLastError.ToString());
 			}
@@ -1862,7 +1862,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 			{
 				string strLastError = "";
 				string strErrorCode;
-				strErrorCode = string.Format("E{0}{1}{2:0000}","0100", m_strClassId, 0.ToString());
+				strErrorCode = string.Format("E{0}{1}{2:0000}","0100", m_strClassId, 0);
 				strLastError = strLastError + string.Format ("{0} Failed to {1} - {2}", strErrorCode.ToString(), strSource.ToString(), string.Format("Invalid operation - Function cannot be supported by current NC version"));
 				throw new NotSupportedException(strLastError.ToString());
 			}
@@ -1949,7 +1949,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 			}
 
 			string strErrorCode;
-			strErrorCode = string.Format("E{0}{1}{2:0000}","0100", m_strClassId, intErrorCode.ToString());
+			strErrorCode = string.Format("E{0}{1}{2:0000}","0100", m_strClassId, intErrorCode);
 			throw(new NotSupportedException(string.Format("{0} Failed to {1} - {2}",strErrorCode.ToString(),strSource.ToString(),string.Format("machine side {0} is not valid ",((int)enMachineSide).ToString())).ToString()));
 		}
 
@@ -1972,7 +1972,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		{			
 			string strTemp;
 			int intTemp = 0;
-			strTemp = string.Format("E{0}{1}{2:0000}","0100", m_strClassId, intTemp.ToString());
+			strTemp = string.Format("E{0}{1}{2:0000}","0100", m_strClassId, intTemp);
 			throw (new CAPISpecException(string.Format("{0} Failed to {1} - {2}",strTemp,strMessage,strError).ToString()));
 		}
 
@@ -1989,7 +1989,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		/// </summary>
 		protected string GetErrorCode(int intErrorCode)
 		{
-			return string.Format("E{0}{1}{2:0000}","0100", m_strClassId, intErrorCode.ToString());
+			return string.Format("E{0}{1}{2:0000}","0100", m_strClassId, intErrorCode);
 		}
 
 		/// <summary>
@@ -2169,7 +2169,7 @@ namespace Lorvelio.CLDATAPI.DataAPI
 		/// </summary>
 		private string GetExceptionErrorCode(int intErrorCode)
 		{
-			return string.Format("E{0:0000}{1:000}{2:0000}","0100", m_strClassId.ToString(), (intErrorCode + 5000).ToString());
+			return string.Format("E{0:0000}{1:000}{2:0000}","0100", m_strClassId.ToString(), intErrorCode + 5000);
 		}
 
 		/// <summary>
