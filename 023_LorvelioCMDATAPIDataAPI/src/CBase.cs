@@ -837,7 +837,7 @@ namespace Lorvelio.CMDATAPI.DataAPI
             string strErrorCode;
             int intErrorCode = 0;
 
-            strErrorCode = string.Format("E{0}{1}{2:0000}", "0102", m_strClassId, intErrorCode.ToString());
+            strErrorCode = string.Format("E{0}{1}{2:0000}", "0102", m_strClassId, intErrorCode);
             throw new System.ApplicationException(string.Format("{0} Failed to {1} - {2}", strErrorCode.ToString(), strMessage, strError).ToString());
         }
 
@@ -846,7 +846,7 @@ namespace Lorvelio.CMDATAPI.DataAPI
             string strErrorCode;
             int intErrorCode = 0;
 
-            strErrorCode = string.Format("E{0}{1}{2:0000}", "0102", m_strClassId, intErrorCode.ToString());
+            strErrorCode = string.Format("E{0}{1}{2:0000}", "0102", m_strClassId, intErrorCode);
             throw new CAPISpecException(string.Format("{0} Failed to {1} - {2}", strErrorCode.ToString(), strMessage, strError).ToString());
         }
 
@@ -855,7 +855,7 @@ namespace Lorvelio.CMDATAPI.DataAPI
             string strErrorCode;
             int intErrorCode = 0;
 
-            strErrorCode = string.Format("E{0}{1}{2:0000}", "0102", m_strClassId, intErrorCode.ToString());
+            strErrorCode = string.Format("E{0}{1}{2:0000}", "0102", m_strClassId, intErrorCode);
             throw new NotSupportedException(string.Format("{0} Failed to {1} - {2}", strErrorCode.ToString(), strMessage, strError).ToString());
         }
 
@@ -1548,21 +1548,20 @@ namespace Lorvelio.CMDATAPI.DataAPI
         }
 
         /// <summary>
-        /// The code is "E0102", then the class id, then the number. The number is passed as a
-        /// string, so the "0000" format does not pad it. For example, 0 gives "0".
+        /// The code is "E0102", then the class id, then the number padded to four digits. For
+        /// example, 0 gives "0000".
         /// </summary>
         private string GetErrorCode(int intErrorCode)
         {
-            return string.Format("E{0}{1}{2:0000}", "0102", m_strClassId, intErrorCode.ToString());
+            return string.Format("E{0}{1}{2:0000}", "0102", m_strClassId, intErrorCode);
         }
 
         /// <summary>
-        /// The number is offset by 5000, so 0 gives "5000". It is passed as a string as well, so
-        /// the numeric formats do not pad it.
+        /// The number is offset by 5000, so 0 gives "5000".
         /// </summary>
         private string GetExceptionErrorCode(int intErrorCode)
         {
-            return string.Format("E{0:0000}{1:000}{2:0000}", "0102", m_strClassId, (intErrorCode + 5000).ToString());
+            return string.Format("E{0:0000}{1:000}{2:0000}", "0102", m_strClassId, intErrorCode + 5000);
         }
 
         /// <summary>
