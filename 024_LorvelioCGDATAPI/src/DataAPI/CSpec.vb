@@ -66,7 +66,7 @@ Namespace DataAPI
             ' Reads one bit of a special code. intSpecCodeIndex is one-based (1 to 32) and intBit
             ' is 0 to 7. A raw 0 maps to False, a raw 1 maps to True, and anything else is an
             ' error.
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
 
                 Dim bRc As Boolean
                 Dim sRc As Short
@@ -180,7 +180,7 @@ Namespace DataAPI
 
             ' This has the same contract as GetSpecCode, but it reads a byte from the B
             ' special-code item, addressed by a position that combines index and bit.
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
 
                 Dim bRc As Boolean
                 Dim sRc As Short
@@ -291,7 +291,7 @@ Namespace DataAPI
 
             ' Returns the second word of the machine registration text, or an empty string when
             ' the text does not have exactly two words.
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
 
                 Dim bRc As Boolean
                 Dim sRc As Short
@@ -382,7 +382,7 @@ Namespace DataAPI
 
             ' Returns the first word of the same machine registration text used by
             ' GetMachineSerialNumber.
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objBaseLock
 
                 Dim bRc As Boolean
                 Dim sRc As Short
