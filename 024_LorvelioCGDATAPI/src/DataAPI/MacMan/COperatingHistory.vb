@@ -45,7 +45,7 @@ Public Class COperatingHistory
         ' and no refresh or read takes place.
         intReportSearchIndex = CInt(enReportData)
 
-        Monitor.Enter(Thread.CurrentThread)
+        Monitor.Enter(m_objBaseLock)
 
         Try
             ' The argument list is left empty. The indexes appear only in the per-item log lines
@@ -145,7 +145,7 @@ Public Class COperatingHistory
 
             ' This is in Finally so that each Monitor.Enter above is paired with exactly one Exit,
             ' whether the read succeeds, fails or throws.
-            Monitor.Exit(Thread.CurrentThread)
+            Monitor.Exit(m_objBaseLock)
         End Try
 
         ' If AllExceptionHandler returns instead of throwing, the caller receives Nothing. Callers
@@ -177,7 +177,7 @@ Public Class COperatingHistory
         Dim ex As Exception
         intReportSearchIndex = CInt(enReportData)
 
-        Monitor.Enter(Thread.CurrentThread)
+        Monitor.Enter(m_objBaseLock)
 
         Try
             strIn += "("
@@ -252,7 +252,7 @@ Public Class COperatingHistory
                 End If
             End If
 
-            Monitor.Exit(Thread.CurrentThread)
+            Monitor.Exit(m_objBaseLock)
         End Try
 
         Return lngList
@@ -271,7 +271,7 @@ Public Class COperatingHistory
         Dim bException As Boolean = False
         Dim ex As Exception
 
-        Monitor.Enter(Thread.CurrentThread)
+        Monitor.Enter(m_objBaseLock)
 
         Try
             strIn += "("
@@ -294,7 +294,7 @@ Public Class COperatingHistory
             strTmp += String.Format("Return: {0} ", iMaxCount)
             Call LogMessage(strFunctionName, strIn, strTmp, LoggingLevelEnum.logGet, bException)
 
-            Monitor.Exit(Thread.CurrentThread)
+            Monitor.Exit(m_objBaseLock)
         End Try
 
         Return iMaxCount
@@ -332,7 +332,7 @@ Public Class COperatingReport
         Dim bException As Boolean = False
         Dim ex As Exception
 
-        Monitor.Enter(Thread.CurrentThread)
+        Monitor.Enter(m_objBaseLock)
 
         Try
             strIn += "("
@@ -356,7 +356,7 @@ Public Class COperatingReport
             Call LogMessage(strFunctionName, strIn, strTmp, LoggingLevelEnum.logGet, bException)
 
             ' The Exit is in Finally so it pairs with the Enter above on every path.
-            Monitor.Exit(Thread.CurrentThread)
+            Monitor.Exit(m_objBaseLock)
         End Try
 
         Return iMaxCount
@@ -383,7 +383,7 @@ Public Class COperatingReport
 
         ' SyncLock releases the lock on every exit path, like the explicit Monitor.Enter and Exit
         ' pairs elsewhere in this file.
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
 
             ' The integer form of the enum is kept for log and error text only. The Select below
             ' matches the enum itself.
@@ -509,7 +509,7 @@ Public Class COperatingReport
         Dim ex As Exception
         Dim iSearchCriteria As Integer                   ' Searching Criteria
 
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
 
             iSearchCriteria = enOperatingReportEnum
 
@@ -628,7 +628,7 @@ Public Class COperatingReport
         Dim ex As Exception
         Dim iSearchCriteria As Integer                   ' Searching Criteria
 
-        SyncLock Thread.CurrentThread
+        SyncLock m_objBaseLock
 
             iSearchCriteria = enOperatingReportEnum
 
@@ -742,7 +742,7 @@ Public Class COperatingReport
         Dim bException As Boolean = False
         Dim ex As Exception
 
-        Monitor.Enter(Thread.CurrentThread)
+        Monitor.Enter(m_objBaseLock)
 
         Try
             strIn += "("
@@ -765,7 +765,7 @@ Public Class COperatingReport
 
             ' Kept in Finally so the lock taken by Monitor.Enter is released even when GetByString
             ' or CheckErrorCode fails.
-            Monitor.Exit(Thread.CurrentThread)
+            Monitor.Exit(m_objBaseLock)
         End Try
 
         Return strReturnDate
@@ -787,7 +787,7 @@ Public Class COperatingReport
         Dim bException As Boolean = False
         Dim ex As Exception
 
-        Monitor.Enter(Thread.CurrentThread)
+        Monitor.Enter(m_objBaseLock)
 
         Try
             strIn += "("
@@ -806,7 +806,7 @@ Public Class COperatingReport
             strTmp += String.Format("Return: {0} ", strReturnDate)
             Call LogMessage(strFunctionName, strIn, strTmp, LoggingLevelEnum.logGet, bException)
 
-            Monitor.Exit(Thread.CurrentThread)
+            Monitor.Exit(m_objBaseLock)
         End Try
 
         Return strReturnDate
@@ -828,7 +828,7 @@ Public Class COperatingReport
         Dim bException As Boolean = False
         Dim ex As Exception
 
-        Monitor.Enter(Thread.CurrentThread)
+        Monitor.Enter(m_objBaseLock)
 
         Try
             strIn += "("
@@ -847,7 +847,7 @@ Public Class COperatingReport
             strTmp += String.Format("Return: {0} ", strReturnDate)
             Call LogMessage(strFunctionName, strIn, strTmp, LoggingLevelEnum.logGet, bException)
 
-            Monitor.Exit(Thread.CurrentThread)
+            Monitor.Exit(m_objBaseLock)
         End Try
 
         Return strReturnDate
