@@ -21,7 +21,7 @@ Namespace CommandAPI
         ''' One lock is shared by every instance, so calls from all CATC2 objects are serialized,
         ''' not just calls on the same object.
         ''' </summary>
-        Private Shared m_objLock As Object
+        Private Shared m_objLock As Object = New Object()
 
 #Region " Constructors --- "
 
@@ -42,7 +42,7 @@ Namespace CommandAPI
             Dim blnHasErrors As Boolean = False
 
             Try
-                ' The shared lock is created by the first constructor to run. RegisterToolPot
+                ' The shared lock is created once with the class. RegisterToolPot
                 ' depends on this because it locks on m_objLock.
                 If m_objLock Is Nothing Then m_objLock = New Object()
 
