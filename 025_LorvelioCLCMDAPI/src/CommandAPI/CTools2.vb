@@ -15,7 +15,7 @@ Friend Class CTools2
     ''' This is shared by every instance, so calls made through any CTools2 object reach the command
     ''' interface one at a time.
     ''' </summary>
-    Private Shared m_objLock As Object
+    Private Shared m_objLock As Object = New Object
 
 #Region " Constructors "
     Private Const m_strClassName As String = "CTools2"
@@ -25,8 +25,7 @@ Friend Class CTools2
     ''' </summary>
     Public Sub New()
         MyBase.New(modMain.CTOOLS2_CLASS_ID, m_strClassName)
-        ' The first constructor that finds the lock unset creates it, and later instances reuse
-        ' the same object.
+        ' The lock is created once with the class, and every instance reuses the same object.
         If m_objLock Is Nothing Then
             m_objLock = New Object
         End If
