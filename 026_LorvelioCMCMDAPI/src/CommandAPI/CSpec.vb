@@ -11,7 +11,7 @@ Partial Public Class CSpec
     ''' </summary>
     Private Const m_strClassName As String = "CSpec"
     'Centralize all lock objects here...
-    Private Shared m_objLock As Object
+    Private Shared m_objLock As Object = New Object
 
     ''' <summary>
     ''' Constructor call is a wrap
@@ -26,8 +26,7 @@ Partial Public Class CSpec
         Dim blnExceptionCaught As Boolean = False
 
         Try
-            ' Created by the first constructor call. GetInterfaceVersion locks on it, so it must
-            ' exist first.
+            ' Created once with the class, so it exists before GetInterfaceVersion locks on it.
             If m_objLock Is Nothing Then
                 'Initialization...
                 m_objLock = New Object
