@@ -10,7 +10,7 @@ Partial Public Class CViews
     ''' </summary>
     Private Const m_strClassName As String = "CViews"
     'Centralize all lock objects here...
-    Private Shared m_objLock As Object
+    Private Shared m_objLock As Object = New Object
 
     ''' <summary>
     ''' Constructor call is a wrap
@@ -19,8 +19,7 @@ Partial Public Class CViews
     Public Sub New()
         MyBase.New(modMain.CVIEWS_CLASS_ID, "CViews")
 
-        ' Here the lock is created ahead of the Try. It must exist before ChangeScreen locks on
-        ' it.
+        ' The shared lock is created once with the class, so this check does not find it unset.
         If m_objLock Is Nothing Then
             'Initialization...
             m_objLock = New Object
