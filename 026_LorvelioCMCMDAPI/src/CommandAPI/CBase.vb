@@ -33,6 +33,7 @@ Namespace CommandAPI
         Private m_strClassId As String
         Private m_objLoggingService As ApiLog2.CApiLog
         Protected Shared m_objBaseLock As Object
+        Private Shared ReadOnly m_objInitLock As New Object
         Private Const m_strOCJCommandAPILib As String = "C:\OSP-P\VOLANTE\CRAD\LCMDAPI.EXE"
         Private Const m_strOCJSoftswitchILib As String = "C:\OSP-P\VOLANTE\Softswitch.EXE"
         Private Const m_strLatheDll As String = "C:\OSP-P\VOLANTE\Images\Lathe.dll"
@@ -82,7 +83,7 @@ Namespace CommandAPI
         ' End of variable
 
         Public Sub New(ByVal strClassId As String, ByVal strClassName As String)
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objInitLock
                 Dim strFunctionName As String = "New"
                 Dim strCriticalMessage As String = ""
                 Dim strParameters As String = ""
@@ -222,7 +223,7 @@ Namespace CommandAPI
         End Sub
 
         Public Sub New(ByVal strClassId As String, ByVal strClassName As String, ByVal strLoggingName As String)
-            SyncLock System.Threading.Thread.CurrentThread
+            SyncLock m_objInitLock
                 Dim strFunctionName As String = "New"
                 Dim strCriticalMessage As String = ""
                 Dim strParameters As String = ""
