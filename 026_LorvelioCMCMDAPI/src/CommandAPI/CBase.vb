@@ -1121,6 +1121,7 @@ Namespace CommandAPI
                     ' or "1" lands in the Catch below, which reports the MOP tool as not available
                     ' without failing construction.
                     Dim objValue As String = rkMachineKey.GetValue(MOP_TOOL_KEY, "0")
+                    rkMachineKey.Close()
                     If objValue = "1" Then
                         blnNA = True
                     ElseIf objValue = "0" Then
@@ -1152,6 +1153,7 @@ Namespace CommandAPI
                 ' resulting exception is wrapped and fails construction. A missing value defaults
                 ' to "0".
                 Dim objValue1 As String = rkMachineKey1.GetValue(ATC_TYPE_KEY, "0")
+                rkMachineKey1.Close()
 
                 ' Registry "0" maps to 1, which GetATCType reports as RandomMemory. Registry "1"
                 ' maps to 2, FixedAddress. Any other text is an ApplicationException.
