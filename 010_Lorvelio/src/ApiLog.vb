@@ -242,8 +242,6 @@ Public Class ApiLog  'singleton class
 
     Private Sub initConnection()
         Dim objFirebirdCsb As New FbConnectionStringBuilder
-        Dim connectionString As String
-        Dim i As Integer
         Dim dbFilePath As String
         Try
             objFirebirdCsb = New FbConnectionStringBuilder
@@ -256,8 +254,7 @@ Public Class ApiLog  'singleton class
             ' with its trailing backslash.
             If dbPath Is Nothing Then
                 dbFilePath = System.Reflection.Assembly.GetExecutingAssembly.Location
-                i = dbFilePath.LastIndexOf("\")
-                dbFilePath = dbFilePath.Substring(0, i + 1)
+                dbFilePath = dbFilePath.Substring(0, dbFilePath.LastIndexOf("\") + 1)
             Else
                 dbFilePath = dbPath
             End If
@@ -273,8 +270,7 @@ Public Class ApiLog  'singleton class
             objFirebirdCsb.Database = dbFilePath
             objFirebirdCsb.Pooling = False
 
-            connectionString = objFirebirdCsb.ToString()
-            connection = New FbConnection(connectionString)
+            connection = New FbConnection(objFirebirdCsb.ToString())
             connection.Open()
 
         Catch ex As ApplicationException
