@@ -25,12 +25,12 @@ Public Class ListSerializer
         ' Public Class ProjectConfig
         '   Public Property SomeMachineInfoList AS List(Of MachineInfo)  <- replace MachineInfo with what is desired
         ' End Class
-        Dim serailizer As New XmlSerializer(ObjList.GetType)
+        Dim serializer As New XmlSerializer(ObjList.GetType)
 
         ' The serializer takes the runtime type of ObjList, so a Nothing list fails before
         ' anything is written.
         Using sw As New StringWriter
-            serailizer.Serialize(sw, ObjList)
+            serializer.Serialize(sw, ObjList)
             sw.Flush()
             Return sw.ToString
         End Using
@@ -72,7 +72,7 @@ Public Class ListSerializer
             Throw New InvalidOperationException("Failed to create object from xml string", ex)
         Finally
             If strReader IsNot Nothing Then
-                CType(strReader, IDisposable).Dispose()
+                strReader.Dispose()
             End If
         End Try
 
