@@ -100,12 +100,12 @@ Public Class LorvelioIOReader
         ' Without the utility, a raw file placed in temp by hand is still processed.
         If File.Exists(RawFilePath) Then
             Try
-                Using DestinationIOFile As New StreamReader(RawFilePath)
+                Using RawIOFile As New StreamReader(RawFilePath)
                     ' instance of the StringBuilder to append data to old data
                     Dim sw As New StringBuilder
                     Dim sLineById As String
-                    While Not DestinationIOFile.EndOfStream
-                        sLineById = DestinationIOFile.ReadLine()
+                    While Not RawIOFile.EndOfStream
+                        sLineById = RawIOFile.ReadLine()
                         'Match Range Address of 0-999 and bit 0-31
                         If OkIoFilter.IsMatch(sLineById) Then sw.AppendLine(sLineById)
                     End While
