@@ -224,14 +224,13 @@ Partial Public Class MainWindow
 
                 ' ToList takes a fixed list before the per-point reads begin.
                 For Each ioPoint As LorvelioIOPointInfo In IOCol.ToList()
-                    Dim currentIoPoint = ioPoint
                     ' Checked for each point so that closing the window does not wait for a whole
                     ' pass.
                     If Not _Scanning Then
                         Exit Sub
                     End If
 
-                    currentIoPoint.Status = _Lorvelio.GetIoBitStatus(ioPoint)
+                    ioPoint.Status = _Lorvelio.GetIoBitStatus(ioPoint)
                 Next
 
             Catch ex As Exception
@@ -300,8 +299,7 @@ Partial Public Class MainWindow
             Exit Sub
         End If
         ' SelectedItem is only the first selected entry, so one entry is removed per click.
-        Dim selectedItem = CType(lbWatchList.SelectedItem, LorvelioIOPointInfo)
-        _WatchItemList.Remove(selectedItem)
+        _WatchItemList.Remove(CType(lbWatchList.SelectedItem, LorvelioIOPointInfo))
     End Sub
 
     Private Sub btnRemoveAll_Click(sender As Object, e As RoutedEventArgs) Handles btnRemoveAll.Click
