@@ -164,8 +164,7 @@ namespace Predator.CNCService.Plugins.Standard_GUI
       // throws.
       for (int i = 0; i < m_GridControls.Count; i++)
       {
-        var checkbox = ((CheckBox)m_GridControls[i][0]);
-        checkbox.Checked = config.Entries[i].Enabled;
+        ((CheckBox)m_GridControls[i][0]).Checked = config.Entries[i].Enabled;
         m_GridControls[i][0].DataBindings.Add("Checked", config.Entries[i], "Enabled", false, DataSourceUpdateMode.OnPropertyChanged);
 
         // Both marker boxes share the row's Enabled flag, so an unchecked comment greys out its

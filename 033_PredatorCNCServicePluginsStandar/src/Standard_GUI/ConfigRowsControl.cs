@@ -166,8 +166,7 @@ namespace Predator.CNCService.Plugins.Standard_GUI
 
         private static object Read(object source, string property)
         {
-            PropertyInfo info = source.GetType().GetProperty(property);
-            return info.GetValue(source, null);
+            return source.GetType().GetProperty(property).GetValue(source, null);
         }
     }
 }
