@@ -21,8 +21,7 @@ namespace fenlaDor
                 using (System.Net.Sockets.Socket socket = new System.Net.Sockets.Socket(System.Net.Sockets.AddressFamily.InterNetwork, System.Net.Sockets.SocketType.Dgram, System.Net.Sockets.ProtocolType.IP))
                 {
                     socket.Connect(ConfigurationManager.AppSettings["AddressProbeHost"] ?? "8.8.8.8", 65530);
-                    System.Net.IPEndPoint endPoint = socket.LocalEndPoint as System.Net.IPEndPoint;
-                    ipaddr = endPoint.Address.ToString();
+                    ipaddr = (socket.LocalEndPoint as System.Net.IPEndPoint).Address.ToString();
                 }
             }
             catch { };
@@ -35,8 +34,7 @@ namespace fenlaDor
             try
             {
 
-            Lorvelio.CMDATAPI.DataAPI.CMachine myCMachine = new Lorvelio.CMDATAPI.DataAPI.CMachine();
-            myCMachine.Init();
+            new Lorvelio.CMDATAPI.DataAPI.CMachine().Init();
 
             }
             catch(Exception ex) 
