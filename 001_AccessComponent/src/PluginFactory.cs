@@ -36,8 +36,7 @@ namespace AccessComponent
         {
             // Name, details and icon come from the plug-in's resources; the protocol style is
             // reported as serial.
-            PluginInformation Info = new PluginInformation(Resources.ProtocolName, Resources.ProtocolDetails, Resources.Access_64x64_Icon, ProtocolStyle.SERIAL);
-            return Info;
+            return new PluginInformation(Resources.ProtocolName, Resources.ProtocolDetails, Resources.Access_64x64_Icon, ProtocolStyle.SERIAL);
         }
 
         #endregion
