@@ -68,8 +68,6 @@ namespace SQLServerComponent
         public string ConnectionToken {
             get
             {
-                string returnToken = String.Empty;
-
                 if (string.IsNullOrWhiteSpace(this.ServerName))
                 {
                     return String.Empty;
@@ -99,9 +97,7 @@ namespace SQLServerComponent
                     UserID = this.UserName,
                     Password = this.Password
                 };
-                returnToken = builder.ConnectionString;
-
-                return returnToken;
+                return builder.ConnectionString;
             }
         }
 
