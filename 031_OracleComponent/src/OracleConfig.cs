@@ -61,8 +61,6 @@ namespace OracleComponent
         {
             get
             {
-                string token = string.Empty;
-
                 if (String.IsNullOrWhiteSpace(ServerName))
                 {
                     return string.Empty;
@@ -83,9 +81,7 @@ namespace OracleComponent
                     return string.Empty;
                 }
 
-                token = string.Format("Data Source={0};Initial Catalog={1};User ID={2};Password={3}", ServerName, DatabaseName, UserName, Password);
-                
-                return token;
+                return string.Format("Data Source={0};Initial Catalog={1};User ID={2};Password={3}", ServerName, DatabaseName, UserName, Password);
             }
         }
 

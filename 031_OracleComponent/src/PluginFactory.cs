@@ -20,9 +20,7 @@ namespace OracleComponent
         {
             // Builds the descriptive details the host shows for this plugin. The name, details and
             // icon come from resources, and the plugin is tagged as a database protocol.
-            PluginInformation information = new PluginInformation(Resources.ProtocolName, Resources.ProtocolDetails, Resources.Oracle_DB_64x64, ProtocolStyle.Database);
-
-            return information;
+            return new PluginInformation(Resources.ProtocolName, Resources.ProtocolDetails, Resources.Oracle_DB_64x64, ProtocolStyle.Database);
         }
     }
 }
