@@ -285,21 +285,21 @@ namespace TextFileComponent.GUIComponents
             }
 
         /// <summary>
-        /// Binds each threshold box to its item's ThresholdDeltaPercent. The stored value is cast
+        /// Binds each threshold box to its item's ThresholdDeltaPercent. The stored value widens
         /// to decimal because the control's Value is decimal.
         /// </summary>
         private void BindThresholdNumeric(ref RegexThresholdConfig config, uint index)
             {
-            ThresholdNumericUpDown1.Value = (decimal)config[index].ThresholdDeltaPercent;
-            ThresholdNumericUpDown2.Value = (decimal)config[index + 1].ThresholdDeltaPercent;
-            ThresholdNumericUpDown3.Value = (decimal)config[index + 2].ThresholdDeltaPercent;
-            ThresholdNumericUpDown4.Value = (decimal)config[index + 3].ThresholdDeltaPercent;
-            ThresholdNumericUpDown5.Value = (decimal)config[index + 4].ThresholdDeltaPercent;
-            ThresholdNumericUpDown6.Value = (decimal)config[index + 5].ThresholdDeltaPercent;
-            ThresholdNumericUpDown7.Value = (decimal)config[index + 6].ThresholdDeltaPercent;
-            ThresholdNumericUpDown8.Value = (decimal)config[index + 7].ThresholdDeltaPercent;
-            ThresholdNumericUpDown9.Value = (decimal)config[index + 8].ThresholdDeltaPercent;
-            ThresholdNumericUpDown10.Value = (decimal)config[index + 9].ThresholdDeltaPercent;
+            ThresholdNumericUpDown1.Value = config[index].ThresholdDeltaPercent;
+            ThresholdNumericUpDown2.Value = config[index + 1].ThresholdDeltaPercent;
+            ThresholdNumericUpDown3.Value = config[index + 2].ThresholdDeltaPercent;
+            ThresholdNumericUpDown4.Value = config[index + 3].ThresholdDeltaPercent;
+            ThresholdNumericUpDown5.Value = config[index + 4].ThresholdDeltaPercent;
+            ThresholdNumericUpDown6.Value = config[index + 5].ThresholdDeltaPercent;
+            ThresholdNumericUpDown7.Value = config[index + 6].ThresholdDeltaPercent;
+            ThresholdNumericUpDown8.Value = config[index + 7].ThresholdDeltaPercent;
+            ThresholdNumericUpDown9.Value = config[index + 8].ThresholdDeltaPercent;
+            ThresholdNumericUpDown10.Value = config[index + 9].ThresholdDeltaPercent;
 
             // Formatting is enabled so the binding converts between the control's decimal Value
             // and the item's property type.

@@ -106,7 +106,7 @@ namespace TextFileComponent.GUIComponents
             ClearBinding();
 
             // Values
-            MachineURLTextBox.Text = m_Config.Address.ToString().Replace(@"file:///", "");
+            MachineURLTextBox.Text = m_Config.Address.Replace(@"file:///", "");
             // Setting Checked raises CheckedChanged, and the cleared flag keeps that from
             // reporting a change.
             ReadFromEndCheckBox.Checked = m_Config.ReadFromEndOnStart;
