@@ -141,9 +141,9 @@ namespace TextFileComponent {
             m_LastReadLocation = 0;
          }
 
-         string temp = entry.Substring( (int)m_LastReadLocation, (int)(entry.Length - m_LastReadLocation) );
+         string unreadText = entry.Substring( (int)m_LastReadLocation, (int)(entry.Length - m_LastReadLocation) );
          m_LastReadLocation = entry.Length;
-         return temp;
+         return unreadText;
       }
 
       private string GetWebContentThreeTries() {
