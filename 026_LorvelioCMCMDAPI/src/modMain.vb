@@ -318,7 +318,7 @@ Module modMain
 
         strMsgText = GetErrorCode(0)
         strNewMessage = String.Format("{0} Failed to {1} - {2}", strMsgText, strMessage, strError)
-        Throw New ApplicationException(strNewMessage.ToString)
+        Throw New ApplicationException(strNewMessage)
     End Sub
     ''' <summary> 
     ''' This function gets Error code.

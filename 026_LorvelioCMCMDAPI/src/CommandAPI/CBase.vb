@@ -498,7 +498,7 @@ Namespace CommandAPI
                                 strDescription = String.Format("Unknown Error code {0} returned from Command API", intReturnErrorCode.ToString())
                         End Select
                         strErrorMessage = String.Format("{0} Failed in {1} - {2}", strExceptionCode, strSource, strDescription)
-                        Throw New ApplicationException(strErrorMessage.ToString)
+                        Throw New ApplicationException(strErrorMessage)
 
                         ' Area, system error
                     ElseIf intReturnErrorCode < 0 Then
@@ -537,7 +537,7 @@ Namespace CommandAPI
                                 strErrorMessage = String.Format("{0} Failed in {1} - {2}", strExceptionCode, strSource, String.Format("{0} - {1}", "Invalid parameter index range", Me.m_objCommand.GetLastErrorMsg))
 
                         End Select
-                        Throw New NotSupportedException(strErrorMessage.ToString())
+                        Throw New NotSupportedException(strErrorMessage)
                     End If
 
                     ' Unexpected exception
@@ -556,7 +556,7 @@ Namespace CommandAPI
                     ' from the API error numbers.
                     strExceptionCode = GetExceptionErrorCode(0)
                     strErrorMessage = String.Format("{0} Failed to {1} - {2}", strExceptionCode, strSource, String.Format("{0}", ex.Message))
-                    Throw New Exception(strErrorMessage.ToString())
+                    Throw New Exception(strErrorMessage)
                 End Try
             End SyncLock
         End Sub
@@ -614,7 +614,7 @@ Namespace CommandAPI
                             Case Else
                                 strErrorMessage = String.Format("{0} Failed to {1} - {2}", strExceptionCode, strSource, Me.m_objCommand.GetLastErrorMsg)
                         End Select
-                        Throw New ApplicationException(strErrorMessage.ToString)
+                        Throw New ApplicationException(strErrorMessage)
 
                         ' Area, system error
                     ElseIf intReturnErrorCode < 0 Then
@@ -624,31 +624,31 @@ Namespace CommandAPI
                             Case -1
                                 strExceptionCode = GetErrorCode(0)
                                 strErrorMessage = String.Format("{0} Failed to {1} - {2}", strExceptionCode, strSource, String.Format("{0} - {1}", "Invalid operation", Me.m_objCommand.GetLastErrorMsg))
-                                Throw New NotSupportedException(strErrorMessage.ToString())
+                                Throw New NotSupportedException(strErrorMessage)
                             Case -2
                                 strExceptionCode = GetErrorCode(0)
                                 strErrorMessage = String.Format("{0} Failed to {1} - {2}", strExceptionCode, strSource, String.Format("{0} - {1}", "Invalid subscript index", Me.m_objCommand.GetLastErrorMsg))
-                                Throw New NotSupportedException(strErrorMessage.ToString())
+                                Throw New NotSupportedException(strErrorMessage)
                             Case -3
                                 strExceptionCode = GetErrorCode(0)
                                 strErrorMessage = String.Format("{0} Failed to {1} - {2}", strExceptionCode, strSource, String.Format("{0} - {1}", "Invalid Axis/Minor index", Me.m_objCommand.GetLastErrorMsg))
-                                Throw New NotSupportedException(strErrorMessage.ToString())
+                                Throw New NotSupportedException(strErrorMessage)
                             Case -4
                                 strExceptionCode = GetErrorCode(0)
                                 strErrorMessage = String.Format("{0} Failed to {1} - {2}", strExceptionCode, strSource, String.Format("{0} - {1}", "Invalid style assignment", Me.m_objCommand.GetLastErrorMsg))
-                                Throw New NotSupportedException(strErrorMessage.ToString())
+                                Throw New NotSupportedException(strErrorMessage)
                             Case -5
                                 strExceptionCode = GetErrorCode(0)
                                 strErrorMessage = String.Format("{0} Failed to {1} - {2}", strExceptionCode, strSource, String.Format("{0} - {1}", "No specification", Me.m_objCommand.GetLastErrorMsg))
-                                Throw New NotSupportedException(strErrorMessage.ToString())
+                                Throw New NotSupportedException(strErrorMessage)
                             Case -8
                                 strExceptionCode = GetErrorCode(0)
                                 strErrorMessage = String.Format("{0} Failed to {1} - {2}", strExceptionCode, strSource, String.Format("{0} - {1}", "Invalid sub system for this operation", Me.m_objCommand.GetLastErrorMsg))
-                                Throw New NotSupportedException(strErrorMessage.ToString())
+                                Throw New NotSupportedException(strErrorMessage)
                             Case -9
                                 strExceptionCode = GetErrorCode(0)
                                 strErrorMessage = String.Format("{0} Failed to {1} - {2}", strExceptionCode, strSource, String.Format("{0} - {1}", "Invalid parameter index range", Me.m_objCommand.GetLastErrorMsg))
-                                Throw New NotSupportedException(strErrorMessage.ToString())
+                                Throw New NotSupportedException(strErrorMessage)
                         End Select
                     End If
                 End SyncLock
@@ -664,7 +664,7 @@ Namespace CommandAPI
                 LogExceptionMessage(strFunctionName, strParameters, ex.ToString)
                 strExceptionCode = GetExceptionErrorCode(0)
                 strErrorMessage = String.Format("{0} Failed to {1} - {2}", strExceptionCode, strSource, String.Format("{0}", ex.Message))
-                Throw New Exception(strErrorMessage.ToString())
+                Throw New Exception(strErrorMessage)
             End Try
         End Sub
 
@@ -676,7 +676,7 @@ Namespace CommandAPI
             ' Always uses error number 0 and throws ApplicationException, the type that
             ' AllExceptionHandler and the CheckErrorCode catches pass through.
             strErrorMessage = String.Format("{0} Failed to {1} - {2}", strExceptionCode, strMessage, strError)
-            Throw New ApplicationException(strErrorMessage.ToString)
+            Throw New ApplicationException(strErrorMessage)
         End Sub
 
         Protected Sub ThrowNE(ByVal intFunctionId As Integer, ByVal strMessage As String, ByVal strError As String)
@@ -685,13 +685,13 @@ Namespace CommandAPI
 
             strExceptionCode = GetErrorCode(intFunctionId)
             strErrorMessage = String.Format("{0} Failed to {1} - {2}", strExceptionCode, strMessage, strError)
-            Throw New NotSupportedException(strErrorMessage.ToString)
+            Throw New NotSupportedException(strErrorMessage)
         End Sub
         Protected Sub ThrowNE(ByVal strMessage As String, ByVal strError As String)
             Dim strErrorMessage As String = ""
             ' Without a function id, the message carries no error code prefix.
             strErrorMessage = String.Format("Failed to {0} - {1}", strMessage, strError)
-            Throw New NotSupportedException(strErrorMessage.ToString)
+            Throw New NotSupportedException(strErrorMessage)
         End Sub
         ''' -----------------------------------------------------------------------------
         ''' <summary>
@@ -994,7 +994,7 @@ Namespace CommandAPI
             If blnCheckFailed = True Then
                 strExceptionCode = GetErrorCode(0)
                 strErrorMessage = String.Format("{0} Failed to {1} - {2}{3}", strExceptionCode, strSource, "Invalid Operation - Function cannot be supported by current control type", [Enum].GetName(GetType(Enumerations.ControlTypeEnum), m_enControlType))
-                Throw New NotSupportedException(strErrorMessage.ToString())
+                Throw New NotSupportedException(strErrorMessage)
             End If
         End Sub
 

@@ -114,7 +114,7 @@ Partial Public Class CSpec
 
             Call AllExceptionHandler(strFunctionName, strLogMessage, ex)
         Finally
-            strErrorMessage = strLogMessage & String.Format("Return {0}", strVersion.ToString)
+            strErrorMessage = strLogMessage & String.Format("Return {0}", strVersion)
             Call LogMessage(strFunctionName, strLogMessage, strErrorMessage, LoggingLevelEnum.logGet, blnExceptionCaught)
         End Try
     End Function
