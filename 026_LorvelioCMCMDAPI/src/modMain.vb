@@ -269,7 +269,6 @@ Module modMain
         Dim intErrorCode As Integer
         Dim blnExceptionCaught As Boolean = False
         Dim blnFileExistResults As Boolean
-        Dim strVersion As String
 
         Try
             intErrorCode = 120
@@ -294,10 +293,9 @@ Module modMain
             intFileMinorPart = objVersionInfo.FileMinorPart
             intFileBuildPart = objVersionInfo.FileBuildPart
             intFilePrivatePart = objVersionInfo.FilePrivatePart
-            strVersion = String.Format("{0}.{1}.{2}.{3}", intFileMajorPart.ToString, intFileMinorPart.ToString, intFileBuildPart.ToString, intFilePrivatePart.ToString)
 
             'Return...
-            Return strVersion
+            Return String.Format("{0}.{1}.{2}.{3}", intFileMajorPart.ToString, intFileMinorPart.ToString, intFileBuildPart.ToString, intFilePrivatePart.ToString)
         Catch ex As ApplicationException
             Throw ex
         Catch ex As Exception
@@ -329,9 +327,6 @@ Module modMain
     Private Function GetErrorCode(ByVal intErrorCode As Integer) As String
         ' The code is E, then LIBRARY_ID, then m_strClassId as last set by
         ' ValidateDependencyFiles, then the number.
-        Dim strErrorCode As String = ""
-
-        strErrorCode = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
-        Return strErrorCode
+        Return String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
     End Function
 End Module

@@ -1045,28 +1045,20 @@ Namespace CommandAPI
         End Sub
 
         Private Function GetErrorCode(ByVal intErrorCode As Integer) As String
-            Dim strErrorCode As String = ""
             ' The code is "E" followed by LIBRARY_ID, the class id passed to the constructor, and
             ' then the number.
-            strErrorCode = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
-            Return strErrorCode
+            Return String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
         End Function
         Private Function GetErrorNumberFromErrorMessage(ByVal strErrorCode As String) As String
-            Dim strErrorNumber As String = ""
             ' Takes the first 12 characters. A string shorter than 12 throws
             ' ArgumentOutOfRangeException.
-            strErrorNumber = strErrorCode.Substring(0, 12)
-
-            Return strErrorNumber
+            Return strErrorCode.Substring(0, 12)
         End Function
         Private Function GetExceptionErrorCode(ByVal intErrorCode As Integer) As String
-            Dim strErrorCode As String = ""
-
             ' The offset of 5000 marks codes built from unexpected exceptions, as opposed to codes
             ' reported by the API.
             intErrorCode = intErrorCode + 5000
-            strErrorCode = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
-            Return strErrorCode
+            Return String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
         End Function
 
         Private Sub CheckFeatures()
