@@ -878,7 +878,7 @@ Public Class CATC
             Dim blnExceptionCaught As Boolean = False
 
             'correlating enum values to FSR constants
-            Dim intToolKind1 As Short = CInt(enToolKind)
+            Dim intToolKind As Short = CInt(enToolKind)
             ' Enum values are passed through unchanged as Short, so their numbers must match the
             ' constants the control expects. A value above 32767 would overflow here.
             Dim intDiameterKind As Short = CInt(enDiameterKind)
@@ -943,7 +943,7 @@ Public Class CATC
 
                 ' Info: Register tool by setting information in the tool management file
                 ' FSR.Tool.RegisterTool.Simple()
-                intFSRReturnCode = m_objFCommand.RegisterSimpleTool(intToolNo, intToolKind1, intDiameterKind, intWeightKind, intHeightKind, strToolSpeed, intAttachKind, intThroughSpindleType)
+                intFSRReturnCode = m_objFCommand.RegisterSimpleTool(intToolNo, intToolKind, intDiameterKind, intWeightKind, intHeightKind, strToolSpeed, intAttachKind, intThroughSpindleType)
                 ' Registration must succeed before any attach is attempted.
                 CheckErrorCode2(intFSRReturnCode, strFunctionBeingExited)
 
@@ -1035,7 +1035,7 @@ Public Class CATC
 
 
             ' Pot 0 carries the next tool on newer controls; see the summary above.
-            Dim intOSPTAxisNo As Integer = 0   '<--- Tool pot number on OS Platform
+            Dim intOSPTPotNo As Integer = 0   '<--- Tool pot number on OS Platform
             ' Mode 1 is used here with pot 0. AttachActualTool sends mode 2 with pot 0, so the
             ' mode byte alone tells the next tool apart from the actual tool.
             Dim intOsptAttachNextTool As Byte = Convert.ToByte(1)
@@ -1061,7 +1061,7 @@ Public Class CATC
                 CheckErrorCode2(intFSRReturnCode, strFunctionBeingExited)
 
                 ' FSR.Tool.AttachTool()
-                intFSRReturnCode = m_objFCommand.AttachTool(intOsptAttachNextTool, CShort(intOSPTAxisNo), intToolNo)
+                intFSRReturnCode = m_objFCommand.AttachTool(intOsptAttachNextTool, CShort(intOSPTPotNo), intToolNo)
                 CheckErrorCode2(intFSRReturnCode, strFunctionBeingExited)
 
             Catch objException As Exception
@@ -1093,10 +1093,9 @@ Public Class CATC
             Dim blnExceptionCaught As Boolean = False
 
 
-            Dim intOSPTAxisNo As Integer = 0   '<--- Tool pot number on OS Platform
-            ' The name says "next" but the value is 2. That mode is what makes this the actual
-            ' tool rather than the next tool.
-            Dim intOsptAttachNextTool As Byte = Convert.ToByte(2)
+            Dim intOSPTPotNo As Integer = 0   '<--- Tool pot number on OS Platform
+            ' Mode 2 is what makes this the actual tool rather than the next tool.
+            Dim intOsptAttachActualTool As Byte = Convert.ToByte(2)
 
             Try
                 strFunctionParameters &= "("
@@ -1117,7 +1116,7 @@ Public Class CATC
                 CheckErrorCode2(intFSRReturnCode, strFunctionBeingExited)
 
                 ' FSR.Tool.AttachTool()
-                intFSRReturnCode = m_objFCommand.AttachTool(intOsptAttachNextTool, CShort(intOSPTAxisNo), intToolNo)
+                intFSRReturnCode = m_objFCommand.AttachTool(intOsptAttachActualTool, CShort(intOSPTPotNo), intToolNo)
                 CheckErrorCode2(intFSRReturnCode, strFunctionBeingExited)
 
             Catch objException As Exception
