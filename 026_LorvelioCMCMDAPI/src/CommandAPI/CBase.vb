@@ -421,7 +421,7 @@ Namespace CommandAPI
                     strParameters &= ") - "
 
                     ' No error (normal termination)
-                    If intReturnErrorCode = 0 Then
+                    If intReturnErrorCode = FUNCTION_OK Then
                         ' Zero is normal termination. Returning here leaves the SyncLock normally.
                         Return
                     End If
@@ -583,7 +583,7 @@ Namespace CommandAPI
                     strParameters &= ") - "
 
                     ' No error (normal termination)
-                    If intReturnErrorCode = 0 Then
+                    If intReturnErrorCode = FUNCTION_OK Then
 
                         ' API function error
                     ElseIf 0 < intReturnErrorCode Then
