@@ -320,8 +320,6 @@ Public Class CLogService
     End Sub
 
     Private Sub DeleteMaxRecords()
-        Dim strQuery As String
-
         Using objSQLiteConnection As New System.Data.SQLite.SQLiteConnection(m_strDataSource)
             objSQLiteConnection.Open()
             Using transaction As SQLiteTransaction = objSQLiteConnection.BeginTransaction()
@@ -329,9 +327,7 @@ Public Class CLogService
                     ' Keeps rows whose seq_id is within m_intMaxLoggingRecords of the highest.
                     ' With max 250000 and a limit of 100000, rows below 150000 are deleted. On
                     ' an empty table max() is NULL, so nothing is deleted.
-                    strQuery = String.Format("delete from Logging where seq_id < (select max(seq_id)-{0} from {1})", m_intMaxLoggingRecords, m_strTable)
-
-                    dbCmd.CommandText = strQuery
+                    dbCmd.CommandText = String.Format("delete from Logging where seq_id < (select max(seq_id)-{0} from {1})", m_intMaxLoggingRecords, m_strTable)
                     dbCmd.ExecuteNonQuery()
                 End Using
                 transaction.Commit()
@@ -401,7 +397,6 @@ Public Class CLogService
             Dim lstLogs As New List(Of CLogRecord)
             Dim objRowItem As Object
 
-            Dim strQuery As String = ""
             Using objSQLiteConnection As New System.Data.SQLite.SQLiteConnection(m_strDataSource)
                 Using dbCmd As System.Data.SQLite.SQLiteCommand = New System.Data.SQLite.SQLiteCommand()
                     Dim objHelper As CSQLiteHelper
