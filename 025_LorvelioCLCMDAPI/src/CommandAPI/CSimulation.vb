@@ -578,8 +578,8 @@ Namespace CommandAPI
                     CheckErrorCode(intReturn, lErrorCodeOffset + 1, strAfterCommandExecution)
 
 
-                    ' CShort overflow here is reported under 3080. The select step at 529 has then
-                    ' already run.
+                    ' CShort overflow here is reported under 3080. The select step (GraphWideScale)
+                    ' has then already run.
                     Try
                         intReturn = m_objCommand.GraphWideScaleSet(CShort(i_EnlargeScaleFrame))
 
@@ -667,8 +667,8 @@ Namespace CommandAPI
                     ' Check to see if the command has worked successfully
                     CheckErrorCode(intReturn, lErrorCodeOffset + 1, strAfterCommandExecution)
 
-                    ' CShort overflow here is reported under 3090, after the select step at 604
-                    ' has already run.
+                    ' CShort overflow here is reported under 3090, after the select step
+                    ' (GraphWideScale) has already run.
                     Try
                         intReturn = m_objCommand.GraphScaleShift(CShort(i_EnlargeScaleFrameShift))
 
