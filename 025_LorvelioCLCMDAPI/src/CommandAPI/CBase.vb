@@ -1281,7 +1281,7 @@ Public MustInherit Class CBase
 #End Region
 
 #Region " Metric - Inch "
-    '#101460 CLCMDAPI Round numeric values4x decimal
+    'CLCMDAPI Round numeric values4x decimal
     Protected Function RoundToLarger(ByVal dblValue As Double, Optional ByVal intPrecision As Integer = 4) As Double
         ' Rounds half away from zero at intPrecision decimals: it adds half a unit of the last
         ' kept digit, signed like the value, then truncates. With 4 decimals, 0.19999 + 0.00005 =
@@ -1307,7 +1307,7 @@ Public MustInherit Class CBase
                 intPrecision = 5
             End If
 
-            '#120826. Round down when required value is 0.2 can become 0.19
+            'Round down when required value is 0.2 can become 0.19
             dblValueWithMargin = 5 / 10 ^ (intPrecision + 1)
 
             ' The margin takes the value's sign because Fix truncates toward zero. Without the
@@ -1468,7 +1468,7 @@ Public MustInherit Class CBase
             Dim strComment As String = String.Format("get for version for {0}, and {1}", _
                 m_strLatheDll, m_strOCJSoftswitchILib)
 
-            ' Get Lathe.dll #118525
+            ' Get Lathe.dll
             '-----------------
             Dim objFileVersionInfo As FileVersionInfo
             ' Both files must exist. A missing file throws ApplicationException before any flag is
@@ -1491,7 +1491,7 @@ Public MustInherit Class CBase
             strReturnVersion = String.Format("{0}.{1}", objFileVersionInfo.FileBuildPart.ToString, objFileVersionInfo.FilePrivatePart.ToString)
             m_dblNCMinorVersion = CType(strReturnVersion, Double)
 
-            ' Get SoftSwitch.exe #118525
+            ' Get SoftSwitch.exe
             '-----------------
             If File.Exists(m_strOCJSoftswitchILib) Then
                 objFileVersionInfo = FileVersionInfo.GetVersionInfo(m_strOCJSoftswitchILib)
