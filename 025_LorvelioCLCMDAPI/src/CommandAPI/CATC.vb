@@ -252,7 +252,7 @@ Public Class CATC
                 '
                 ' Validates.
                 '
-                ValidateControlType(2, intErrCodeIn, strDoingTrace, ValidateLevelEnum.Exact)
+                ValidateControlType(ControlTypeEnum.P200, intErrCodeIn, strDoingTrace, ValidateLevelEnum.Exact)
                 If intPotNo < 1 Then
                     strErrMsg = String.Format("Pot number {0} is out of range.", intPotNo.ToString())
                     ThrowNE(intErrCodeIn + 1, strDoingTrace, strErrMsg)
@@ -321,7 +321,7 @@ Public Class CATC
                 '
                 ' Validates.
                 '
-                ValidateControlType(2, intErrCodeIn, strDoingTrace, ValidateLevelEnum.Exact)
+                ValidateControlType(ControlTypeEnum.P200, intErrCodeIn, strDoingTrace, ValidateLevelEnum.Exact)
                 If intPotNo < 1 Then
                     strErrMsg = String.Format("Pot number {0} is out of range.", intPotNo.ToString())
                     ThrowNE(intErrCodeIn + 1, strDoingTrace, strErrMsg)
@@ -411,7 +411,7 @@ Public Class CATC
                 '
                 ' Validates.
                 '
-                ValidateControlType(2, intErrCodeIn, strDoingTrace, ValidateLevelEnum.Exact)
+                ValidateControlType(ControlTypeEnum.P200, intErrCodeIn, strDoingTrace, ValidateLevelEnum.Exact)
                 ' Tool number 0 passes here, unlike RegisterToolPot, which requires at least 1.
                 If intToolNo < 0 Then
                     strErrMsg = String.Format("Tool number {0} is out of range.", intToolNo.ToString())
@@ -499,7 +499,7 @@ Public Class CATC
                 '
                 ' Validates.
                 '
-                ValidateControlType(2, intErrCodeIn, strDoingTrace, ValidateLevelEnum.Exact)
+                ValidateControlType(ControlTypeEnum.P200, intErrCodeIn, strDoingTrace, ValidateLevelEnum.Exact)
                 ' As in SetNextTool, tool number 0 is accepted.
                 If intToolNo < 0 Then
                     strErrMsg = String.Format("Tool number {0} is out of range.", intToolNo.ToString())

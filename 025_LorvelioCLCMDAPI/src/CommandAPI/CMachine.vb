@@ -134,7 +134,7 @@ Namespace CommandAPI
                                         nMyNEOffset, _
                                         strMessage)
 
-                    ValidateControlType(2, _
+                    ValidateControlType(ControlTypeEnum.P200, _
                                         nMyNEOffset, _
                                         strMessage)
 
@@ -204,7 +204,7 @@ Namespace CommandAPI
                                         nMyNEOffset, _
                                         strMessage)
 
-                    ValidateControlType(2, _
+                    ValidateControlType(ControlTypeEnum.P200, _
                                         nMyNEOffset, _
                                         strMessage)
 

@@ -108,7 +108,7 @@ Friend Class CP300LFCommand
                 strApiLogEntry = String.Format("{0}-{1}", strApiMethodName, strApiLogEntryParams)
 
                 'Validate machine type
-                ValidateControlType(2, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
+                ValidateControlType(ControlTypeEnum.P200, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
                 'Validate tool no
                 If (intToolNo < 1) Or (intToolNo > 9999) Then
                     strMsg = String.Format("Tool number {0} is out of range.", intToolNo.ToString)
@@ -192,7 +192,7 @@ Friend Class CP300LFCommand
                 strApiLogEntry = String.Format("{0}-{1}", strApiMethodName, strApiLogEntryParams)
 
                 'Validate machine type
-                ValidateControlType(2, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
+                ValidateControlType(ControlTypeEnum.P200, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
                 'Validate tool no
                 If (intToolNo < 1) Or (intToolNo > 9999) Then
                     strMsg = String.Format("Tool number {0} is out of range.", intToolNo.ToString)
@@ -252,7 +252,7 @@ Friend Class CP300LFCommand
                 strApiLogEntry = String.Format("{0}-{1}", strApiMethodName, strApiLogEntryParams)
 
                 'Validate machine type
-                ValidateControlType(2, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
+                ValidateControlType(ControlTypeEnum.P200, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
                 'Validate tool no
                 If (intToolNo < 1) Or (intToolNo > 9999) Then
                     strMsg = String.Format("Tool number {0} is out of range.", intToolNo.ToString)
@@ -341,7 +341,7 @@ Friend Class CP300LFCommand
                 strApiLogEntry = String.Format("{0}-{1}", strApiMethodName, strApiLogEntryParams)
 
                 'Validate machine type
-                ValidateControlType(2, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
+                ValidateControlType(ControlTypeEnum.P200, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
                 'Validate tool no
                 If (intToolNo < 1) Or (intToolNo > 9999) Then
                     strMsg = String.Format("Tool number {0} is out of range.", intToolNo.ToString)
@@ -485,7 +485,7 @@ Friend Class CP300LFCommand
                 strApiLogEntry = String.Format("{0}-{1}", strApiMethodName, strApiLogEntryParams)
 
                 'Validate machine type
-                ValidateControlType(2, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
+                ValidateControlType(ControlTypeEnum.P200, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
                 'Validate tool no
                 If (intToolNo < 1) Or (intToolNo > 9999) Then
                     strMsg = String.Format("Tool number {0} is out of range.", intToolNo.ToString)
@@ -577,7 +577,7 @@ Friend Class CP300LFCommand
                 strApiLogEntry = String.Format("{0}-{1}", strApiMethodName, strApiLogEntryParams)
 
                 'Validate machine type
-                ValidateControlType(2, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
+                ValidateControlType(ControlTypeEnum.P200, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
                 'Validate tool no
                 If (intToolNo < 1) Or (intToolNo > 9999) Then
                     strMsg = String.Format("Tool number {0} is out of range.", intToolNo.ToString)
@@ -661,7 +661,7 @@ Friend Class CP300LFCommand
                 strApiLogEntry = String.Format("{0}-{1}", strApiMethodName, strApiLogEntryParams)
 
                 'Validate machine type
-                ValidateControlType(2, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
+                ValidateControlType(ControlTypeEnum.P200, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
 
                 If (intTarget < 1) Then
                     ' Only targets below 1 are rejected before the call goes to the control. This
@@ -729,7 +729,7 @@ Friend Class CP300LFCommand
                 strApiLogEntry = String.Format("{0}-{1}", strApiMethodName, strApiLogEntryParams)
 
                 'Validate machine type
-                ValidateControlType(2, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
+                ValidateControlType(ControlTypeEnum.P200, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
 
                 intReturnCode = m_objP300FCommand.LockApi()
                 ' No range check runs on the offset index, axis or data unit before LockApi.
@@ -794,7 +794,7 @@ Friend Class CP300LFCommand
                 strApiLogEntry = String.Format("{0}-{1}", strApiMethodName, strApiLogEntryParams)
 
                 'Validate machine type
-                ValidateControlType(2, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
+                ValidateControlType(ControlTypeEnum.P200, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
 
                 intReturnCode = m_objP300FCommand.LockApi()
                 CheckErrorCodeP300L(intReturnCode, intLoggingCount + 1, strApiLogEntry)
@@ -859,7 +859,7 @@ Friend Class CP300LFCommand
                 strApiLogEntry = String.Format("{0}-{1}", strApiMethodName, strApiLogEntryParams)
 
                 'Validate machine type
-                ValidateControlType(2, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
+                ValidateControlType(ControlTypeEnum.P200, intLoggingCount, strApiLogEntry, ValidateLevelEnum.Higher)
 
                 intReturnCode = m_objP300FCommand.LockApi()
                 CheckErrorCodeP300L(intReturnCode, intLoggingCount + 1, strApiLogEntry)

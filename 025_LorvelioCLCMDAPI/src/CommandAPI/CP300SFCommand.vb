@@ -129,7 +129,7 @@ Namespace CommandAPI
                     strLoggingInformation = String.Format("{0}-{1}", strCurrentMethodName, strInputParameters)
 
                     'Validate Control Type
-                    ValidateControlType(2, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
+                    ValidateControlType(ControlTypeEnum.P200, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
 
                     'Validate Tool Number
                     If ((intToolNo < 1) Or (intToolNo > 9999)) Then
@@ -238,7 +238,7 @@ Namespace CommandAPI
                     strLoggingInformation = String.Format("{0}-{1}", strCurrentMethodName, strInputParameters)
 
                     'Validate Control Type
-                    ValidateControlType(2, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
+                    ValidateControlType(ControlTypeEnum.P200, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
 
                     'Validate Tool Number
                     If ((intToolNo < 1) Or (intToolNo > 9999)) Then
@@ -317,7 +317,7 @@ Namespace CommandAPI
                     strLoggingInformation = String.Format("{0}-{1}", strCurrentMethodName, strInputParameters)
 
                     'Validate Control Type
-                    ValidateControlType(2, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
+                    ValidateControlType(ControlTypeEnum.P200, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
 
                     'Validate Tool Number
                     If ((intToolNo < 1) Or (intToolNo > 9999)) Then
@@ -398,7 +398,7 @@ Namespace CommandAPI
                     strLoggingInformation = String.Format("{0}-{1}", strCurrentMethodName, strInputParameters)
 
                     'Validate Control Type
-                    ValidateControlType(2, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
+                    ValidateControlType(ControlTypeEnum.P200, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
 
                     'Validate Tool Number
                     If intToolNo < 1 Then
@@ -523,7 +523,7 @@ Namespace CommandAPI
                     strLoggingInformation = String.Format("{0}-{1}", strCurrentMethodName, strInputParameters)
 
                     'Validate Control Type
-                    ValidateControlType(2, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
+                    ValidateControlType(ControlTypeEnum.P200, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
 
                     'Validate Tool Number
                     If ((intToolNo < 1) Or (intToolNo > 9999)) Then
@@ -674,7 +674,7 @@ Namespace CommandAPI
                     strLoggingInformation = String.Format("{0}-{1}", strCurrentMethodName, strInputParameters)
 
                     'Validate Control Type
-                    ValidateControlType(2, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
+                    ValidateControlType(ControlTypeEnum.P200, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
 
                     'Validate Tool Number
                     If ((intToolNo < 1) Or (intToolNo > 9999)) Then
@@ -809,7 +809,7 @@ Namespace CommandAPI
                     strLoggingInformation = String.Format("{0}-{1}", strCurrentMethodName, strInputParameters)
 
                     'Validate Control Type
-                    ValidateControlType(2, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
+                    ValidateControlType(ControlTypeEnum.P200, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
 
                     'Validate Tool Number
                     If ((intToolNo < 1) Or (intToolNo > 9999)) Then
@@ -944,7 +944,7 @@ Namespace CommandAPI
                     strLoggingInformation = String.Format("{0}-{1}", strCurrentMethodName, strInputParameters)
 
                     'Validate Control Type
-                    ValidateControlType(2, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
+                    ValidateControlType(ControlTypeEnum.P200, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
 
                     'Validate Tool Number
                     If ((intToolNo < 1) Or (intToolNo > 9999)) Then
@@ -1047,7 +1047,7 @@ Namespace CommandAPI
                     strLoggingInformation = String.Format("{0}-{1}", strCurrentMethodName, strInputParameters)
 
                     'Validate Control Type
-                    ValidateControlType(2, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
+                    ValidateControlType(ControlTypeEnum.P200, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
 
                     'Validate Tool Number
                     If ((intToolNo < 1) Or (intToolNo > 9999)) Then
@@ -1152,7 +1152,7 @@ Namespace CommandAPI
                     strLoggingInformation = String.Format("{0}-{1}", strCurrentMethodName, strInputParameters)
 
                     'Validate Control Type
-                    ValidateControlType(2, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
+                    ValidateControlType(ControlTypeEnum.P200, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
 
                     'Validate Tool Number
                     If ((intToolNo < 1) Or (intToolNo > 9999)) Then
@@ -1230,7 +1230,7 @@ Namespace CommandAPI
                     strLoggingInformation = String.Format("{0}-{1}", strCurrentMethodName, strInputParameters)
 
                     'Validate Control Type
-                    ValidateControlType(2, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
+                    ValidateControlType(ControlTypeEnum.P200, intCurrentControlNo, strLoggingInformation, ValidateLevelEnum.Higher)
 
                     'Validate target
                     If (intTarget < 1) Then
