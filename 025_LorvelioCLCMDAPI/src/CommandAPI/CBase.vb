@@ -1739,17 +1739,17 @@ Public MustInherit Class CBase
             ' control type 0.
             intControlType = objRegistryKey.GetValue(m_strRegistryThincApiOspControl)
             Select Case intControlType
-                Case 4
+                Case ControlTypeEnum.P300SLP
                     m_enControlType = ControlTypeEnum.P300SLP
-                Case 8
+                Case ControlTypeEnum.P300L
                     m_enControlType = ControlTypeEnum.P300L
-                Case 2
+                Case ControlTypeEnum.P200
                     m_enControlType = ControlTypeEnum.P200
-                Case 1
+                Case ControlTypeEnum.P100
                     m_enControlType = ControlTypeEnum.P100
-                Case 32
+                Case ControlTypeEnum.P300M
                     m_enControlType = ControlTypeEnum.P300M
-                Case 16
+                Case ControlTypeEnum.P300SMP
                     m_enControlType = ControlTypeEnum.P300SMP
                 Case Else
                     Dim strException As String = String.Format("Cannot detect control type {0}", intControlType.ToString)
