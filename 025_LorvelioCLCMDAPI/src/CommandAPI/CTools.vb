@@ -106,7 +106,7 @@ Namespace CommandAPI
                         Dim strMessage As String = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString)
                         ThrowNE(INT_SOURCE + 1, strLogMessage, strMessage)
                     End If
-                    Dim intOption As Integer = 1
+                    Dim intOption As Integer = OffsetTypeEnum.ToolOffset
                     intRet = DirectCast(m_objCommand, LCMDAPI.INCLCommand).ToolOffsetAddConstant(CType(intOption, SByte), CType(intOffsetNo - 1, Short), CSByte(intOffsetAxis), CSByte(GetSubSystem(enSubSystem)))
                     CheckErrorCode(intRet, INT_SOURCE + 2, strLogMessage)
                 End SyncLock
@@ -148,7 +148,7 @@ Namespace CommandAPI
                         Dim strMessage As String = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString)
                         ThrowNE(INT_SOURCE + 1, strLogMessage, strMessage)
                     End If
-                    Dim intOption As Integer = 2
+                    Dim intOption As Integer = OffsetTypeEnum.NoseRadiusCompensation
                     intRet = DirectCast(m_objCommand, LCMDAPI.INCLCommand).ToolOffsetAddConstant(CType(intOption, SByte), CType(intOffsetNo - 1, Short), CSByte(intOffsetAxis), CSByte(GetSubSystem(enSubSystem)))
                     CheckErrorCode(intRet, INT_SOURCE + 2, strLogMessage)
                 End SyncLock
@@ -190,7 +190,7 @@ Namespace CommandAPI
                         Dim strMessage As String = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString)
                         ThrowNE(INT_SOURCE + 1, strLogMessage, strMessage)
                     End If
-                    Dim intOption As Integer = 3
+                    Dim intOption As Integer = OffsetTypeEnum.ToolWear
                     intRet = DirectCast(m_objCommand, LCMDAPI.INCLCommand).ToolOffsetAddConstant(CType(intOption, SByte), CType(intOffsetNo - 1, Short), CSByte(intOffsetAxis), CSByte(GetSubSystem(enSubSystem)))
                     CheckErrorCode(intRet, INT_SOURCE + 2, strLogMessage)
                 End SyncLock
@@ -232,7 +232,7 @@ Namespace CommandAPI
                         Dim strMessage As String = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString)
                         ThrowNE(INT_SOURCE + 1, strLogMessage, strMessage)
                     End If
-                    Dim intOption As Integer = 1
+                    Dim intOption As Integer = OffsetTypeEnum.ToolOffset
                     intRet = DirectCast(m_objCommand, LCMDAPI.INCLCommand).ToolOffsetSubtractConstant(CType(intOption, SByte), CType(intOffsetNo - 1, Short), CSByte(intOffsetAxis), CSByte(GetSubSystem(enSubSystem)))
                     CheckErrorCode(intRet, INT_SOURCE + 2, strLogMessage)
                 End SyncLock
@@ -274,7 +274,7 @@ Namespace CommandAPI
                         Dim strMessage As String = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString)
                         ThrowNE(INT_SOURCE + 1, strLogMessage, strMessage)
                     End If
-                    Dim intOption As Integer = 2
+                    Dim intOption As Integer = OffsetTypeEnum.NoseRadiusCompensation
                     intRet = DirectCast(m_objCommand, LCMDAPI.INCLCommand).ToolOffsetSubtractConstant(CType(intOption, SByte), CType(intOffsetNo - 1, Short), CSByte(intOffsetAxis), CSByte(GetSubSystem(enSubSystem)))
                     CheckErrorCode(intRet, INT_SOURCE + 2, strLogMessage)
                 End SyncLock
@@ -316,7 +316,7 @@ Namespace CommandAPI
                         Dim strMessage As String = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString)
                         ThrowNE(INT_SOURCE + 1, strLogMessage, strMessage)
                     End If
-                    Dim intOption As Integer = 3
+                    Dim intOption As Integer = OffsetTypeEnum.ToolWear
                     intRet = DirectCast(m_objCommand, LCMDAPI.INCLCommand).ToolOffsetSubtractConstant(CType(intOption, SByte), CType(intOffsetNo - 1, Short), CSByte(intOffsetAxis), CSByte(GetSubSystem(enSubSystem)))
                     CheckErrorCode(intRet, INT_SOURCE + 2, strLogMessage)
                 End SyncLock
@@ -495,7 +495,7 @@ Namespace CommandAPI
                         Dim strMessage As String = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString)
                         ThrowNE(INT_SOURCE + 1, strLogMessage, strMessage)
                     End If
-                    Dim intOption As Integer = 1
+                    Dim intOption As Integer = OffsetTypeEnum.ToolOffset
                     Dim sSubsystem As SByte = CSByte(GetSubSystem(enSubSystem))
                     intRet = DirectCast(m_objCommand, LCMDAPI.INCLCommand).ToolOffsetAddConstantMulti(CType(intOption, SByte), CType(intOffsetNo - 1, Short), CSByte(intOffsetAxis), sSubsystem, GetCuttingPosition(enCuttingPosition))
                     CheckErrorCode(intRet, INT_SOURCE + 2, strLogMessage)
@@ -536,7 +536,7 @@ Namespace CommandAPI
                         Dim strMessage As String = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString)
                         ThrowNE(INT_SOURCE + 1, strLogMessage, strMessage)
                     End If
-                    Dim intOption As Integer = 2
+                    Dim intOption As Integer = OffsetTypeEnum.NoseRadiusCompensation
                     intRet = DirectCast(m_objCommand, LCMDAPI.INCLCommand).ToolOffsetAddConstantMulti(CType(intOption, SByte), CType(intOffsetNo - 1, Short), CSByte(intOffsetAxis), CSByte(GetSubSystem(enSubSystem)), GetCuttingPosition(enCuttingPosition))
                     CheckErrorCode(intRet, INT_SOURCE + 2, strLogMessage)
                 End SyncLock
@@ -576,7 +576,7 @@ Namespace CommandAPI
                         Dim strMessage As String = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString)
                         ThrowNE(INT_SOURCE + 1, strLogMessage, strMessage)
                     End If
-                    Dim intOption As Integer = 3
+                    Dim intOption As Integer = OffsetTypeEnum.ToolWear
                     intRet = DirectCast(m_objCommand, LCMDAPI.INCLCommand).ToolOffsetAddConstantMulti(CType(intOption, SByte), CType(intOffsetNo - 1, Short), CSByte(intOffsetAxis), CSByte(GetSubSystem(enSubSystem)), GetCuttingPosition(enCuttingPosition))
                     CheckErrorCode(intRet, INT_SOURCE + 2, strLogMessage)
                 End SyncLock
@@ -616,7 +616,7 @@ Namespace CommandAPI
                         Dim strMessage As String = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString)
                         ThrowNE(INT_SOURCE + 1, strLogMessage, strMessage)
                     End If
-                    Dim intOption As Integer = 1
+                    Dim intOption As Integer = OffsetTypeEnum.ToolOffset
                     intRet = DirectCast(m_objCommand, LCMDAPI.INCLCommand).ToolOffsetSubtractConstantMulti(CType(intOption, SByte), CType(intOffsetNo - 1, Short), CSByte(intOffsetAxis), CSByte(GetSubSystem(enSubSystem)), GetCuttingPosition(enCuttingPosition))
                     CheckErrorCode(intRet, INT_SOURCE + 2, strLogMessage)
                 End SyncLock
@@ -656,7 +656,7 @@ Namespace CommandAPI
                         Dim strMessage As String = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString)
                         ThrowNE(INT_SOURCE + 1, strLogMessage, strMessage)
                     End If
-                    Dim intOption As Integer = 2
+                    Dim intOption As Integer = OffsetTypeEnum.NoseRadiusCompensation
                     intRet = DirectCast(m_objCommand, LCMDAPI.INCLCommand).ToolOffsetSubtractConstantMulti(CType(intOption, SByte), CType(intOffsetNo - 1, Short), CSByte(intOffsetAxis), CSByte(GetSubSystem(enSubSystem)), GetCuttingPosition(enCuttingPosition))
                     CheckErrorCode(intRet, INT_SOURCE + 2, strLogMessage)
                 End SyncLock
@@ -696,7 +696,7 @@ Namespace CommandAPI
                         Dim strMessage As String = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString)
                         ThrowNE(INT_SOURCE + 1, strLogMessage, strMessage)
                     End If
-                    Dim intOption As Integer = 3
+                    Dim intOption As Integer = OffsetTypeEnum.ToolWear
                     intRet = DirectCast(m_objCommand, LCMDAPI.INCLCommand).ToolOffsetSubtractConstantMulti(CType(intOption, SByte), CType(intOffsetNo - 1, Short), CSByte(intOffsetAxis), CSByte(GetSubSystem(enSubSystem)), GetCuttingPosition(enCuttingPosition))
                     CheckErrorCode(intRet, INT_SOURCE + 2, strLogMessage)
                 End SyncLock
