@@ -95,12 +95,12 @@ Friend Class CTools2
 
                 ' 0 selects tool offset set 1. Set 2 uses 3, the same kind shifted by 3.
                 Dim intToolIDCount As Integer
-                intToolIDCount = 0
+                intToolIDCount = ToolIDOffsetTypeEnum.ToolOffset_1
 
                 ' 0 adds the constant. The matching subtract method passes 1 with the other
                 ' arguments unchanged.
                 Dim intWearSelect As Integer
-                intWearSelect = 0
+                intWearSelect = ToolIDOAddSubtractConstantTypeEnum.Adding
 
                 ' ** add constant offset
                 intReturnValue = m_objCommand.ToolIDAddSubtractConstant(intToolIDCount, intWearSelect, intOffsetNo - 1, intAxisIndex, GetTurret(enTurret))
@@ -165,12 +165,12 @@ Friend Class CTools2
 
                 Dim intToolIDCount As Integer
                 ' 0 selects tool offset set 1, the same as in AddConstantToolOffset1.
-                intToolIDCount = 0
+                intToolIDCount = ToolIDOffsetTypeEnum.ToolOffset_1
 
                 Dim intWearSelect As Integer
                 ' 1 selects subtract. This is the only argument that differs from
                 ' AddConstantToolOffset1.
-                intWearSelect = 1
+                intWearSelect = ToolIDOAddSubtractConstantTypeEnum.Subtracting
 
                 ' ** subtract constant offset
                 intReturnValue = m_objCommand.ToolIDAddSubtractConstant(intToolIDCount, intWearSelect, intOffsetNo - 1, intAxisIndex, GetTurret(enTurret))
@@ -226,11 +226,11 @@ Friend Class CTools2
 
                 Dim intToolIDCount As Integer
                 ' 3 selects tool offset set 2. Set 1 uses 0.
-                intToolIDCount = 3
+                intToolIDCount = ToolIDOffsetTypeEnum.ToolOffset_2
 
                 Dim intWearSelect As Integer
                 ' 0 adds the constant.
-                intWearSelect = 0
+                intWearSelect = ToolIDOAddSubtractConstantTypeEnum.Adding
 
                 ' ** add constant offset
                 intReturnValue = m_objCommand.ToolIDAddSubtractConstant(intToolIDCount, intWearSelect, intOffsetNo - 1, intAxisIndex, GetTurret(enTurret))
@@ -284,11 +284,11 @@ Friend Class CTools2
 
                 Dim intToolIDCount As Integer
                 ' 3 selects tool offset set 2, the same as in AddConstantToolOffset2.
-                intToolIDCount = 3
+                intToolIDCount = ToolIDOffsetTypeEnum.ToolOffset_2
 
                 Dim intWearSelect As Integer
                 ' 1 selects subtract.
-                intWearSelect = 1
+                intWearSelect = ToolIDOAddSubtractConstantTypeEnum.Subtracting
 
                 ' ** subtract constant offset
                 intReturnValue = m_objCommand.ToolIDAddSubtractConstant(intToolIDCount, intWearSelect, intOffsetNo - 1, intAxisIndex, GetTurret(enTurret))
@@ -339,10 +339,10 @@ Friend Class CTools2
 
                 Dim intToolIDCount As Integer
                 ' 1 selects nose radius compensation set 1. Set 2 uses 4.
-                intToolIDCount = 1
+                intToolIDCount = ToolIDOffsetTypeEnum.NoseRadiusCompensation_1
 
                 Dim intWearSelect As Integer
-                intWearSelect = 0
+                intWearSelect = ToolIDOAddSubtractConstantTypeEnum.Adding
 
                 ' ** add constant offset
                 intReturnValue = m_objCommand.ToolIDAddSubtractConstant(intToolIDCount, intWearSelect, intOffsetNo - 1, 0, GetTurret(enTurret))
@@ -393,10 +393,10 @@ Friend Class CTools2
 
                 Dim intToolIDCount As Integer
                 ' 4 selects nose radius compensation set 2, which is set 1's value 1 shifted by 3.
-                intToolIDCount = 4
+                intToolIDCount = ToolIDOffsetTypeEnum.NoseRadiusCompensation_2
 
                 Dim intWearSelect As Integer
-                intWearSelect = 0
+                intWearSelect = ToolIDOAddSubtractConstantTypeEnum.Adding
 
                 ' ** add constant offset
                 intReturnValue = m_objCommand.ToolIDAddSubtractConstant(intToolIDCount, intWearSelect, intOffsetNo - 1, 0, GetTurret(enTurret))
@@ -447,11 +447,11 @@ Friend Class CTools2
 
                 Dim intToolIDCount As Integer
                 ' 1 selects nose radius compensation set 1.
-                intToolIDCount = 1
+                intToolIDCount = ToolIDOffsetTypeEnum.NoseRadiusCompensation_1
 
                 Dim intWearSelect As Integer
                 ' 1 selects subtract.
-                intWearSelect = 1
+                intWearSelect = ToolIDOAddSubtractConstantTypeEnum.Subtracting
 
                 ' ** subtract constant offset
                 intReturnValue = m_objCommand.ToolIDAddSubtractConstant(intToolIDCount, intWearSelect, intOffsetNo - 1, 0, GetTurret(enTurret))
@@ -501,11 +501,11 @@ Friend Class CTools2
 
                 Dim intToolIDCount As Integer
                 ' 4 selects nose radius compensation set 2.
-                intToolIDCount = 4
+                intToolIDCount = ToolIDOffsetTypeEnum.NoseRadiusCompensation_2
 
                 Dim intWearSelect As Integer
                 ' 1 selects subtract.
-                intWearSelect = 1
+                intWearSelect = ToolIDOAddSubtractConstantTypeEnum.Subtracting
 
                 ' ** subtract constant offset
                 intReturnValue = m_objCommand.ToolIDAddSubtractConstant(intToolIDCount, intWearSelect, intOffsetNo - 1, 0, GetTurret(enTurret))
@@ -563,11 +563,11 @@ Friend Class CTools2
 
                 Dim intToolIDCount As Integer
                 ' 2 selects tool wear offset set 1. Set 2 uses 5.
-                intToolIDCount = 2
+                intToolIDCount = ToolIDOffsetTypeEnum.ToolWear_1
 
                 Dim intWearSelect As Integer
                 ' 0 adds the constant.
-                intWearSelect = 0
+                intWearSelect = ToolIDOAddSubtractConstantTypeEnum.Adding
 
                 ' ** add constant offset
                 intReturnValue = m_objCommand.ToolIDAddSubtractConstant(intToolIDCount, intWearSelect, intOffsetNo - 1, intAxisIndex, GetTurret(enTurret))
@@ -621,11 +621,11 @@ Friend Class CTools2
 
                 Dim intToolIDCount As Integer
                 ' 5 selects tool wear offset set 2, which is set 1's value 2 shifted by 3.
-                intToolIDCount = 5
+                intToolIDCount = ToolIDOffsetTypeEnum.ToolWear_2
 
                 Dim intWearSelect As Integer
                 ' 0 adds the constant.
-                intWearSelect = 0
+                intWearSelect = ToolIDOAddSubtractConstantTypeEnum.Adding
 
                 ' ** add constant offset
                 intReturnValue = m_objCommand.ToolIDAddSubtractConstant(intToolIDCount, intWearSelect, intOffsetNo - 1, intAxisIndex, GetTurret(enTurret))
@@ -679,11 +679,11 @@ Friend Class CTools2
 
                 Dim intToolIDCount As Integer
                 ' 2 selects tool wear offset set 1.
-                intToolIDCount = 2
+                intToolIDCount = ToolIDOffsetTypeEnum.ToolWear_1
 
                 Dim intWearSelect As Integer
                 ' 1 selects subtract.
-                intWearSelect = 1
+                intWearSelect = ToolIDOAddSubtractConstantTypeEnum.Subtracting
 
                 ' ** subtract constant offset
                 intReturnValue = m_objCommand.ToolIDAddSubtractConstant(intToolIDCount, intWearSelect, intOffsetNo - 1, intAxisIndex, GetTurret(enTurret))
@@ -737,11 +737,11 @@ Friend Class CTools2
 
                 Dim intToolIDCount As Integer
                 ' 5 selects tool wear offset set 2.
-                intToolIDCount = 5
+                intToolIDCount = ToolIDOffsetTypeEnum.ToolWear_2
 
                 Dim intWearSelect As Integer
                 ' 1 selects subtract.
-                intWearSelect = 1
+                intWearSelect = ToolIDOAddSubtractConstantTypeEnum.Subtracting
 
                 ' ** subtract constant offset
                 intReturnValue = m_objCommand.ToolIDAddSubtractConstant(intToolIDCount, intWearSelect, intOffsetNo - 1, intAxisIndex, GetTurret(enTurret))
