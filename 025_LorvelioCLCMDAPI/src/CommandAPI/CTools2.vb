@@ -55,7 +55,7 @@ Friend Class CTools2
         Const intMethodIndex As Integer = 3010
         Dim strLogMessage As String
         Dim strParameters As String
-        Dim strTemp As String
+        Dim strErrMsg As String
         Dim blnExceptionThrown As Boolean
 
         strReturnMessage = ""
@@ -83,9 +83,9 @@ Friend Class CTools2
                 ' Callers number offsets from 1 to 999. A value outside that range is reported
                 ' with code intMethodIndex + 1, which is 3011 for this method.
                 If intOffsetNo < 1 Or intOffsetNo > 999 Then
-                    strTemp = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
+                    strErrMsg = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
                     ' ** throw error offset number is out of range
-                    ThrowNE(intMethodIndex + 1, strLogMessage, strTemp)
+                    ThrowNE(intMethodIndex + 1, strLogMessage, strErrMsg)
                 End If
 
                 ' The order of steps is offset range, control type, feature set, then the command.
@@ -138,7 +138,7 @@ Friend Class CTools2
         Const intMethodIndex As Integer = 3020
         Dim strLogMessage As String
         Dim strParameters As String
-        Dim strTemp As String
+        Dim strErrMsg As String
         Dim blnExceptionThrown As Boolean
 
         strReturnMessage = ""
@@ -158,9 +158,9 @@ Friend Class CTools2
                 strLogMessage = String.Format("subtract constant tool offset 1 for offset number {0}, axis {1}, turret {2}", intOffsetNo.ToString(), [Enum].GetName(GetType(OffsetAxisIndexEnum), intAxisIndex), [Enum].GetName(GetType(TurretEnum), intTurret))
 
                 If intOffsetNo < 1 Or intOffsetNo > 999 Then
-                    strTemp = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
+                    strErrMsg = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
                     ' ** throw error offset number is out of range
-                    ThrowNE(intMethodIndex + 1, strLogMessage, strTemp)
+                    ThrowNE(intMethodIndex + 1, strLogMessage, strErrMsg)
                 End If
 
                 Dim intToolIDCount As Integer
@@ -199,7 +199,7 @@ Friend Class CTools2
         Const intMethodIndex As Integer = 3030
         Dim strLogMessage As String
         Dim strParameters As String
-        Dim strTemp As String
+        Dim strErrMsg As String
         Dim blnExceptionThrown As Boolean
 
         strReturnMessage = ""
@@ -219,9 +219,9 @@ Friend Class CTools2
                 strLogMessage = String.Format("add constant tool offset 2 for offset number {0}, axis {1}, turret {2}", intOffsetNo.ToString(), [Enum].GetName(GetType(OffsetAxisIndexEnum), intAxisIndex), [Enum].GetName(GetType(TurretEnum), intTurret))
 
                 If intOffsetNo < 1 Or intOffsetNo > 999 Then
-                    strTemp = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
+                    strErrMsg = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
                     ' ** throw error offset number is out of range
-                    ThrowNE(intMethodIndex + 1, strLogMessage, strTemp)
+                    ThrowNE(intMethodIndex + 1, strLogMessage, strErrMsg)
                 End If
 
                 Dim intToolIDCount As Integer
@@ -257,7 +257,7 @@ Friend Class CTools2
         Const intMethodIndex As Integer = 3040
         Dim strLogMessage As String
         Dim strParameters As String
-        Dim strTemp As String
+        Dim strErrMsg As String
         Dim blnExceptionThrown As Boolean
 
         strReturnMessage = ""
@@ -277,9 +277,9 @@ Friend Class CTools2
                 strLogMessage = String.Format("subtract constant tool offset 2 for offset number {0}, axis {1}, turret {2}", intOffsetNo.ToString(), [Enum].GetName(GetType(OffsetAxisIndexEnum), intAxisIndex), [Enum].GetName(GetType(TurretEnum), intTurret))
 
                 If intOffsetNo < 1 Or intOffsetNo > 999 Then
-                    strTemp = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
+                    strErrMsg = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
                     ' ** throw error offset number is out of range
-                    ThrowNE(intMethodIndex + 1, strLogMessage, strTemp)
+                    ThrowNE(intMethodIndex + 1, strLogMessage, strErrMsg)
                 End If
 
                 Dim intToolIDCount As Integer
@@ -315,7 +315,7 @@ Friend Class CTools2
         Const intMethodIndex As Integer = 3050
         Dim strLogMessage As String
         Dim strParameters As String
-        Dim strTemp As String
+        Dim strErrMsg As String
         Dim blnExceptionThrown As Boolean
 
         strReturnMessage = ""
@@ -332,9 +332,9 @@ Friend Class CTools2
                 strLogMessage = String.Format("add constant nose radius compensation 1 for offset number {0}, turret {1}", intOffsetNo.ToString(), [Enum].GetName(GetType(TurretEnum), intTurret))
 
                 If intOffsetNo < 1 Or intOffsetNo > 999 Then
-                    strTemp = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
+                    strErrMsg = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
                     ' ** throw error offset number is out of range
-                    ThrowNE(intMethodIndex + 1, strLogMessage, strTemp)
+                    ThrowNE(intMethodIndex + 1, strLogMessage, strErrMsg)
                 End If
 
                 Dim intToolIDCount As Integer
@@ -369,7 +369,7 @@ Friend Class CTools2
         Const intMethodIndex As Integer = 3060
         Dim strLogMessage As String
         Dim strParameters As String
-        Dim strTemp As String
+        Dim strErrMsg As String
         Dim blnExceptionThrown As Boolean
 
         strReturnMessage = ""
@@ -386,9 +386,9 @@ Friend Class CTools2
                 strLogMessage = String.Format("add constant nose radius compensation 2 for offset number {0}, turret {1}", intOffsetNo.ToString(), [Enum].GetName(GetType(TurretEnum), intTurret))
 
                 If intOffsetNo < 1 Or intOffsetNo > 999 Then
-                    strTemp = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
+                    strErrMsg = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
                     ' ** throw error offset number is out of range
-                    ThrowNE(intMethodIndex + 1, strLogMessage, strTemp)
+                    ThrowNE(intMethodIndex + 1, strLogMessage, strErrMsg)
                 End If
 
                 Dim intToolIDCount As Integer
@@ -423,7 +423,7 @@ Friend Class CTools2
         Const intMethodIndex As Integer = 3070
         Dim strLogMessage As String
         Dim strParameters As String
-        Dim strTemp As String
+        Dim strErrMsg As String
         Dim blnExceptionThrown As Boolean
 
         strReturnMessage = ""
@@ -440,9 +440,9 @@ Friend Class CTools2
                 strLogMessage = String.Format("subtract constant nose radius compensation 1 for offset number {0}, turret {1}", intOffsetNo.ToString(), [Enum].GetName(GetType(TurretEnum), intTurret))
 
                 If intOffsetNo < 1 Or intOffsetNo > 999 Then
-                    strTemp = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
+                    strErrMsg = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
                     ' ** throw error offset number is out of range
-                    ThrowNE(intMethodIndex + 1, strLogMessage, strTemp)
+                    ThrowNE(intMethodIndex + 1, strLogMessage, strErrMsg)
                 End If
 
                 Dim intToolIDCount As Integer
@@ -477,7 +477,7 @@ Friend Class CTools2
         Const intMethodIndex As Integer = 3080
         Dim strLogMessage As String
         Dim strParameters As String
-        Dim strTemp As String
+        Dim strErrMsg As String
         Dim blnExceptionThrown As Boolean
 
         strReturnMessage = ""
@@ -494,9 +494,9 @@ Friend Class CTools2
                 strLogMessage = String.Format("subtract constant nose radius compensation 2 for offset number {0}, turret {1}", intOffsetNo.ToString(), [Enum].GetName(GetType(TurretEnum), intTurret))
 
                 If intOffsetNo < 1 Or intOffsetNo > 999 Then
-                    strTemp = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
+                    strErrMsg = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
                     ' ** throw error offset number is out of range
-                    ThrowNE(intMethodIndex + 1, strLogMessage, strTemp)
+                    ThrowNE(intMethodIndex + 1, strLogMessage, strErrMsg)
                 End If
 
                 Dim intToolIDCount As Integer
@@ -534,7 +534,7 @@ Friend Class CTools2
         Const intMethodIndex As Integer = 3090
         Dim strLogMessage As String
         Dim strParameters As String
-        Dim strTemp As String
+        Dim strErrMsg As String
         Dim blnExceptionThrown As Boolean
 
         strReturnMessage = ""
@@ -556,9 +556,9 @@ Friend Class CTools2
                 strLogMessage = String.Format("add constant tool wear offset 1 for offset number {0}, axis {1}, turret {2}", intOffsetNo.ToString(), [Enum].GetName(GetType(OffsetAxisIndex2Enum), intAxisIndex), [Enum].GetName(GetType(TurretEnum), intTurret))
 
                 If intOffsetNo < 1 Or intOffsetNo > 999 Then
-                    strTemp = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
+                    strErrMsg = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
                     ' ** throw error offset number is out of range
-                    ThrowNE(intMethodIndex + 1, strLogMessage, strTemp)
+                    ThrowNE(intMethodIndex + 1, strLogMessage, strErrMsg)
                 End If
 
                 Dim intToolIDCount As Integer
@@ -594,7 +594,7 @@ Friend Class CTools2
         Const intMethodIndex As Integer = 3100
         Dim strLogMessage As String
         Dim strParameters As String
-        Dim strTemp As String
+        Dim strErrMsg As String
         Dim blnExceptionThrown As Boolean
 
         strReturnMessage = ""
@@ -614,9 +614,9 @@ Friend Class CTools2
                 strLogMessage = String.Format("add constant tool wear offset 2 for offset number {0}, axis {1}, turret {2}", intOffsetNo.ToString(), [Enum].GetName(GetType(OffsetAxisIndex2Enum), intAxisIndex), [Enum].GetName(GetType(TurretEnum), intTurret))
 
                 If intOffsetNo < 1 Or intOffsetNo > 999 Then
-                    strTemp = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
+                    strErrMsg = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
                     ' ** throw error offset number is out of range
-                    ThrowNE(intMethodIndex + 1, strLogMessage, strTemp)
+                    ThrowNE(intMethodIndex + 1, strLogMessage, strErrMsg)
                 End If
 
                 Dim intToolIDCount As Integer
@@ -652,7 +652,7 @@ Friend Class CTools2
         Const intMethodIndex As Integer = 3100
         Dim strLogMessage As String
         Dim strParameters As String
-        Dim strTemp As String
+        Dim strErrMsg As String
         Dim blnExceptionThrown As Boolean
 
         strReturnMessage = ""
@@ -672,9 +672,9 @@ Friend Class CTools2
                 strLogMessage = String.Format("subtract constant tool wear offset 1 for offset number {0}, axis {1}, turret {2}", intOffsetNo.ToString(), [Enum].GetName(GetType(OffsetAxisIndex2Enum), intAxisIndex), [Enum].GetName(GetType(TurretEnum), intTurret))
 
                 If intOffsetNo < 1 Or intOffsetNo > 999 Then
-                    strTemp = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
+                    strErrMsg = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
                     ' ** throw error offset number is out of range
-                    ThrowNE(intMethodIndex + 1, strLogMessage, strTemp)
+                    ThrowNE(intMethodIndex + 1, strLogMessage, strErrMsg)
                 End If
 
                 Dim intToolIDCount As Integer
@@ -710,7 +710,7 @@ Friend Class CTools2
         Const intMethodIndex As Integer = 3110
         Dim strLogMessage As String
         Dim strParameters As String
-        Dim strTemp As String
+        Dim strErrMsg As String
         Dim blnExceptionThrown As Boolean
 
         strReturnMessage = ""
@@ -730,9 +730,9 @@ Friend Class CTools2
                 strLogMessage = String.Format("subtract constant tool wear offset 2 for offset number {0}, axis {1}, turret {2}", intOffsetNo.ToString(), [Enum].GetName(GetType(OffsetAxisIndex2Enum), intAxisIndex), [Enum].GetName(GetType(TurretEnum), intTurret))
 
                 If intOffsetNo < 1 Or intOffsetNo > 999 Then
-                    strTemp = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
+                    strErrMsg = String.Format("Offset number {0} is out of range.", intOffsetNo.ToString())
                     ' ** throw error offset number is out of range
-                    ThrowNE(intMethodIndex + 1, strLogMessage, strTemp)
+                    ThrowNE(intMethodIndex + 1, strLogMessage, strErrMsg)
                 End If
 
                 Dim intToolIDCount As Integer
