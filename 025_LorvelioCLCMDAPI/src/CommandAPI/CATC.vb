@@ -559,7 +559,7 @@ Public Class CATC
             ' told apart, unlike the plain names used by the methods above.
             Dim strFncName As String = System.Reflection.MethodBase.GetCurrentMethod().ToString()
             Dim strErrMsg As String = ""
-            Dim strInfo2 As String = ""
+            Dim strFncStackInfo As String = ""
             Dim strStackInfo As String = ""
             Dim strAddInfo As String = ""
             Dim bolErrOccoured As Boolean = False
@@ -575,7 +575,7 @@ Public Class CATC
                 strStackInfo &= ", "
                 strStackInfo &= String.Format("enToolLocation {0}", enToolLocation.ToString())
                 strStackInfo &= ") - "
-                strInfo2 = String.Format("{0}-{1}", strFncName, strStackInfo)
+                strFncStackInfo = String.Format("{0}-{1}", strFncName, strStackInfo)
                 '
                 ' Attach the Tool.
                 '
@@ -609,7 +609,7 @@ Public Class CATC
             Dim intErrCodeIn As Integer = 0
             Dim strFncName As String = System.Reflection.MethodBase.GetCurrentMethod().ToString()
             Dim strErrMsg As String = ""
-            Dim strInfo2 As String = ""
+            Dim strFncStackInfo As String = ""
             Dim strStackInfo As String = ""
             Dim strAddInfo As String = ""
             Dim bolErrOccoured As Boolean = False
@@ -619,7 +619,7 @@ Public Class CATC
                 strStackInfo &= "("
                 strStackInfo &= String.Format("intToolNo {0}", intToolNo.ToString())
                 strStackInfo &= ") - "
-                strInfo2 = String.Format("{0}-{1}", strFncName, strStackInfo)
+                strFncStackInfo = String.Format("{0}-{1}", strFncName, strStackInfo)
                 '
                 ' Delete the Tool.
                 '
@@ -653,7 +653,7 @@ Public Class CATC
             Dim intErrCodeIn As Integer = 0
             Dim strFncName As String = System.Reflection.MethodBase.GetCurrentMethod().ToString()
             Dim strErrMsg As String = ""
-            Dim strInfo2 As String = ""
+            Dim strFncStackInfo As String = ""
             Dim strStackInfo As String = ""
             Dim strAddInfo As String = ""
             Dim bolErrOccoured As Boolean = False
@@ -681,7 +681,7 @@ Public Class CATC
                 strStackInfo &= ", "
                 strStackInfo &= String.Format("enToolLocation {0}", enToolLocation.ToString())
                 strStackInfo &= ") - "
-                strInfo2 = String.Format("{0}-{1}", strFncName, strStackInfo)
+                strFncStackInfo = String.Format("{0}-{1}", strFncName, strStackInfo)
                 '
                 ' Register the Tool.
                 '
@@ -715,7 +715,7 @@ Public Class CATC
             Dim intErrCodeIn As Integer = 0
             Dim strFncName As String = System.Reflection.MethodBase.GetCurrentMethod().ToString()
             Dim strErrMsg As String = ""
-            Dim strInfo2 As String = ""
+            Dim strFncStackInfo As String = ""
             Dim strStackInfo As String = ""
             Dim strAddInfo As String = ""
             Dim bolErrOccoured As Boolean = False
@@ -734,7 +734,7 @@ Public Class CATC
                 strStackInfo &= ", "
                 strStackInfo &= String.Format("enToolLocation {0}", enToolLocation.ToString())
                 strStackInfo &= ") - "
-                strInfo2 = String.Format("{0}-{1}", strFncName, strStackInfo)
+                strFncStackInfo = String.Format("{0}-{1}", strFncName, strStackInfo)
                 '
                 ' Register the Tool.
                 '
@@ -767,7 +767,7 @@ Public Class CATC
             Dim intErrCodeIn As Integer = 0
             Dim strFncName As String = System.Reflection.MethodBase.GetCurrentMethod().ToString()
             Dim strErrMsg As String = ""
-            Dim strInfo2 As String = ""
+            Dim strFncStackInfo As String = ""
             Dim strStackInfo As String = ""
             Dim strAddInfo As String = ""
             Dim bolErrOccoured As Boolean = False
@@ -779,7 +779,7 @@ Public Class CATC
                 strStackInfo &= ", "
                 strStackInfo &= String.Format("enToolLocation {0}", enToolLocation.ToString())
                 strStackInfo &= ") - "
-                strInfo2 = String.Format("{0}-{1}", strFncName, strStackInfo)
+                strFncStackInfo = String.Format("{0}-{1}", strFncName, strStackInfo)
                 '
                 ' Detach the Tool.
                 '
@@ -813,7 +813,7 @@ Public Class CATC
             Dim intErrCodeIn As Integer = 0
             Dim strFncName As String = System.Reflection.MethodBase.GetCurrentMethod().ToString()
             Dim strErrMsg As String = ""
-            Dim strInfo2 As String = ""
+            Dim strFncStackInfo As String = ""
             Dim strStackInfo As String = ""
             Dim strAddInfo As String = ""
             Dim bolErrOccoured As Boolean = False
@@ -835,7 +835,7 @@ Public Class CATC
                 strStackInfo &= ", "
                 strStackInfo &= String.Format("dblAngle {0}", dblAngle.ToString())
                 strStackInfo &= ") - "
-                strInfo2 = String.Format("{0}-{1}", strFncName, strStackInfo)
+                strFncStackInfo = String.Format("{0}-{1}", strFncName, strStackInfo)
                 '
                 ' Register the Tool Edge.
                 '
@@ -869,7 +869,7 @@ Public Class CATC
             Dim intErrCodeIn As Integer = 0
             Dim strFncName As String = System.Reflection.MethodBase.GetCurrentMethod().ToString()
             Dim strErrMsg As String = ""
-            Dim strInfo2 As String = ""
+            Dim strFncStackInfo As String = ""
             Dim strStackInfo As String = ""
             Dim strAddInfo As String = ""
             Dim bolErrOccoured As Boolean = False
@@ -894,7 +894,7 @@ Public Class CATC
                 strStackInfo &= ", "
                 strStackInfo &= String.Format("dblAngle {0}", dblAngle.ToString())
                 strStackInfo &= ") - "
-                strInfo2 = String.Format("{0}-{1}", strFncName, strStackInfo)
+                strFncStackInfo = String.Format("{0}-{1}", strFncName, strStackInfo)
                 '
                 ' Register the Tool Cutting Position.
                 '
@@ -926,7 +926,7 @@ Public Class CATC
 
             Dim intErrCodeIn As Integer = 0
             Dim strFncName As String = System.Reflection.MethodBase.GetCurrentMethod().ToString()
-            Dim strInfo2 As String = ""
+            Dim strFncStackInfo As String = ""
             Dim strStackInfo As String = ""
             Dim bolErrOccoured As Boolean = False
             Dim bolErrOccouredonRetry As Boolean = False
@@ -938,7 +938,7 @@ Public Class CATC
                 strStackInfo &= ", "
                 strStackInfo &= String.Format("enToolEdge {0}", enToolEdge.ToString())
                 strStackInfo &= ") - "
-                strInfo2 = String.Format("{0}-{1}", strFncName, strStackInfo)
+                strFncStackInfo = String.Format("{0}-{1}", strFncName, strStackInfo)
                 '
                 ' Delete the Tool Edge.
                 '
@@ -971,7 +971,7 @@ Public Class CATC
 
             Dim intErrCodeIn As Integer = 0
             Dim strFncName As String = System.Reflection.MethodBase.GetCurrentMethod().ToString()
-            Dim strInfo2 As String = ""
+            Dim strFncStackInfo As String = ""
             Dim strStackInfo As String = ""
             Dim bolErrOccoured As Boolean = False
             Dim bolErrOccouredonRetry As Boolean = False
@@ -987,7 +987,7 @@ Public Class CATC
                 strStackInfo &= ", "
                 strStackInfo &= String.Format("enToolCuttingPosition {0}", enToolCuttingPosition.ToString())
                 strStackInfo &= ") - "
-                strInfo2 = String.Format("{0}-{1}", strFncName, strStackInfo)
+                strFncStackInfo = String.Format("{0}-{1}", strFncName, strStackInfo)
                 '
                 ' Delete the Tool Cutting Position.
                 '
