@@ -217,7 +217,6 @@ Friend Module modMain
         Dim objFileVersionInfo As FileVersionInfo = Nothing
         Dim strError As String
         Dim strAction As String
-        Dim strVersion As String
 
         Try
             strAction = ""
@@ -230,8 +229,7 @@ Friend Module modMain
                 ThrowAE(intFunctionId + 1, strAction, strError)
             End If
 
-            strVersion = String.Format("{0}.{1}.{2}.{3}", objFileVersionInfo.FileMajorPart.ToString, objFileVersionInfo.FileMinorPart.ToString, objFileVersionInfo.FileBuildPart.ToString, objFileVersionInfo.FilePrivatePart.ToString)
-            strResult = strVersion
+            strResult = String.Format("{0}.{1}.{2}.{3}", objFileVersionInfo.FileMajorPart.ToString, objFileVersionInfo.FileMinorPart.ToString, objFileVersionInfo.FileBuildPart.ToString, objFileVersionInfo.FilePrivatePart.ToString)
 
         Catch ex As ApplicationException
             Throw ex
@@ -253,12 +251,9 @@ Friend Module modMain
     End Sub
 
     Private Function GetErrorCode(ByVal intErrorCode As Integer) As String
-        Dim strErrorCode As String = ""
-
         ' "E", then library id, then class id, then the function id padded to four digits. For
         ' example, 101 becomes "0101" and 3001 stays "3001". Ids above 9999 add digits,
         ' because the format pads but never truncates.
-        strErrorCode = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
-        Return strErrorCode
+        Return String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
     End Function
 End Module

@@ -1288,7 +1288,6 @@ Public MustInherit Class CBase
         ' 0.20004; times 10^4 is 2000.4, Fix gives 2000, and the result is 0.2. Likewise -1.23456
         ' becomes -1.23461, Fix of -12346.1 is -12346, and the result is -1.2346.
         Dim blnError As Boolean = False
-        Dim dblTemp As Double = 0
 
         Dim strFunctionName As String = "RoundToLarger"
         Dim strParameters As String = ""
@@ -1318,10 +1317,9 @@ Public MustInherit Class CBase
 
             dblValueWithMarginX10 = dblValueWithMargin * 10 ^ (intPrecision)
             dblFixedValueWithMargin = Fix(dblValueWithMarginX10)
-            dblTemp = dblFixedValueWithMargin / 10 ^ (intPrecision)
 
             ' return result 
-            Return dblTemp
+            Return dblFixedValueWithMargin / 10 ^ (intPrecision)
 
         Catch ex As System.ApplicationException
             Throw ex
@@ -1420,11 +1418,8 @@ Public MustInherit Class CBase
     End Function
 
     Private Function GetErrorNumberFromErrorMessage(ByVal strErrorCode As String) As String
-        Dim strError As String = ""
         ' Throws ArgumentOutOfRangeException for a string shorter than 12 characters.
-        strError = strErrorCode.Substring(0, 12)
-
-        Return strError
+        Return strErrorCode.Substring(0, 12)
     End Function
 
     Private Function GetExceptionErrorCode(ByVal intErrorCode As Integer) As String

@@ -1019,10 +1019,7 @@ Friend Class CP300LFCommand
     ''' Whatever size is passed in, the control receives 0.
     ''' </summary>
     Private Function GetToolSize(ByVal enToolSize As SettingToolSizeEnum) As Short
-        Dim shtToolSize As Short
-        shtToolSize = 0 ' We don't need this for 300L control type
-
-        Return shtToolSize
+        Return 0 ' We don't need this for 300L control type
     End Function
 
     Private Function GetBasePositionSpindle(ByVal enBasicPositionSpindle As BasicPositionSpindleEnum) As Integer
