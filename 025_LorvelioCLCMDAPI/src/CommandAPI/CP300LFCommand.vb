@@ -513,7 +513,7 @@ Friend Class CP300LFCommand
                 ' GetBasicCuttingPositionSetting returns 0 for any input, so the value sent for
                 ' the cutting-position setting is always 0.
                 intReturnCode = m_objP300FCommand.RegisterSimpleEdge(CShort(intToolNo), CShort(iToolEdgeNo), GetBasePositionSpindle(iPrincipalAxis) _
-                        , CInt(GetBasicCuttingPositionSetting(iBasicCuttingpositiontype)), "")
+                        , GetBasicCuttingPositionSetting(iBasicCuttingpositiontype), "")
                 CheckErrorCodeP300L(intReturnCode, intLoggingCount + 6, strApiLogEntry)
 
             Catch ex As Exception
