@@ -225,7 +225,7 @@ Namespace CommandAPI
                 Try
                     m_enLoggingLevel = LoggingLevelEnum.logSet
 
-                    'AR 4658 - Check to see if the Logging Name is nothing.  If so initialize it to an empty string.
+                    'Check to see if the Logging Name is nothing.  If so initialize it to an empty string.
                     'If the Logging Name is passed into the API, copy its content.  Otherwise, leave it as is.
                     If m_objBaseLock Is Nothing Then m_objBaseLock = New Object
                     ' Null becomes empty so that the ToString call below does not throw.
