@@ -308,11 +308,9 @@ Module modMain
     End Sub
 
     Private Function GetErrorCode(ByVal intErrorCode As Integer) As String
-        Dim strErrorMessage As String = ""
         ' With LIBRARY_ID "0103", class id "013" and code 20, this gives "E01030130020". Codes
         ' above 9999 are not truncated and add digits.
-        strErrorMessage = String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
-        Return strErrorMessage
+        Return String.Format("E{0}{1}{2:0000}", LIBRARY_ID, m_strClassId, intErrorCode)
     End Function
 
 

@@ -1038,13 +1038,9 @@ Namespace CommandAPI
 
         Private Function GetErrorNumberFromErrorMessage(ByVal strErrorCode As String) As String
 
-            Dim strReturnCode As String = ""
-
             ' Takes the first twelve characters. A string shorter than twelve throws
             ' ArgumentOutOfRangeException.
-            strReturnCode = strErrorCode.Substring(0, 12)
-
-            GetErrorNumberFromErrorMessage = strReturnCode
+            GetErrorNumberFromErrorMessage = strErrorCode.Substring(0, 12)
 
         End Function
 
