@@ -537,7 +537,7 @@ Namespace DataAPI
         Protected Function IsLinearAxis(ByVal intAxisIndex As Integer) As Boolean
             Dim blnValue As Boolean = False
             Select Case intAxisIndex
-                Case 0, 1
+                Case AxisIndexEnum.X_Axis, AxisIndexEnum.Z_Axis
                     blnValue = True
             End Select
             Return blnValue
@@ -551,7 +551,7 @@ Namespace DataAPI
             Dim blnValue As Boolean = False
 
             Select Case intAxisIndex
-                Case 18
+                Case AxisIndexEnum.BA_Axis
                     blnValue = True
             End Select
 
@@ -663,7 +663,7 @@ Namespace DataAPI
             ' Reinterprets the 16 bits as unsigned: -1 becomes 65535 and -32768 becomes 32768.
             ' Non-negative values pass unchanged.
             If lValue < 0 Then
-                lValue = 65536 + lValue
+                lValue = WORD_VALUE + lValue
             End If
             Return lValue
         End Function
@@ -679,7 +679,7 @@ Namespace DataAPI
             ' Reinterprets the 32 bits as unsigned: -1 becomes 4294967295 and Integer.MinValue
             ' becomes 2147483648.
             If lValue < 0 Then
-                lValue = 4294967296 + lValue
+                lValue = LONG_WORD_VALUE + lValue
             End If
             Return lValue
         End Function
@@ -1468,7 +1468,7 @@ Namespace DataAPI
         Protected Function IsNCMetricSystem() As Boolean
             Dim intValue As Integer = 0
             ' Get current value from NC
-            m_objApi.GetByte(1023, 0, 0, intValue, NC_COM)
+            m_objApi.GetByte(MACHINE_OPERATION_UNIT_SYSTEM_DISPLAY, 0, 0, intValue, NC_COM)
             ' Values 0 to 3 count as metric; anything above counts as inch.
             If intValue > 3 Then
                 'NC is in English
@@ -1540,7 +1540,7 @@ Namespace DataAPI
                         End If
 
                         ' Special attension for rotary
-                        If intAxisIndex = 18 Then
+                        If intAxisIndex = AxisIndexEnum.BA_Axis Then
                             ' Axis 18 overrides the unit-based limits, so rotary values are
                             ' checked against the same range in metric and inch.
                             dblLowerLimit = -99999.999
@@ -1559,7 +1559,7 @@ Namespace DataAPI
                             dblUpperLimit = 3937.0078
                         End If
                         ' Special attension for rotary
-                        If intAxisIndex = 18 Then
+                        If intAxisIndex = AxisIndexEnum.BA_Axis Then
                             dblLowerLimit = -99999.999
                             dblUpperLimit = 99999.999
                         End If
@@ -1692,7 +1692,7 @@ Namespace DataAPI
                     End If
 
                     ' Special attension for rotary
-                    If intAxisIndex = 18 Then
+                    If intAxisIndex = AxisIndexEnum.BA_Axis Then
                         dblLowerLimit = -99999.999
                         dblUpperLimit = 99999.999
                     End If
