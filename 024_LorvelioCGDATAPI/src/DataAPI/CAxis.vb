@@ -21,8 +21,8 @@ Namespace DataAPI
             ' controller call, while m_intCurrentSubSystem only names the subsystem in log and
             ' error text. Changing one without the other makes the logs name a subsystem that was
             ' not the one queried.
-            m_intCurrentSubSystem = 6
-            m_nSubSystem = CShort(GetSubSystem(6))
+            m_intCurrentSubSystem = SubSystemEnum.NC_AL
+            m_nSubSystem = CShort(GetSubSystem(SubSystemEnum.NC_AL))
         End Sub
 
 #End Region
@@ -80,7 +80,7 @@ Namespace DataAPI
                     strErrMsg = String.Format("{0}{1}", strMethodName, strEnter)
 
                     ' Get the DRO list format data.
-                    nRet = m_objApi.GetByte(1992, 0, 0, nValue, m_nSubSystem)
+                    nRet = m_objApi.GetByte(AXIS_COORDINATE_MAJOR_INDEX, 0, 0, nValue, m_nSubSystem)
 
                     ' Check for errors.
                     CheckErrorCode(nRet, strErrMsg)
@@ -162,7 +162,7 @@ Namespace DataAPI
                     strError = String.Format("{0}{1}", strMethodName, strEnter)
 
                     'Get Actual Feedrate
-                    nRet = m_objApi.GetByString(3007, 0, sAxisIndex, nRead, strReturn, m_nSubSystem)
+                    nRet = m_objApi.GetByString(AXIS_ACTUAL_FEED_RATE_MAJOR_INDEX, 0, sAxisIndex, nRead, strReturn, m_nSubSystem)
 
                     'Check for error return
                     CheckErrorCode(nRet, strError)
@@ -227,7 +227,7 @@ Namespace DataAPI
                     strError = String.Format("{0}{1}", strMethodName, strEnter)
 
                     'Get Command Feedrate
-                    nRet = m_objApi.GetByString(3218, 0, 0, nRead, strReturn, m_nSubSystem)
+                    nRet = m_objApi.GetByString(AXIS_COMMAND_FEED_RATE_MAJOR_INDEX, 0, 0, nRead, strReturn, m_nSubSystem)
 
                     'Check for error return
                     CheckErrorCode(nRet, strError)
@@ -292,7 +292,7 @@ Namespace DataAPI
                     strError = String.Format("{0}{1}", strMethodName, strEnter)
 
                     'Get Actual Feedrate
-                    nRet = m_objApi.GetByString(3115, 0, 0, nRead, strReturn, m_nSubSystem)
+                    nRet = m_objApi.GetByString(AXIS_ACTUAL_PATH_FEED_RATE_MAJOR_INDEX, 0, 0, nRead, strReturn, m_nSubSystem)
 
                     'Check for error return
                     CheckErrorCode(nRet, strError)
@@ -357,7 +357,7 @@ Namespace DataAPI
                     strErrMsg = String.Format("{0}{1}", strMethodName, strEnter)
 
                     ' Get the feedrate type.
-                    nRet = m_objApi.GetByString(5022, 0, 0, 0, strReturn, m_nSubSystem)
+                    nRet = m_objApi.GetByString(AXIS_FEED_RATE_TYPE_MAJOR_INDEX, 0, 0, 0, strReturn, m_nSubSystem)
 
                     ' Check for errors.
                     CheckErrorCode(nRet, strErrMsg)
@@ -425,7 +425,7 @@ Namespace DataAPI
                     strError = String.Format("{0}{1}", strMethodName, strEnter)
 
                     'Get Feedrate Override setting
-                    nRet = m_objApi.GetSInt(2944, 0, 0, nValue, m_nSubSystem)
+                    nRet = m_objApi.GetSInt(AXIS_FEED_RATE_OVERRIDE_MAJOR_INDEX, 0, 0, nValue, m_nSubSystem)
 
                     'Check for error return
                     CheckErrorCode(nRet, strError)
@@ -491,7 +491,7 @@ Namespace DataAPI
                     strError = String.Format("{0}{1}", strMethodName, strEnter)
 
                     'Get Actual Program Coordinate Position
-                    nRet = m_objApi.GetByString(3002, 0, nAxisIndex, nRead, strReturn, m_nSubSystem)
+                    nRet = m_objApi.GetByString(AXIS_POSITION_PROGRAM_COORDINATE_MAJOR_INDEX, 0, nAxisIndex, nRead, strReturn, m_nSubSystem)
 
                     'Check for errors
                     CheckErrorCode(nRet, strError)
@@ -560,7 +560,7 @@ Namespace DataAPI
                     strError = String.Format("{0}{1}", strMethodName, strEnter)
 
                     'Get Actual Machine Coordinate Position
-                    nRet = m_objApi.GetByString(3004, 0, nAxisIndex, nRead, strReturn, m_nSubSystem)
+                    nRet = m_objApi.GetByString(AXIS_POSITION_MACHINE_COORDINATE_MAJOR_INDEX, 0, nAxisIndex, nRead, strReturn, m_nSubSystem)
 
                     'Check for errors
                     CheckErrorCode(nRet, strError)
@@ -635,7 +635,7 @@ Namespace DataAPI
                     nIdentifier = GetAxisLoadAxisIndex(nAxisIndex)
 
                     'Get Axis Load
-                    nRet = m_objApi.GetByString(2948, nIdentifier, 0, 23, strReturn, m_nSubSystem)
+                    nRet = m_objApi.GetByString(AXIS_LOAD_MAJOR_INDEX, nIdentifier, 0, 23, strReturn, m_nSubSystem)
 
                     'Check for errors
                     CheckErrorCode(nRet, strError)
@@ -700,7 +700,7 @@ Namespace DataAPI
                     strError = String.Format("{0}{1}", strMethodName, strEnter)
 
                     'Get Actual Wheel Coordinate Position
-                    nRet = m_objApi.GetByString(13028, 0, nAxisIndex, nRead, strReturn, m_nSubSystem)
+                    nRet = m_objApi.GetByString(WHEEL_ACTUAL_POSITION_WHEEL_COORDINATE_MAJOR_INDEX, 0, nAxisIndex, nRead, strReturn, m_nSubSystem)
 
                     'Check for errors
                     CheckErrorCode(nRet, strError)
