@@ -84,13 +84,13 @@ Public Class CIO
                         ' Input addresses go to the API unchanged. CShort raises OverflowException
                         ' for an index above 32767 or below -32768, and that lands in the Catch
                         ' below.
-                        nError = m_objApi.GetBit(901, CShort(intAddressIndex), nBit, nvalue, NC_PLC)
+                        nError = m_objApi.GetBit(PLC_IO_INPUT_BIT_MAJOR_INDEX, CShort(intAddressIndex), nBit, nvalue, NC_PLC)
                     Case CInt(IOTypeEnum.Output)
                         ' Output addresses are shifted down by 512 before the call, so output
                         ' address 520 reaches index 8. The parameter is ByVal, so the caller's
                         ' variable is not changed.
                         intAddressIndex -= 512
-                        nError = m_objApi.GetBit(902, CShort(intAddressIndex), nBit, nvalue, NC_PLC)
+                        nError = m_objApi.GetBit(PLC_IO_OUTPUT_BIT_MAJOR_INDEX, CShort(intAddressIndex), nBit, nvalue, NC_PLC)
                     Case Else
                         strTemp = String.Format("Invalid I/O variable type: {0}", nIOType.ToString)
                         ThrowNE(strHdr, strTemp)
@@ -192,11 +192,11 @@ Public Class CIO
                 Select Case intIOType
                     Case IOTypeEnum.Input
                         ' Word reads use the same minus-512 shift for outputs as GetBitIO.
-                        nError = m_objApi.GetSInt(2901, CShort(intAddressIndex), 0, nValue, NC_PLC)
+                        nError = m_objApi.GetSInt(PLC_IO_INPUT_WORD_MAJOR_INDEX, CShort(intAddressIndex), 0, nValue, NC_PLC)
                     Case IOTypeEnum.Output
                         intAddressIndex = intAddressIndex - 512
 
-                        nError = m_objApi.GetSInt(2902, CShort(intAddressIndex), 0, nValue, NC_PLC)
+                        nError = m_objApi.GetSInt(PLC_IO_OUTPUT_WORD_MAJOR_INDEX, CShort(intAddressIndex), 0, nValue, NC_PLC)
                     Case Else
                         strTemp = String.Format("Invalid I/O variable type: {0}", intIOType.ToString)
                         ThrowNE(strHdr, strTemp)
@@ -211,7 +211,7 @@ Public Class CIO
                 ' Negative results are moved into the unsigned range 0 to 65535, so each of the 16
                 ' bits reads as one I/O point. For example, -1 becomes 65535 (all bits on) and
                 ' -32768 becomes 32768.
-                If intValue < 0 Then intValue = 65536 + intValue
+                If intValue < 0 Then intValue = WORD_VALUE + intValue
             Catch ex As Exception
                 blnErr = True
                 AllExceptionHandler(strFunctionName, strMsg, ex)
@@ -284,11 +284,11 @@ Public Class CIO
                 Select Case intIOType
                     Case IOTypeEnum.Input
                         ' The long word is read as a signed 32-bit Integer.
-                        nError = m_objApi.GetInt(3901, CShort(intAddressIndex), 0, nValue, NC_PLC)
+                        nError = m_objApi.GetInt(PLC_IO_INPUT_LONG_WORD_MAJOR_INDEX, CShort(intAddressIndex), 0, nValue, NC_PLC)
                     Case IOTypeEnum.Output
                         intAddressIndex = intAddressIndex - 512
 
-                        nError = m_objApi.GetInt(3902, CShort(intAddressIndex), 0, nValue, NC_PLC)
+                        nError = m_objApi.GetInt(PLC_IO_OUTPUT_LONG_WORD_MAJOR_INDEX, CShort(intAddressIndex), 0, nValue, NC_PLC)
                     Case Else
                         strTemp = String.Format("Invalid I/O variable type: {0}", intIOType.ToString)
                         ThrowNE(strHdr, strTemp)
@@ -302,9 +302,9 @@ Public Class CIO
 
                 If nValue < 0 Then
                     ' Negative results are reinterpreted as unsigned, so the Long result lies in 0
-                    ' to 4294967295; for example, -1 becomes 4294967295. The literal is a Long, so
+                    ' to 4294967295; for example, -1 becomes 4294967295. LONG_WORD_VALUE is a Long, so
                     ' the addition is done in 64 bits and cannot overflow.
-                    intValue = 4294967296 + nValue
+                    intValue = LONG_WORD_VALUE + nValue
                 End If
             Catch ex As Exception
                 blnErr = True
