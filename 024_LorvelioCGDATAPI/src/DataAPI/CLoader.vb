@@ -53,7 +53,7 @@ Friend Class CLoader
 
                 strHdr = String.Concat(strFunctionName, strMsg)
                 '2902 for wh register IO, 3049 for register
-                nError = m_objApi.GetInt(3049, CShort(intIndex), 0, intValue, m_nSubSystem)
+                nError = m_objApi.GetInt(LOADER_REGISTER_DATA_MAJOR_INDEX, CShort(intIndex), 0, intValue, m_nSubSystem)
 
                 'Version 1.0.0.1, changed from API throwing error to API returning error code
                 CheckErrorCode(nError, strHdr)
@@ -117,7 +117,7 @@ Friend Class CLoader
 
                 ' The axis is passed as the third argument. The table holds positions as integers
                 ' in thousandths.
-                nError = m_objApi.GetInt(3050, CShort(intIndex), intIOType, intValue, m_nSubSystem)
+                nError = m_objApi.GetInt(LOADER_REFERENCE_POINT_DATA_MAJOR_INDEX, CShort(intIndex), intIOType, intValue, m_nSubSystem)
                 CheckErrorCode(nError, strHdr)
 
                 ' The / operator does floating-point division on Integers, so a stored 12345
@@ -178,7 +178,7 @@ Friend Class CLoader
 
                 strHdr = strFunctionName & strMsg
 
-                nError = m_objApi.SetInt(3049, CShort(intIndex), 0, intValue, m_nSubSystem)
+                nError = m_objApi.SetInt(LOADER_REGISTER_DATA_MAJOR_INDEX, CShort(intIndex), 0, intValue, m_nSubSystem)
 
                 'Version 1.0.0.1, changed from API throwing error to API returning error code
                 CheckErrorCode(nError, strHdr)
@@ -231,7 +231,7 @@ Friend Class CLoader
 
                 strHdr = strFunctionName & strMsg
 
-                nError = m_objApi.AddInt(3049, CShort(intIndex), 0, intValue, m_nSubSystem)
+                nError = m_objApi.AddInt(LOADER_REGISTER_DATA_MAJOR_INDEX, CShort(intIndex), 0, intValue, m_nSubSystem)
 
                 'Version 1.0.0.1, changed from API throwing error to API returning error code
                 CheckErrorCode(nError, strHdr)
@@ -295,7 +295,7 @@ Friend Class CLoader
                 ' thousandths, so 12.34 is sent as 12340. CInt rounds halves to even and raises
                 ' OverflowException above the Integer range, which is about 2147483.647 units.
                 intValue = CInt(RoundToLarger(dblValue, 2) * 1000)
-                nError = m_objApi.SetInt(3050, CShort(intIndex), intIOType, intValue, m_nSubSystem)
+                nError = m_objApi.SetInt(LOADER_REFERENCE_POINT_DATA_MAJOR_INDEX, CShort(intIndex), intIOType, intValue, m_nSubSystem)
 
                 'Version 1.0.0.1, changed from API throwing error to API returning error code
                 CheckErrorCode(nError, strHdr)
@@ -357,7 +357,7 @@ Friend Class CLoader
                 ' The increment is converted exactly as in SetPointData, so it is added in the
                 ' same thousandths units the table stores.
                 intValue = CInt(RoundToLarger(dblValue, 2) * 1000)
-                nError = m_objApi.AddInt(3050, CShort(intIndex), intIOType, intValue, m_nSubSystem)
+                nError = m_objApi.AddInt(LOADER_REFERENCE_POINT_DATA_MAJOR_INDEX, CShort(intIndex), intIOType, intValue, m_nSubSystem)
 
                 'Version 1.0.0.1, changed from API throwing error to API returning error code
                 CheckErrorCode(nError, strHdr)
