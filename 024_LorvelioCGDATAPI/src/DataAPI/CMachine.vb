@@ -68,7 +68,7 @@ Public Class CMachine
                 ' --- Set Method Name
                 strEnterLog = String.Format("{0}{1}", strMethodName, strException)
                 ' --- API
-                nStatus = CBase.m_objApi.GetByString(5009, 0, 0, 0, strReturn, Me.m_nSubSystem)
+                nStatus = CBase.m_objApi.GetByString(CURRENT_ALARM_MESSAGE_MAJOR_INDEX, 0, 0, 0, strReturn, Me.m_nSubSystem)
                 ' --- Check StatusCode
                 CheckErrorCode(nStatus, strEnterLog)
             Catch e As Exception
@@ -119,7 +119,7 @@ Public Class CMachine
                 ' --- Set Method Name
                 strEnterLog = strMethodName & strException
                 ' --- API
-                nStatus = CBase.m_objApi.GetByte(1004, 0, 0, nReturn, Me.m_nSubSystem)
+                nStatus = CBase.m_objApi.GetByte(NC_STATUS_OPERATION_MODE_MAJOR_INDEX, 0, 0, nReturn, Me.m_nSubSystem)
                 ' --- Check StatusCode
                 CheckErrorCode(nStatus, strEnterLog)
                 ' Only 0x20, 0x40 and 0x80 are accepted. A zero byte or a combination of these
@@ -187,7 +187,7 @@ Public Class CMachine
                 ' --- Set Method Name
                 strEnterLog = strMethodName & strException
                 ' --- API
-                nStatus = CBase.m_objApi.GetByte(1901, 0, 0, nReturn, Me.m_nSubSystem)
+                nStatus = CBase.m_objApi.GetByte(NC_STATUS_EXECUTION_MODE_MAJOR_INDEX, 0, 0, nReturn, Me.m_nSubSystem)
                 ' --- Check StatusCode
                 CheckErrorCode(nStatus, strEnterLog)
                 Select Case nReturn
@@ -242,7 +242,7 @@ Public Class CMachine
                 ' --- Set Method Name
                 strEnterLog = strMethodName & strException
                 ' --- API
-                nStatus = CBase.m_objApi.GetByte(1099, 0, 0, nReturn, Me.m_nSubSystem)
+                nStatus = CBase.m_objApi.GetByte(NC_PANEL_SINGLE_BLOCK_STATE_MAJOR_INDEX, 0, 0, nReturn, Me.m_nSubSystem)
                 ' --- Check StatusCode
                 CheckErrorCode(nStatus, strEnterLog)
                 Select Case nReturn
@@ -297,7 +297,7 @@ Public Class CMachine
                 ' --- Set Method Name
                 strEnterLog = strMethodName & strException
                 ' --- API
-                nStatus = CBase.m_objApi.GetByte(1100, 0, 0, nReturn, Me.m_nSubSystem)
+                nStatus = CBase.m_objApi.GetByte(NC_PANEL_MACHINE_LOCK_STATE_MAJOR_INDEX, 0, 0, nReturn, Me.m_nSubSystem)
                 ' --- Check StatusCode
                 CheckErrorCode(nStatus, strEnterLog)
                 Select Case nReturn
@@ -352,7 +352,7 @@ Public Class CMachine
                 ' --- Set Method Name
                 strEnterLog = strMethodName & strException
                 ' --- API
-                nStatus = CBase.m_objApi.GetByte(1101, 0, 0, nReturn, Me.m_nSubSystem)
+                nStatus = CBase.m_objApi.GetByte(NC_PANEL_DRY_RUN_STATE_MAJOR_INDEX, 0, 0, nReturn, Me.m_nSubSystem)
                 ' --- Check StatusCode
                 CheckErrorCode(nStatus, strEnterLog)
                 Select Case nReturn
@@ -409,7 +409,7 @@ Public Class CMachine
                 ' --- Set Method Name
                 strEnterLog = strMethodName & strException
                 ' --- API
-                nStatus = CBase.m_objApi.GetBit(19, 0, nBitPosition, nReturn, Me.m_nSubSystem)
+                nStatus = CBase.m_objApi.GetBit(CURRENT_NC_STATUS_MAJOR_INDEX, 0, nBitPosition, nReturn, Me.m_nSubSystem)
                 ' --- Check StatusCode
                 CheckErrorCode(nStatus, strEnterLog)
                 ' GetBit yields a single bit, so 0 and 1 are the only values expected.
@@ -464,7 +464,7 @@ Public Class CMachine
                 ' --- Set Method Name
                 strEnterLog = String.Format("{0}{1}", strMethodName, strException)
                 ' --- API
-                nStatus = CBase.m_objApi.GetByString(5025, 0, 0, 0, strReturn, Me.m_nSubSystem)
+                nStatus = CBase.m_objApi.GetByString(MACHINE_CUTTING_TIME, 0, 0, 0, strReturn, Me.m_nSubSystem)
                 ' --- Check StatusCode
                 CheckErrorCode(nStatus, strEnterLog)
             Catch e As Exception
@@ -522,15 +522,15 @@ Public Class CMachine
                 ' 3163. Keep this table identical in AddHourMeterCount and SetHourMeterCount.
                 Select Case nHourMeter
                     Case 0
-                        nStatus = CBase.m_objApi.GetInt(3158, 0, 0, nReturn, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.GetInt(MACHINE_HOUR_METER_POWER_ON_TIME_COUNT_MAJOR_INDEX, 0, 0, nReturn, Me.m_nSubSystem)
                     Case 1
-                        nStatus = CBase.m_objApi.GetInt(3160, 0, 0, nReturn, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.GetInt(MACHINE_HOUR_METER_NC_RUNNING_TIME_COUNT_MAJOR_INDEX, 0, 0, nReturn, Me.m_nSubSystem)
                     Case 2
-                        nStatus = CBase.m_objApi.GetInt(3162, 0, 0, nReturn, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.GetInt(MACHINE_HOUR_METER_SPINDLE_REVOLUTION_TIME_COUNT_MAJOR_INDEX, 0, 0, nReturn, Me.m_nSubSystem)
                     Case 3
-                        nStatus = CBase.m_objApi.GetInt(3164, 0, 0, nReturn, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.GetInt(MACHINE_HOUR_METER_GRINDING_TIME_COUNT_MAJOR_INDEX, 0, 0, nReturn, Me.m_nSubSystem)
                     Case 4
-                        nStatus = CBase.m_objApi.GetInt(13026, 0, 0, nReturn, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.GetInt(MACHINE_HOUR_METER_DRESSING_TIME_COUNT_MAJOR_INDEX, 0, 0, nReturn, Me.m_nSubSystem)
                     Case Else
                         strEnterLog1 = String.Format("Invalid hour meter type: {0}", nHourMeter.ToString)
                         Me.ThrowNE(strEnterLog, strEnterLog1)
@@ -588,15 +588,15 @@ Public Class CMachine
                 ' so changing one table means changing the other.
                 Select Case nHourMeter
                     Case 0
-                        nStatus = CBase.m_objApi.GetInt(3159, 0, 0, nReturn, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.GetInt(MACHINE_HOUR_METER_POWER_ON_TIME_SET_MAJOR_INDEX, 0, 0, nReturn, Me.m_nSubSystem)
                     Case 1
-                        nStatus = CBase.m_objApi.GetInt(3161, 0, 0, nReturn, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.GetInt(MACHINE_HOUR_METER_NC_RUNNING_TIME_SET_MAJOR_INDEX, 0, 0, nReturn, Me.m_nSubSystem)
                     Case 2
-                        nStatus = CBase.m_objApi.GetInt(3163, 0, 0, nReturn, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.GetInt(MACHINE_HOUR_METER_SPINDLE_REVOLUTION_TIME_SET_MAJOR_INDEX, 0, 0, nReturn, Me.m_nSubSystem)
                     Case 3
-                        nStatus = CBase.m_objApi.GetInt(3165, 0, 0, nReturn, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.GetInt(MACHINE_HOUR_METER_GRINDING_TIME_SET_MAJOR_INDEX, 0, 0, nReturn, Me.m_nSubSystem)
                     Case 4
-                        nStatus = CBase.m_objApi.GetInt(13027, 0, 0, nReturn, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.GetInt(MACHINE_HOUR_METER_DRESSING_TIME_SET_MAJOR_INDEX, 0, 0, nReturn, Me.m_nSubSystem)
                     Case Else
                         strEnterLog1 = String.Format("Invalid hour meter type: {0}", nHourMeter.ToString)
                         Me.ThrowNE(strEnterLog, strEnterLog1)
@@ -644,7 +644,7 @@ Public Class CMachine
                 ' --- Set Method Name
                 strEnterLog = String.Format("{0}{1}", strMethodName, strException)
                 ' --- API
-                nStatus = CBase.m_objApi.GetByte(1023, 0, 0, nReturn, NC_COM)
+                nStatus = CBase.m_objApi.GetByte(MACHINE_OPERATION_UNIT_SYSTEM_DISPLAY, 0, 0, nReturn, NC_COM)
                 ' --- Check StatusCode
                 CheckErrorCode(nStatus, strEnterLog)
             Catch e As Exception
@@ -816,15 +816,15 @@ Public Class CMachine
                 ' unchecked, so zero and negative values reach the API as given.
                 Select Case nHourMeter
                     Case 0
-                        nStatus = CBase.m_objApi.AddInt(3158, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.AddInt(MACHINE_HOUR_METER_POWER_ON_TIME_COUNT_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case 1
-                        nStatus = CBase.m_objApi.AddInt(3160, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.AddInt(MACHINE_HOUR_METER_NC_RUNNING_TIME_COUNT_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case 2
-                        nStatus = CBase.m_objApi.AddInt(3162, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.AddInt(MACHINE_HOUR_METER_SPINDLE_REVOLUTION_TIME_COUNT_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case 3
-                        nStatus = CBase.m_objApi.AddInt(3164, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.AddInt(MACHINE_HOUR_METER_GRINDING_TIME_COUNT_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case 4
-                        nStatus = CBase.m_objApi.AddInt(13026, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.AddInt(MACHINE_HOUR_METER_DRESSING_TIME_COUNT_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case Else
                         strEnterLog1 = String.Format("Invalid hour meter type: {0}", nHourMeter.ToString)
                         Me.ThrowNE(strEnterLog, strEnterLog1)
@@ -879,15 +879,15 @@ Public Class CMachine
                 ' passes intValue on unchecked.
                 Select Case nHourMeter
                     Case 0
-                        nStatus = CBase.m_objApi.SetInt(3158, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.SetInt(MACHINE_HOUR_METER_POWER_ON_TIME_COUNT_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case 1
-                        nStatus = CBase.m_objApi.SetInt(3160, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.SetInt(MACHINE_HOUR_METER_NC_RUNNING_TIME_COUNT_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case 2
-                        nStatus = CBase.m_objApi.SetInt(3162, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.SetInt(MACHINE_HOUR_METER_SPINDLE_REVOLUTION_TIME_COUNT_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case 3
-                        nStatus = CBase.m_objApi.SetInt(3164, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.SetInt(MACHINE_HOUR_METER_GRINDING_TIME_COUNT_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case 4
-                        nStatus = CBase.m_objApi.SetInt(13026, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.SetInt(MACHINE_HOUR_METER_DRESSING_TIME_COUNT_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case Else
                         strEnterLog1 = String.Format("Invalid hour meter type: {0}", nHourMeter.ToString)
                         Me.ThrowNE(strEnterLog, strEnterLog1)
@@ -942,15 +942,15 @@ Public Class CMachine
                 Select Case nInstruction
 
                     Case 0
-                        nStatus = CBase.m_objApi.AddInt(3159, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.AddInt(MACHINE_HOUR_METER_POWER_ON_TIME_SET_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case 1
-                        nStatus = CBase.m_objApi.AddInt(3161, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.AddInt(MACHINE_HOUR_METER_NC_RUNNING_TIME_SET_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case 2
-                        nStatus = CBase.m_objApi.AddInt(3163, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.AddInt(MACHINE_HOUR_METER_SPINDLE_REVOLUTION_TIME_SET_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case 3
-                        nStatus = CBase.m_objApi.AddInt(3165, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.AddInt(MACHINE_HOUR_METER_GRINDING_TIME_SET_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case 4
-                        nStatus = CBase.m_objApi.AddInt(13027, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.AddInt(MACHINE_HOUR_METER_DRESSING_TIME_SET_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case Else
                         strEnterLog1 = String.Format("Invalid hour meter type: {0}", nInstruction.ToString)
                         Me.ThrowNE(strEnterLog, strEnterLog1)
@@ -1004,15 +1004,15 @@ Public Class CMachine
                 Select Case nInstruction
 
                     Case 0
-                        nStatus = CBase.m_objApi.SetInt(3159, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.SetInt(MACHINE_HOUR_METER_POWER_ON_TIME_SET_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case 1
-                        nStatus = CBase.m_objApi.SetInt(3161, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.SetInt(MACHINE_HOUR_METER_NC_RUNNING_TIME_SET_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case 2
-                        nStatus = CBase.m_objApi.SetInt(3163, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.SetInt(MACHINE_HOUR_METER_SPINDLE_REVOLUTION_TIME_SET_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case 3
-                        nStatus = CBase.m_objApi.SetInt(3165, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.SetInt(MACHINE_HOUR_METER_GRINDING_TIME_SET_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case 4
-                        nStatus = CBase.m_objApi.SetInt(13027, 0, 0, intValue, Me.m_nSubSystem)
+                        nStatus = CBase.m_objApi.SetInt(MACHINE_HOUR_METER_DRESSING_TIME_SET_MAJOR_INDEX, 0, 0, intValue, Me.m_nSubSystem)
                     Case Else
                         strEnterLog1 = String.Format("Invalid hour meter type: {0}", nInstruction.ToString)
                         Me.ThrowNE(strEnterLog, strEnterLog1)
@@ -1059,7 +1059,7 @@ Public Class CMachine
                 ' --- Set Method Name
                 strEnterLog = strMethodName & strException
                 ' --- API
-                nStatus = CBase.m_objApi.GetByte(1015, 0, 0, nReturn, NC_COM)
+                nStatus = CBase.m_objApi.GetByte(NC_RESET_MAJOR_INDEX, 0, 0, nReturn, NC_COM)
                 ' --- Check StatusCode
                 CheckErrorCode(nStatus, strEnterLog)
                 Select Case nReturn
@@ -1099,7 +1099,7 @@ Public Class CMachine
 
         ' Bit 7 of address 2, index 10, on NC_COM selects the common-variable limit. nStatus is
         ' not checked and nValue starts at 0, so any result other than a reported 1 gives 200.
-        nStatus = CBase.m_objApi.GetBit(2, 10, 7, nValue, NC_COM)
+        nStatus = CBase.m_objApi.GetBit(COMMON_VARIABLE_1000_SETS_MAJOR_INDEX, COMMON_VARIABLE_1000_SETS_SUBSRIPT_INDEX, COMMON_VARIABLE_1000_SETS_MINOR_INDEX, nValue, NC_COM)
         If nValue = 1 Then
             ' Limit used when the option bit reads 1.
             CBase.m_intMaxCommonVarialbeCount = 1000
