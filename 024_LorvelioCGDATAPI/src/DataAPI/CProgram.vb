@@ -52,7 +52,7 @@ Public Class CProgram
                 ' Built before the API call so CheckErrorCode can name both the function and the
                 ' subsystem in its message.
                 strErrorMessage = String.Format("{0}{1}", strFunctionName, strFunctionParams)
-                cRet = m_objApi.GetByString(5002, CShort(0), CShort(0), CShort(0), strRet, m_nSubSystem)
+                cRet = m_objApi.GetByString(PROGRAM_EXECUTE_SEQUENCE_NUMBER_MAJOR_INDEX, CShort(0), CShort(0), CShort(0), strRet, m_nSubSystem)
                 CheckErrorCode(cRet, strErrorMessage)
             Catch ex As Exception
                 bWasErrr = True
@@ -90,7 +90,7 @@ Public Class CProgram
                 strFunctionParams &= " - "
                 strFunctionParams &= String.Format("Subsystem {0}", [Enum].GetName(GetType(SubSystemEnum), m_intCurrentSubSystem))
                 strErrorMessage = String.Format("{0}{1}", strFunctionName, strFunctionParams)
-                cRet = m_objApi.GetInt(3052, CShort(0), CShort(0), intOut, m_nSubSystem)
+                cRet = m_objApi.GetInt(PROGRAM_CURRENT_BLOCK_NUMBER_MAJOR_INDEX, CShort(0), CShort(0), intOut, m_nSubSystem)
                 CheckErrorCode(cRet, strErrorMessage)
             Catch ex As Exception
                 bWasErrr = True
@@ -131,7 +131,7 @@ Public Class CProgram
                 strFunctionParams &= " - "
                 strFunctionParams &= String.Format("Subsystem {0}", [Enum].GetName(GetType(SubSystemEnum), m_intCurrentSubSystem))
                 strErrorMessage = String.Format("{0}{1}", strFunctionName, strFunctionParams)
-                cRet = m_objApi.GetByte(1901, CShort(0), CShort(0), nOut, m_nSubSystem)
+                cRet = m_objApi.GetByte(PROGRAM_RUNNING_STATE_MAJOR_INDEX, CShort(0), CShort(0), nOut, m_nSubSystem)
                 CheckErrorCode(cRet, strErrorMessage)
                 ' Only 0 and 1 have a mapping. Any other value goes to ThrowNE rather than being
                 ' passed on as an unknown state.
@@ -178,7 +178,7 @@ Public Class CProgram
                 strFunctionParams &= " - "
                 strFunctionParams &= String.Format("Subsystem {0}", [Enum].GetName(GetType(SubSystemEnum), m_intCurrentSubSystem))
                 strErrorMessage = String.Format("{0}{1}", strFunctionName, strFunctionParams)
-                cRet = m_objApi.GetByString(5916, CShort(0), CShort(0), CShort(0), strProgramName, m_nSubSystem)
+                cRet = m_objApi.GetByString(PROGRAM_ACTIVE_INDEX_PROGRAM_MAJOR_INDEX, CShort(0), CShort(0), CShort(0), strProgramName, m_nSubSystem)
                 CheckErrorCode(cRet, strErrorMessage)
             Catch ex As Exception
                 bWasErrr = True
@@ -224,7 +224,7 @@ Public Class CProgram
                 strFunctionParams &= String.Format("Subsystem {0}", [Enum].GetName(GetType(SubSystemEnum), m_intCurrentSubSystem))
                 strErrorMessage = String.Format("{0}{1}", strFunctionName, strFunctionParams)
                 ' Get current cycle program name
-                cRet = m_objApi.GetByString(5918, nCycle, CShort(0), CShort(0), strProgramName, m_nSubSystem)
+                cRet = m_objApi.GetByString(PROGRAM_CYCLE_SELECT_ACTIVE_PART_PROGRAM_NAME_MAJOR_INDEX, nCycle, CShort(0), CShort(0), strProgramName, m_nSubSystem)
                 CheckErrorCode(cRet, strErrorMessage)
             Catch ex As Exception
                 bWasErrr = True
@@ -266,7 +266,7 @@ Public Class CProgram
                 strFunctionParams &= String.Format("Subsystem {0}", [Enum].GetName(GetType(SubSystemEnum), m_intCurrentSubSystem))
                 strErrorMessage = String.Format("{0}{1}", strFunctionName, strFunctionParams)
                 ' Get current cycle program file name
-                cRet = m_objApi.GetByString(5917, nCycle, CShort(0), CShort(0), strProgramName, m_nSubSystem)
+                cRet = m_objApi.GetByString(PROGRAM_CYCLE_SELECT_ACTIVE_PART_PROGRAM_FILE_NAME_MAJOR_INDEX, nCycle, CShort(0), CShort(0), strProgramName, m_nSubSystem)
                 CheckErrorCode(cRet, strErrorMessage)
             Catch ex As Exception
                 bWasErrr = True
@@ -304,7 +304,7 @@ Public Class CProgram
                 strFunctionParams &= String.Format("Subsystem {0}", [Enum].GetName(GetType(SubSystemEnum), m_intCurrentSubSystem))
                 strErrorMessage = String.Format("{0}{1}", strFunctionName, strFunctionParams)
                 ' Get active program file name
-                cRet = m_objApi.GetByString(5004, CShort(0), CShort(0), CShort(0), strProgramName, m_nSubSystem)
+                cRet = m_objApi.GetByString(PROGRAM_ACTIVE_PART_PROGRAM_FILE_NAME_MAJOR_INDEX, CShort(0), CShort(0), CShort(0), strProgramName, m_nSubSystem)
                 CheckErrorCode(cRet, strErrorMessage)
             Catch ex As Exception
                 bWasErrr = True
@@ -342,7 +342,7 @@ Public Class CProgram
                 strFunctionParams &= String.Format("Subsystem {0}", [Enum].GetName(GetType(SubSystemEnum), m_intCurrentSubSystem))
                 strErrorMessage = String.Format("{0}{1}", strFunctionName, strFunctionParams)
                 ' Get active program name
-                cRet = m_objApi.GetByString(5001, CShort(0), CShort(0), CShort(0), strProgramName, m_nSubSystem)
+                cRet = m_objApi.GetByString(PROGRAM_ACTIVE_PART_PROGRAM_NAME_MAJOR_INDEX, CShort(0), CShort(0), CShort(0), strProgramName, m_nSubSystem)
                 CheckErrorCode(cRet, strErrorMessage)
             Catch ex As Exception
                 bWasErrr = True
@@ -380,7 +380,7 @@ Public Class CProgram
                 strFunctionParams &= String.Format("Subsystem {0}", [Enum].GetName(GetType(SubSystemEnum), m_intCurrentSubSystem))
                 strErrorMessage = String.Format("{0}{1}", strFunctionName, strFunctionParams)
                 ' Get active schedule program file name
-                cRet = m_objApi.GetByString(5006, CShort(0), CShort(0), CShort(0), strProgramName, m_nSubSystem)
+                cRet = m_objApi.GetByString(PROGRAM_ACTIVE_SCHEDULE_PROGRAM_FILE_NAME_MAJOR_INDEX, CShort(0), CShort(0), CShort(0), strProgramName, m_nSubSystem)
                 CheckErrorCode(cRet, strErrorMessage)
             Catch ex As Exception
                 bWasErrr = True
@@ -421,7 +421,7 @@ Public Class CProgram
                 strFunctionParams &= " - "
                 strFunctionParams &= String.Format("Subsystem {0}", [Enum].GetName(GetType(SubSystemEnum), m_intCurrentSubSystem))
                 strErrorMessage = String.Format("{0}{1}", strFunctionName, strFunctionParams)
-                cRet = m_objApi.GetSInt(2930, CShort(0), CShort(0), nOut, m_nSubSystem)
+                cRet = m_objApi.GetSInt(PROGRAM_CYCLE_SELECTION_MAJOR_INDEX, CShort(0), CShort(0), nOut, m_nSubSystem)
                 CheckErrorCode(cRet, strErrorMessage)
                 ' Fixed mapping: 0 is grinding, 1 is dressing and 2 is truing. The order of these
                 ' cases must match the values the machine returns.
@@ -488,11 +488,11 @@ Public Class CProgram
                 ' Each supported line has a fixed item index. Any other enum value is rejected
                 ' before UpdateText is called.
                 If (enMCodes = MCodesEnum.MCodes_Line1) Then
-                    nMcodeIndex = 6008
+                    nMcodeIndex = PROGRAM_GET_M_CODES_LINE_1_MAJOR_INDEX
                 ElseIf (enMCodes = MCodesEnum.MCodes_Line2) Then
-                    nMcodeIndex = 6015
+                    nMcodeIndex = PROGRAM_GET_M_CODES_LINE_2_MAJOR_INDEX
                 ElseIf (enMCodes = MCodesEnum.MCodes_Line3) Then
-                    nMcodeIndex = 6016
+                    nMcodeIndex = PROGRAM_GET_M_CODES_LINE_3_MAJOR_INDEX
                 Else : ThrowNE(strErrorMessage, "Invalid M-Code line index")
                 End If
                 cRet = m_objApi.UpdateText(CShort(nMcodeIndex), &H64, 10, strOut, nMcodeType, nIndex1, arrOut, m_nSubSystem)
@@ -546,7 +546,7 @@ Public Class CProgram
                 strErrorMessage = strFunctionName & strFunctionParams
 
                 ' Call api function
-                cRet = m_objApi.GetBit(903, CShort(5), CShort(8), btmOut, NC_PLC)
+                cRet = m_objApi.GetBit(PROGRAM_GET_CYCLE_COMPLETE_MAJOR_INDEX, CShort(PROGRAM_GET_CYCLE_COMPLETE_SUBSCRIPT_INDEX), CShort(PROGRAM_GET_CYCLE_COMPLETE_MINOR_INDEX), btmOut, NC_PLC)
                 CheckErrorCode(cRet, strErrorMessage)
                 ' Check return value
                 If (btmOut = 0) Then
@@ -591,7 +591,7 @@ Public Class CProgram
                 strFunctionParams &= " - "
                 strFunctionParams &= String.Format("Subsystem {0}", [Enum].GetName(GetType(SubSystemEnum), m_intCurrentSubSystem))
                 strErrorMessage = String.Format("{0}{1}", strFunctionName, strFunctionParams)
-                cRet = m_objApi.GetByString(5010, CShort(0), CShort(0), CShort(0), strOut, m_nSubSystem)
+                cRet = m_objApi.GetByString(PROGRAM_GET_EXECUTE_BLOCK_MAJOR_INDEX, CShort(0), CShort(0), CShort(0), strOut, m_nSubSystem)
                 CheckErrorCode(cRet, strErrorMessage)
             Catch ex As Exception
                 bWasErrr = True
