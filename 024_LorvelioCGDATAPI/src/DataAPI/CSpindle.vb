@@ -522,10 +522,10 @@ Namespace DataAPI
                         ThrowAE(strApiLogData, strDesc)
                     End If
 
-                    ' The commanded speed item is written by the number 2939.
-                    ' AddCommandSpindlerate uses the same number, so the two must be changed
-                    ' together.
-                    nRc = m_objApi.SetSInt(2939, _
+                    ' The commanded speed item is written through
+                    ' SPINDLE_COMMAND_SPEED_RATE_SETUP_MAJOR_INDEX, the same item
+                    ' AddCommandSpindlerate adds to.
+                    nRc = m_objApi.SetSInt(SPINDLE_COMMAND_SPEED_RATE_SETUP_MAJOR_INDEX, _
                                             0, 0, CShort(intValue), m_nSubSystem)
 
                     CheckErrorCode(nRc, strApiLogData)
@@ -600,7 +600,7 @@ Namespace DataAPI
                     End If
 
                     ' This uses the same item number as SetCommandSpindlerate.
-                    nRc = m_objApi.AddSInt(2939, _
+                    nRc = m_objApi.AddSInt(SPINDLE_COMMAND_SPEED_RATE_SETUP_MAJOR_INDEX, _
                                             0, 0, CShort(intValue), m_nSubSystem)
 
                     CheckErrorCode(nRc, strApiLogData)
