@@ -60,7 +60,7 @@ Public Class CTools
 
                 ' Item 5003 is read as an 8-character string, and the three zero arguments are
                 ' passed unchanged.
-                nError = m_objApi.GetByString(5003, 0, 0, 0, sData, 8, Me.m_nSubSystem)
+                nError = m_objApi.GetByString(TOOL_DATA_CURRENT_T_COMMAND_MAJOR_INDEX, 0, 0, 0, sData, 8, Me.m_nSubSystem)
                 CheckErrorCode(nError, sFxName)
 
                 If sData.Length = 8 Then
@@ -128,7 +128,7 @@ Public Class CTools
                 ' 13088 is the item every tool-offset call in this class uses, and 13089 the
                 ' nose-radius one. All of them apply the same index shift and the same fixed
                 ' argument 3.
-                nError = m_objApi.GetByString(13088, CShort(intOffsetIndex - 1), nAxisIndex, 3, sData, _
+                nError = m_objApi.GetByString(TOOL_DATA_TOOL_OFFSET_MAJOR_INDEX, CShort(intOffsetIndex - 1), nAxisIndex, 3, sData, _
                                               m_nSubSystem)
                 CheckErrorCode(nError, sFxName)
 
@@ -180,7 +180,7 @@ Public Class CTools
 
                 sFxName = String.Format("{0}{1}", sFunctionName, sEntryParams)
 
-                nError = m_objApi.GetByString(13089, CShort(intOffsetIndex - 1), nAxisIndex, 3, _
+                nError = m_objApi.GetByString(TOOL_DATA_NOSE_R_COMP_MAJOR_INDEX, CShort(intOffsetIndex - 1), nAxisIndex, 3, _
                                               sData, m_nSubSystem)
                 CheckErrorCode(nError, sFxName)
 
@@ -280,7 +280,7 @@ Public Class CTools
                 sData = ConvertUnitToMM(dblValue, 0).ToString
 
                 ' Same item, index shift and argument 3 as GetToolOffset.
-                nError = m_objApi.SetByString(13088, CShort(intOffsetIndex - 1), nAxisIndex, 3, sData, _
+                nError = m_objApi.SetByString(TOOL_DATA_TOOL_OFFSET_MAJOR_INDEX, CShort(intOffsetIndex - 1), nAxisIndex, 3, sData, _
                                               m_nSubSystem)
                 CheckErrorCode(nError, sFxName)
 
@@ -330,7 +330,7 @@ Public Class CTools
 
                 sData = ConvertUnitToMM(dblValue, 0).ToString
 
-                nError = m_objApi.AddByString(13088, CShort(intOffsetIndex - 1), nAxisIndex, 3, sData, m_nSubSystem)
+                nError = m_objApi.AddByString(TOOL_DATA_TOOL_OFFSET_MAJOR_INDEX, CShort(intOffsetIndex - 1), nAxisIndex, 3, sData, m_nSubSystem)
                 CheckErrorCode(nError, sFxName)
 
             Catch ex As Exception
@@ -380,7 +380,7 @@ Public Class CTools
 
                 sData = ConvertUnitToMM(dblValue, 0).ToString
 
-                nError = m_objApi.SetByString(13089, CShort(intOffsetIndex - 1), nAxisIndex, 3, sData, m_nSubSystem)
+                nError = m_objApi.SetByString(TOOL_DATA_NOSE_R_COMP_MAJOR_INDEX, CShort(intOffsetIndex - 1), nAxisIndex, 3, sData, m_nSubSystem)
                 CheckErrorCode(nError, sFxName)
 
             Catch ex As Exception
@@ -429,7 +429,7 @@ Public Class CTools
 
                 sData = ConvertUnitToMM(dblValue, 0).ToString
 
-                nError = m_objApi.AddByString(13089, CShort(intOffsetIndex - 1), nAxisIndex, 3, sData, m_nSubSystem)
+                nError = m_objApi.AddByString(TOOL_DATA_NOSE_R_COMP_MAJOR_INDEX, CShort(intOffsetIndex - 1), nAxisIndex, 3, sData, m_nSubSystem)
                 CheckErrorCode(nError, sFxName)
 
             Catch ex As Exception
