@@ -80,7 +80,7 @@ Public Class CVariables
 
                 sFxName = String.Format("{0}{1}", sFunctionName, sEntryParams)
 
-                nError = m_objApi.GetFloat(4001, CShort(intIndex - 1), 0, sData, m_nSubSystem)
+                nError = m_objApi.GetFloat(COMMON_VARIABLE_VALUE_MAJOR_INDEX, CShort(intIndex - 1), 0, sData, m_nSubSystem)
                 CheckErrorCode(nError, sFxName)
 
             Catch ex As Exception
@@ -132,7 +132,7 @@ Public Class CVariables
                 ' A range is accepted only if it holds at least one variable and no more than
                 ' m_intMaxCommonVarialbeCount.
                 If (nNumOfVars > 0) And (nNumOfVars <= m_intMaxCommonVarialbeCount) Then
-                    nError = m_objApi.GetFloat(4001, CShort(intFromIndex - 1), CShort(intToIndex - 1), 0, aryValues, _
+                    nError = m_objApi.GetFloat(COMMON_VARIABLE_VALUE_MAJOR_INDEX, CShort(intFromIndex - 1), CShort(intToIndex - 1), 0, aryValues, _
                                                m_nSubSystem)
                     CheckErrorCode(nError, sFxName)
                 Else
@@ -200,7 +200,7 @@ Public Class CVariables
 
                 sFxName = String.Format("{0}{1}", sFunctionName, sEntryParams)
 
-                nError = m_objApi.SetFloat(4001, CShort(intIndex - 1), 0, dblValue, m_nSubSystem)
+                nError = m_objApi.SetFloat(COMMON_VARIABLE_VALUE_MAJOR_INDEX, CShort(intIndex - 1), 0, dblValue, m_nSubSystem)
                 CheckErrorCode(nError, sFxName)
 
             Catch ex As Exception
@@ -240,7 +240,7 @@ Public Class CVariables
 
                 sFxName = String.Format("{0}{1}", sFunctionName, sEntryParams)
 
-                nError = m_objApi.AddFloat(4001, CShort(intIndex - 1), 0, dblValue, m_nSubSystem)
+                nError = m_objApi.AddFloat(COMMON_VARIABLE_VALUE_MAJOR_INDEX, CShort(intIndex - 1), 0, dblValue, m_nSubSystem)
                 CheckErrorCode(nError, sFxName)
 
             Catch ex As Exception
