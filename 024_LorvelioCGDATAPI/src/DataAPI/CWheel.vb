@@ -94,7 +94,7 @@ Namespace DataAPI
 
                     ' This is a single NC read with no index, so it returns one value for the
                     ' whole subsystem.
-                    nErrCode = m_objApi.GetSInt(2928, 0, 0, nRet, m_nSubSystem)
+                    nErrCode = m_objApi.GetSInt(WHEEL_MAX_WHEEL_DATA_MAJOR_INDEX, 0, 0, nRet, m_nSubSystem)
                     CheckErrorCode(nErrCode, strMessage)
                 Catch ex As Exception
                     bErrorOccur = True
@@ -139,7 +139,7 @@ Namespace DataAPI
 
                     ' The one-based wheel data number is passed as a zero-based index, so 1 reads
                     ' index 0.
-                    nErrCode = m_objApi.GetSInt(2927, intWheelDataNumber - 1, 0, nWheelType, m_nSubSystem)
+                    nErrCode = m_objApi.GetSInt(WHEEL_TYPE_MAJOR_INDEX, intWheelDataNumber - 1, 0, nWheelType, m_nSubSystem)
                     CheckErrorCode(nErrCode, strMessage)
 
                     ' The raw value is accepted only if it matches one of the three wheel types.
@@ -190,7 +190,7 @@ Namespace DataAPI
                     strMessage = String.Format("{0}{1}", strMethodName, strMeth)
 
                     ' This uses the same one-based to zero-based conversion as GetWheelType.
-                    nErrCode = m_objApi.GetInt(13054, intWheelDataNumber - 1, 0, nRet, m_nSubSystem)
+                    nErrCode = m_objApi.GetInt(WHEEL_SHAPE_MAJOR_INDEX, intWheelDataNumber - 1, 0, nRet, m_nSubSystem)
                     CheckErrorCode(nErrCode, strMessage)
                 Catch ex As Exception
                     bErrorOccur = True
@@ -232,100 +232,100 @@ Namespace DataAPI
                     Dim intValue As Integer = intWheelDataNumber - 1
 
                     'Offset X
-                    nRet.XOffset = GetWheelDataValue(13055, intValue, strMessage)
+                    nRet.XOffset = GetWheelDataValue(WHEEL_DATA_X_OFFSET_MAJOR_INDEX, intValue, strMessage)
 
                     'Offset Z
-                    nRet.ZOffset = GetWheelDataValue(13056, intValue, strMessage)
+                    nRet.ZOffset = GetWheelDataValue(WHEEL_DATA_Z_OFFSET_MAJOR_INDEX, intValue, strMessage)
 
                     'ID
-                    nRet.InsideDiameter = GetWheelDataValue(13058, intValue, strMessage)
+                    nRet.InsideDiameter = GetWheelDataValue(WHEEL_DATA_INSIDE_DIAMETER_MAJOR_INDEX, intValue, strMessage)
 
                     'Periphery length
-                    nRet.LengthPeriphery = GetWheelDataValue(13064, intValue, strMessage)
+                    nRet.LengthPeriphery = GetWheelDataValue(WHEEL_DATA_LENGTH_PERIPHERY_MAJOR_INDEX, intValue, strMessage)
 
                     'Side face length
-                    nRet.LengthSideFace = GetWheelDataValue(13063, intValue, strMessage)
+                    nRet.LengthSideFace = GetWheelDataValue(WHEEL_DATA_LENGTH_SIDE_FACE_MAJOR_INDEX, intValue, strMessage)
 
                     'Maximum wheel speed
-                    nRet.MaximumOperatingSpeed = GetWheelDataValue(13148, intValue, strMessage)
+                    nRet.MaximumOperatingSpeed = GetWheelDataValue(WHEEL_DATA_MAX_OPERATING_SPEED_MAJOR_INDEX, intValue, strMessage)
 
                     'OD
-                    nRet.OutSideDiameter = GetWheelDataValue(13057, intValue, strMessage)
+                    nRet.OutSideDiameter = GetWheelDataValue(WHEEL_DATA_OUTSIDE_DIAMETER_MAJOR_INDEX, intValue, strMessage)
 
                     'Wheel OD change 
-                    nRet.OutSideDiameterChange = GetWheelDataValue(13081, intValue, strMessage)
+                    nRet.OutSideDiameterChange = GetWheelDataValue(WHEEL_DATA_OUTSIDE_DIAMETER_CHANGE_MAJOR_INDEX, intValue, strMessage)
 
                     'Wheel OD forecast
-                    nRet.OutSideDiameterForeCast = GetWheelDataValue(13084, intValue, strMessage)
+                    nRet.OutSideDiameterForeCast = GetWheelDataValue(WHEEL_DATA_OUTSIDE_DIAMETER_FORECAST_MAJOR_INDEX, intValue, strMessage)
 
                     'Wheel OD initialization
-                    nRet.OutSideDiameterInitial = GetWheelDataValue(13076, intValue, strMessage)
+                    nRet.OutSideDiameterInitial = GetWheelDataValue(WHEEL_DATA_OUTSIDE_DIAMETER_INITIAL_MAJOR_INDEX, intValue, strMessage)
 
                     'Radius left
-                    nRet.RadiusLeft = GetWheelDataValue(13065, intValue, strMessage)
+                    nRet.RadiusLeft = GetWheelDataValue(WHEEL_DATA_RADIUS_LEFT_MAJOR_INDEX, intValue, strMessage)
 
                     'Radius right
-                    nRet.RadiusRight = GetWheelDataValue(13066, intValue, strMessage)
+                    nRet.RadiusRight = GetWheelDataValue(WHEEL_DATA_RADIUS_RIGHT_MAJOR_INDEX, intValue, strMessage)
 
                     'Left slope angle
-                    nRet.SlopeAngleLeft = GetWheelDataValue(13073, intValue, strMessage)
+                    nRet.SlopeAngleLeft = GetWheelDataValue(WHEEL_DATA_SLOPE_ANGLE_LEFT_MAJOR_INDEX, intValue, strMessage)
 
                     'Right slope angle
-                    nRet.SlopeAngleRight = GetWheelDataValue(13074, intValue, strMessage)
+                    nRet.SlopeAngleRight = GetWheelDataValue(WHEEL_DATA_SLOPE_ANGLE_RIGHT_MAJOR_INDEX, intValue, strMessage)
 
                     'Left taper angle
-                    nRet.TaperAngleLeft = GetWheelDataValue(13069, intValue, strMessage)
+                    nRet.TaperAngleLeft = GetWheelDataValue(WHEEL_DATA_TAPER_ANGLE_LEFT_MAJOR_INDEX, intValue, strMessage)
 
                     'Periphery taper angle
-                    nRet.TaperAnglePeriphery = GetWheelDataValue(13072, intValue, strMessage)
+                    nRet.TaperAnglePeriphery = GetWheelDataValue(WHEEL_DATA_TAPER_ANGLE_PERIPHERY_MAJOR_INDEX, intValue, strMessage)
 
                     'Right taper angle
-                    nRet.TaperAngleRight = GetWheelDataValue(13070, intValue, strMessage)
+                    nRet.TaperAngleRight = GetWheelDataValue(WHEEL_DATA_TAPER_ANGLE_RIGHT_MAJOR_INDEX, intValue, strMessage)
 
                     'Left taper length
-                    nRet.TaperLengthLeft = GetWheelDataValue(13067, intValue, strMessage)
+                    nRet.TaperLengthLeft = GetWheelDataValue(WHEEL_DATA_TAPER_LENGTH_LEFT_MAJOR_INDEX, intValue, strMessage)
 
                     'Right taper length
-                    nRet.TaperLengthRight = GetWheelDataValue(13068, intValue, strMessage)
+                    nRet.TaperLengthRight = GetWheelDataValue(WHEEL_DATA_TAPER_LENGTH_RIGHT_MAJOR_INDEX, intValue, strMessage)
 
                     'Tilt angle
-                    nRet.TiltAngle = GetWheelDataValue(13075, intValue, strMessage)
+                    nRet.TiltAngle = GetWheelDataValue(WHEEL_DATA_TILT_ANGLE_MAJOR_INDEX, intValue, strMessage)
 
                     'Left width
-                    nRet.WidthLeft = GetWheelDataValue(13059, intValue, strMessage)
+                    nRet.WidthLeft = GetWheelDataValue(WHEEL_DATA_WIDTH_LEFT_MAJOR_INDEX, intValue, strMessage)
 
                     'Wheel left change value 
-                    nRet.WidthLeftChange = GetWheelDataValue(13082, intValue, strMessage)
+                    nRet.WidthLeftChange = GetWheelDataValue(WHEEL_DATA_WIDTH_LEFT_CHANGE_MAJOR_INDEX, intValue, strMessage)
 
                     'Wheel left forecast value 
-                    nRet.WidthLeftForeCast = GetWheelDataValue(13085, intValue, strMessage)
+                    nRet.WidthLeftForeCast = GetWheelDataValue(WHEEL_DATA_WIDTH_LEFT_FORECAST_MAJOR_INDEX, intValue, strMessage)
 
                     'Wheel left initialization value 
-                    nRet.WidthLeftInitial = GetWheelDataValue(13077, intValue, strMessage)
+                    nRet.WidthLeftInitial = GetWheelDataValue(WHEEL_DATA_WIDTH_LEFT_INITIAL_MAJOR_INDEX, intValue, strMessage)
 
                     'Periphery width
-                    nRet.WidthPeriphery = GetWheelDataValue(13062, intValue, strMessage)
+                    nRet.WidthPeriphery = GetWheelDataValue(WHEEL_DATA_WIDTH_PERIPHERY_MAJOR_INDEX, intValue, strMessage)
 
                     'Periphery width initialization
-                    nRet.WidthPeripheryInitial = GetWheelDataValue(13080, intValue, strMessage)
+                    nRet.WidthPeripheryInitial = GetWheelDataValue(WHEEL_DATA_WIDTH_PERIPHERY_INITIAL_MAJOR_INDEX, intValue, strMessage)
 
                     'Right width
-                    nRet.WidthRight = GetWheelDataValue(13060, intValue, strMessage)
+                    nRet.WidthRight = GetWheelDataValue(WHEEL_DATA_WIDTH_RIGHT_MAJOR_INDEX, intValue, strMessage)
 
                     'Wheel right change value
-                    nRet.WidthRightChange = GetWheelDataValue(13083, intValue, strMessage)
+                    nRet.WidthRightChange = GetWheelDataValue(WHEEL_DATA_WIDTH_RIGHT_CHANGE_MAJOR_INDEX, intValue, strMessage)
 
                     'Wheel right forecast value 
-                    nRet.WidthRightForeCast = GetWheelDataValue(13086, intValue, strMessage)
+                    nRet.WidthRightForeCast = GetWheelDataValue(WHEEL_DATA_WIDTH_RIGHT_FORECAST_MAJOR_INDEX, intValue, strMessage)
 
                     'Wheel right initialization value 
-                    nRet.WidthRightInitial = GetWheelDataValue(13078, intValue, strMessage)
+                    nRet.WidthRightInitial = GetWheelDataValue(WHEEL_DATA_WIDTH_RIGHT_INITIAL_MAJOR_INDEX, intValue, strMessage)
 
                     'Side face width
-                    nRet.WidthSideFace = GetWheelDataValue(13061, intValue, strMessage)
+                    nRet.WidthSideFace = GetWheelDataValue(WHEEL_DATA_WIDTH_SIDE_FACE_MAJOR_INDEX, intValue, strMessage)
 
                     'Side face width initialization
-                    nRet.WidthSideFaceInitial = GetWheelDataValue(13079, intValue, strMessage)
+                    nRet.WidthSideFaceInitial = GetWheelDataValue(WHEEL_DATA_WIDTH_SIDE_FACE_INITIAL_MAJOR_INDEX, intValue, strMessage)
 
                 Catch ex As Exception
                     bErrorOccur = True
@@ -396,7 +396,7 @@ Namespace DataAPI
                     strMessage = String.Format("{0}{1}", strMethodName, strMeth)
 
                     ' The NC value is a Short and is widened to Integer on return.
-                    nErrCode = m_objApi.GetSInt(2942, 0, 0, nRet, m_nSubSystem)
+                    nErrCode = m_objApi.GetSInt(WHEEL_RATE_OVERRIDE_MAJOR_INDEX, 0, 0, nRet, m_nSubSystem)
                     CheckErrorCode(nErrCode, strMessage)
                 Catch ex As Exception
                     bErrorOccur = True
@@ -431,7 +431,7 @@ Namespace DataAPI
                     strMessage = String.Format("{0}{1}", strMethodName, strMeth)
 
                     ' The NC value is a signed byte and is widened to Integer on return.
-                    nErrCode = m_objApi.GetByte(1986, 0, 0, nRet, m_nSubSystem)
+                    nErrCode = m_objApi.GetByte(WHEEL_DATA_NUMBER_MAJOR_INDEX, 0, 0, nRet, m_nSubSystem)
                     CheckErrorCode(nErrCode, strMessage)
                 Catch ex As Exception
                     bErrorOccur = True
@@ -467,7 +467,7 @@ Namespace DataAPI
 
                     ' This is a single NC read with no index, so it returns one value for the
                     ' whole subsystem.
-                    nErrCode = m_objApi.GetSInt(2941, 0, 0, nRet, m_nSubSystem)
+                    nErrCode = m_objApi.GetSInt(WHEEL_COMMAND_SPINDLE_RATE_MAJOR_INDEX, 0, 0, nRet, m_nSubSystem)
                     CheckErrorCode(nErrCode, strMessage)
                 Catch ex As Exception
                     bErrorOccur = True
@@ -509,19 +509,19 @@ Namespace DataAPI
                         Case WheelLoadEnum.SpindleLoadMonitor
                             ' Every load type is read as a string with the same style argument,
                             ' 24. Only the data number changes between the cases.
-                            nLoadType = m_objApi.GetByString(13019, 0, 0, 24, strTemp, m_nSubSystem)
+                            nLoadType = m_objApi.GetByString(WHEEL_EFFECT_LOAD_MAJOR_INDEX, 0, 0, 24, strTemp, m_nSubSystem)
 
                         Case WheelLoadEnum.OscillationGrindingRate
-                            nLoadType = m_objApi.GetByString(13020, 0, 0, 24, strTemp, m_nSubSystem)
+                            nLoadType = m_objApi.GetByString(WHEEL_GAP_LOAD_MAJOR_INDEX, 0, 0, 24, strTemp, m_nSubSystem)
 
                         Case WheelLoadEnum.LoadToSpeedRate
-                            nLoadType = m_objApi.GetByString(13018, 0, 0, 24, strTemp, m_nSubSystem)
+                            nLoadType = m_objApi.GetByString(WHEEL_LOAD_MEASUREMENT_MAJOR_INDEX, 0, 0, 24, strTemp, m_nSubSystem)
 
                         Case WheelLoadEnum.TouchSpindleLoadMonitor
-                            nLoadType = m_objApi.GetByString(13021, 0, 0, 24, strTemp, m_nSubSystem)
+                            nLoadType = m_objApi.GetByString(WHEEL_OL_LOAD_MAJOR_INDEX, 0, 0, 24, strTemp, m_nSubSystem)
 
                         Case WheelLoadEnum.TouchOutputValueOfOscillationLoad
-                            nLoadType = m_objApi.GetByString(13022, 0, 0, 24, strTemp, m_nSubSystem)
+                            nLoadType = m_objApi.GetByString(WHEEL_PPC_LOAD_MAJOR_INDEX, 0, 0, 24, strTemp, m_nSubSystem)
 
                         ' An enum value outside the five handled cases is rejected before any NC
                         ' access.
@@ -571,7 +571,7 @@ Namespace DataAPI
                     strMessage = String.Format("{0}{1}", strMethodName, strMeth)
 
                     ' The NC value is a signed byte and is widened to Integer on return.
-                    nErrCode = m_objApi.GetByte(1987, 0, 0, nRet, m_nSubSystem)
+                    nErrCode = m_objApi.GetByte(WHEEL_REFERENCE_POSITION_MAJOR_INDEX, 0, 0, nRet, m_nSubSystem)
                     CheckErrorCode(nErrCode, strMessage)
 
                 Catch ex As Exception
@@ -607,7 +607,7 @@ Namespace DataAPI
                     strMessage = String.Format("{0}{1}", strMethodName, strMeth)
 
                     ' The NC value is a signed byte and is widened to Integer on return.
-                    nErrCode = m_objApi.GetByte(1988, 0, 0, nRet, m_nSubSystem)
+                    nErrCode = m_objApi.GetByte(WHEEL_DIAMOND_TOOL_NUMBER_MAJOR_INDEX, 0, 0, nRet, m_nSubSystem)
                     CheckErrorCode(nErrCode, strMessage)
 
                 Catch ex As Exception
@@ -643,7 +643,7 @@ Namespace DataAPI
                     strMessage = String.Format("{0}{1}", strMethodName, strMeth)
 
                     ' The NC value is a Short and is widened to Integer on return.
-                    nErrCode = m_objApi.GetSInt(2924, 0, 0, nRet, m_nSubSystem)
+                    nErrCode = m_objApi.GetSInt(WHEEL_ACTUAL_SPEED_RATE_MAJOR_INDEX, 0, 0, nRet, m_nSubSystem)
                     CheckErrorCode(nErrCode, strMessage)
 
                 Catch ex As Exception
@@ -679,7 +679,7 @@ Namespace DataAPI
                     strMessage = String.Format("{0}{1}", strMethodName, strMeth)
 
                     Dim nErrCode As Short
-                    nErrCode = m_objApi.GetInt(13025, 0, 0, nSpeed, m_nSubSystem)
+                    nErrCode = m_objApi.GetInt(WHEEL_CURRENT_SURFACE_SPEED_RATE_MAJOR_INDEX, 0, 0, nSpeed, m_nSubSystem)
                     CheckErrorCode(nErrCode, strMessage)
 
                     ' The value is converted with ConvertMetricToFeet before it is returned.
@@ -720,7 +720,7 @@ Namespace DataAPI
                     ' Data number 13144 is read here as a raw integer. SetWheelSurfaceSpeedSetup
                     ' and AddWheelSurfaceSpeedSetup write it the same way, without unit
                     ' conversion.
-                    nErrCode = m_objApi.GetInt(13144, 0, 0, nSpeed, m_nSubSystem)
+                    nErrCode = m_objApi.GetInt(WHEEL_SURFACE_SPEED_RATE_SETUP_MAJOR_INDEX, 0, 0, nSpeed, m_nSubSystem)
                     CheckErrorCode(nErrCode, strMessage)
 
                 Catch ex As Exception
@@ -799,7 +799,7 @@ Namespace DataAPI
 
                     ' Data number 1986 is shared with GetCurrentWheelDataNumber and
                     ' AddCurrentWheelDataNumber.
-                    nRet = m_objApi.SetByte(1986, 0, 0, [sByte], m_nSubSystem)
+                    nRet = m_objApi.SetByte(WHEEL_DATA_NUMBER_MAJOR_INDEX, 0, 0, [sByte], m_nSubSystem)
                     CheckErrorCode(nRet, strMessage)
                 Catch ex As Exception
                     bErrorOccur = True
@@ -839,7 +839,7 @@ Namespace DataAPI
 
                     ' AddByte targets the same data number 1986 that SetCurrentWheelDataNumber
                     ' writes.
-                    nRet = m_objApi.AddByte(1986, 0, 0, [sByte], m_nSubSystem)
+                    nRet = m_objApi.AddByte(WHEEL_DATA_NUMBER_MAJOR_INDEX, 0, 0, [sByte], m_nSubSystem)
                     CheckErrorCode(nRet, strMessage)
                 Catch ex As Exception
                     bErrorOccur = True
@@ -876,7 +876,7 @@ Namespace DataAPI
 
                     ' Data number 1987 is shared with GetWheelReferencePosition and
                     ' AddWheelReferencePosition.
-                    nRet = m_objApi.SetByte(1987, 0, 0, [sByte], m_nSubSystem)
+                    nRet = m_objApi.SetByte(WHEEL_REFERENCE_POSITION_MAJOR_INDEX, 0, 0, [sByte], m_nSubSystem)
                     CheckErrorCode(nRet, strMessage)
                 Catch ex As Exception
                     bErrorOccur = True
@@ -911,7 +911,7 @@ Namespace DataAPI
                     strMeth += String.Format("Subsystem {0}", [Enum].GetName(GetType(SubSystemEnum), m_intCurrentSubSystem))
                     strMessage = String.Format("{0}{1}", strMethodName, strMeth)
 
-                    nRet = m_objApi.AddByte(1987, 0, 0, [sByte], m_nSubSystem)
+                    nRet = m_objApi.AddByte(WHEEL_REFERENCE_POSITION_MAJOR_INDEX, 0, 0, [sByte], m_nSubSystem)
                     CheckErrorCode(nRet, strMessage)
                 Catch ex As Exception
                     bErrorOccur = True
@@ -948,7 +948,7 @@ Namespace DataAPI
 
                     ' Data number 1988 is shared with GetCurrentDiamondToolOffsetNumber and
                     ' AddCurrentDiamondToolOffsetNumber.
-                    nRet = m_objApi.SetByte(1988, 0, 0, [sByte], m_nSubSystem)
+                    nRet = m_objApi.SetByte(WHEEL_DIAMOND_TOOL_NUMBER_MAJOR_INDEX, 0, 0, [sByte], m_nSubSystem)
                     CheckErrorCode(nRet, strMessage)
                 Catch ex As Exception
                     bErrorOccur = True
@@ -983,7 +983,7 @@ Namespace DataAPI
                     strMeth += String.Format("Subsystem {0}", [Enum].GetName(GetType(SubSystemEnum), m_intCurrentSubSystem))
                     strMessage = String.Format("{0}{1}", strMethodName, strMeth)
 
-                    nRet = m_objApi.AddByte(1988, 0, 0, [sByte], m_nSubSystem)
+                    nRet = m_objApi.AddByte(WHEEL_DIAMOND_TOOL_NUMBER_MAJOR_INDEX, 0, 0, [sByte], m_nSubSystem)
                     CheckErrorCode(nRet, strMessage)
                 Catch ex As Exception
                     bErrorOccur = True
@@ -1018,7 +1018,7 @@ Namespace DataAPI
                     Dim nRet As Short
                     ' The value goes to data number 13144 unchanged. GetWheelSurfaceSpeedSetup
                     ' reads that number back without conversion.
-                    nRet = m_objApi.SetInt(13144, 0, 0, intValue, m_nSubSystem)
+                    nRet = m_objApi.SetInt(WHEEL_SURFACE_SPEED_RATE_SETUP_MAJOR_INDEX, 0, 0, intValue, m_nSubSystem)
                     CheckErrorCode(nRet, strMessage)
                 Catch ex As Exception
                     bErrorOccur = True
@@ -1050,7 +1050,7 @@ Namespace DataAPI
                     strMessage = String.Format("{0}{1}", strMethodName, strMeth)
 
                     Dim nRet As Short
-                    nRet = m_objApi.AddInt(13144, 0, 0, intValue, m_nSubSystem)
+                    nRet = m_objApi.AddInt(WHEEL_SURFACE_SPEED_RATE_SETUP_MAJOR_INDEX, 0, 0, intValue, m_nSubSystem)
                     CheckErrorCode(nRet, strMessage)
                 Catch ex As Exception
                     bErrorOccur = True
@@ -1092,141 +1092,141 @@ Namespace DataAPI
             Dim strTemp As String = ""
 
             Select Case intIndex
-                Case 13055
+                Case WHEEL_DATA_X_OFFSET_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13055, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13055))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_X_OFFSET_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_X_OFFSET_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13056
+                Case WHEEL_DATA_Z_OFFSET_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13056, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13056))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_Z_OFFSET_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_Z_OFFSET_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13057
+                Case WHEEL_DATA_OUTSIDE_DIAMETER_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13057, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13057))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_OUTSIDE_DIAMETER_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_OUTSIDE_DIAMETER_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13058
+                Case WHEEL_DATA_INSIDE_DIAMETER_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13058, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13058))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_INSIDE_DIAMETER_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_INSIDE_DIAMETER_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13059
+                Case WHEEL_DATA_WIDTH_LEFT_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13059, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13059))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_WIDTH_LEFT_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_WIDTH_LEFT_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13060
+                Case WHEEL_DATA_WIDTH_RIGHT_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13060, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13060))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_WIDTH_RIGHT_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_WIDTH_RIGHT_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13061
+                Case WHEEL_DATA_WIDTH_SIDE_FACE_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13061, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13061))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_WIDTH_SIDE_FACE_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_WIDTH_SIDE_FACE_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13062
+                Case WHEEL_DATA_WIDTH_PERIPHERY_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13062, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13062))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_WIDTH_PERIPHERY_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_WIDTH_PERIPHERY_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13063
+                Case WHEEL_DATA_LENGTH_SIDE_FACE_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13063, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13063))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_LENGTH_SIDE_FACE_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_LENGTH_SIDE_FACE_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13064
+                Case WHEEL_DATA_LENGTH_PERIPHERY_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13064, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13064))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_LENGTH_PERIPHERY_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_LENGTH_PERIPHERY_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13065
+                Case WHEEL_DATA_RADIUS_LEFT_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13065, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13065))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_RADIUS_LEFT_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_RADIUS_LEFT_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13066
+                Case WHEEL_DATA_RADIUS_RIGHT_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13066, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13066))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_RADIUS_RIGHT_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_RADIUS_RIGHT_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13067
+                Case WHEEL_DATA_TAPER_LENGTH_LEFT_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13067, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13067))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_TAPER_LENGTH_LEFT_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_TAPER_LENGTH_LEFT_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13068
+                Case WHEEL_DATA_TAPER_LENGTH_RIGHT_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13068, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13068))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_TAPER_LENGTH_RIGHT_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_TAPER_LENGTH_RIGHT_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13069
+                Case WHEEL_DATA_TAPER_ANGLE_LEFT_MAJOR_INDEX
 
                     ' The angle fields from 13069 to 13075 use style 34 instead of 3, so no unit
                     ' conversion is requested for them. They are parsed with GetDoubleDataValue_2
                     ' instead of GetDoubleDataValue.
-                    nRet = m_objApi.GetByString(13069, intDataNumber, 0, nStyleNoUnitConversion, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13069))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_TAPER_ANGLE_LEFT_MAJOR_INDEX, intDataNumber, 0, nStyleNoUnitConversion, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_TAPER_ANGLE_LEFT_MAJOR_INDEX))
                     dValue = GetDoubleDataValue_2(strTemp) 'it is quite important to retain string data until we convert it to double
 
-                Case 13070
+                Case WHEEL_DATA_TAPER_ANGLE_RIGHT_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13070, intDataNumber, 0, nStyleNoUnitConversion, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13070))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_TAPER_ANGLE_RIGHT_MAJOR_INDEX, intDataNumber, 0, nStyleNoUnitConversion, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_TAPER_ANGLE_RIGHT_MAJOR_INDEX))
                     dValue = GetDoubleDataValue_2(strTemp) 'it is quite important to retain string data until we convert it to double
 
-                Case 13071
+                Case WHEEL_DATA_TAPER_ANGLE_SIDE_FACE_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13071, intDataNumber, 0, nStyleNoUnitConversion, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13071))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_TAPER_ANGLE_SIDE_FACE_MAJOR_INDEX, intDataNumber, 0, nStyleNoUnitConversion, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_TAPER_ANGLE_SIDE_FACE_MAJOR_INDEX))
                     dValue = GetDoubleDataValue_2(strTemp) 'it is quite important to retain string data until we convert it to double
 
-                Case 13072
+                Case WHEEL_DATA_TAPER_ANGLE_PERIPHERY_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13072, intDataNumber, 0, nStyleNoUnitConversion, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13072))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_TAPER_ANGLE_PERIPHERY_MAJOR_INDEX, intDataNumber, 0, nStyleNoUnitConversion, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_TAPER_ANGLE_PERIPHERY_MAJOR_INDEX))
                     dValue = GetDoubleDataValue_2(strTemp) 'it is quite important to retain string data until we convert it to double
 
-                Case 13073
+                Case WHEEL_DATA_SLOPE_ANGLE_LEFT_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13073, intDataNumber, 0, nStyleNoUnitConversion, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13073))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_SLOPE_ANGLE_LEFT_MAJOR_INDEX, intDataNumber, 0, nStyleNoUnitConversion, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_SLOPE_ANGLE_LEFT_MAJOR_INDEX))
                     dValue = GetDoubleDataValue_2(strTemp) 'it is quite important to retain string data until we convert it to double
 
-                Case 13074
+                Case WHEEL_DATA_SLOPE_ANGLE_RIGHT_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13074, intDataNumber, 0, nStyleNoUnitConversion, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13074))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_SLOPE_ANGLE_RIGHT_MAJOR_INDEX, intDataNumber, 0, nStyleNoUnitConversion, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_SLOPE_ANGLE_RIGHT_MAJOR_INDEX))
                     dValue = GetDoubleDataValue_2(strTemp) 'it is quite important to retain string data until we convert it to double
 
-                Case 13075
+                Case WHEEL_DATA_TILT_ANGLE_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13075, intDataNumber, 0, nStyleNoUnitConversion, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13075))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_TILT_ANGLE_MAJOR_INDEX, intDataNumber, 0, nStyleNoUnitConversion, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_TILT_ANGLE_MAJOR_INDEX))
                     dValue = GetDoubleDataValue_2(strTemp) 'it is quite important to retain string data until we convert it to double
 
-                Case 13148
+                Case WHEEL_DATA_MAX_OPERATING_SPEED_MAJOR_INDEX
 
                     ' Only this field is read as an integer instead of a string. It is the only
                     ' field whose value is scaled by the data unit.
-                    nRet = m_objApi.GetInt(13148, intDataNumber, 0, nValue, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13148))
+                    nRet = m_objApi.GetInt(WHEEL_DATA_MAX_OPERATING_SPEED_MAJOR_INDEX, intDataNumber, 0, nValue, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_MAX_OPERATING_SPEED_MAJOR_INDEX))
                     ' The factor is applied only when the requested unit and the unit of the
                     ' numerical control differ. When both are metric or both are not, the integer
                     ' is passed through unchanged.
@@ -1248,70 +1248,70 @@ Namespace DataAPI
                         End If
                     End If
 
-                Case 13076
+                Case WHEEL_DATA_OUTSIDE_DIAMETER_INITIAL_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13076, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13076))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_OUTSIDE_DIAMETER_INITIAL_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_OUTSIDE_DIAMETER_INITIAL_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13077
+                Case WHEEL_DATA_WIDTH_LEFT_INITIAL_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13077, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13077))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_WIDTH_LEFT_INITIAL_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_WIDTH_LEFT_INITIAL_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13078
+                Case WHEEL_DATA_WIDTH_RIGHT_INITIAL_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13078, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13078))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_WIDTH_RIGHT_INITIAL_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_WIDTH_RIGHT_INITIAL_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13079
+                Case WHEEL_DATA_WIDTH_SIDE_FACE_INITIAL_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13079, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13079))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_WIDTH_SIDE_FACE_INITIAL_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_WIDTH_SIDE_FACE_INITIAL_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13080
+                Case WHEEL_DATA_WIDTH_PERIPHERY_INITIAL_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13080, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13080))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_WIDTH_PERIPHERY_INITIAL_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_WIDTH_PERIPHERY_INITIAL_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13081
+                Case WHEEL_DATA_OUTSIDE_DIAMETER_CHANGE_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13081, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13081))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_OUTSIDE_DIAMETER_CHANGE_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_OUTSIDE_DIAMETER_CHANGE_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13082
+                Case WHEEL_DATA_WIDTH_LEFT_CHANGE_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13082, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13082))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_WIDTH_LEFT_CHANGE_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_WIDTH_LEFT_CHANGE_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13083
+                Case WHEEL_DATA_WIDTH_RIGHT_CHANGE_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13083, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13083))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_WIDTH_RIGHT_CHANGE_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_WIDTH_RIGHT_CHANGE_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13084
+                Case WHEEL_DATA_OUTSIDE_DIAMETER_FORECAST_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13084, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13084))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_OUTSIDE_DIAMETER_FORECAST_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_OUTSIDE_DIAMETER_FORECAST_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13085
+                Case WHEEL_DATA_WIDTH_LEFT_FORECAST_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13085, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13085))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_WIDTH_LEFT_FORECAST_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_WIDTH_LEFT_FORECAST_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
-                Case 13086
+                Case WHEEL_DATA_WIDTH_RIGHT_FORECAST_MAJOR_INDEX
 
-                    nRet = m_objApi.GetByString(13086, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
-                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, 13086))
+                    nRet = m_objApi.GetByString(WHEEL_DATA_WIDTH_RIGHT_FORECAST_MAJOR_INDEX, intDataNumber, 0, nStyle, strTemp, m_nSubSystem)
+                    CheckErrorCode(nRet, String.Format("{0} : {1}", strMessage, WHEEL_DATA_WIDTH_RIGHT_FORECAST_MAJOR_INDEX))
                     dValue = GetDoubleDataValue(strTemp, 0)
 
                 ' An unknown field number fails here instead of returning zero.
