@@ -112,7 +112,7 @@ Namespace DataAPI.MacMan
                     strLogInfo = strMethodName & strInput
                     ' Item 2094 holds both counts: the third argument 0 selects the maximum and 1
                     ' selects the current count. No Update call is made before this read.
-                    retError = m_objApi.GetSInt(2094, 0, 0, intReturn, m_nSubSystem)
+                    retError = m_objApi.GetSInt(MACMAN_ALARM_HISTORY_MAX_RECORD_MAJOR_INDEX, 0, 0, intReturn, m_nSubSystem)
                     CheckErrorCode(retError, strLogInfo)
                 Catch ex As System.Exception
                     bException = True
@@ -150,7 +150,7 @@ Namespace DataAPI.MacMan
                     CheckErrorCode(retError, strLogInfo)
                     ' Same item as GetMaxCount with the third argument 1, read after Update(16) so
                     ' the count is refreshed first.
-                    retError = m_objApi.GetSInt(2094, 0, 1, intReturn, m_nSubSystem)
+                    retError = m_objApi.GetSInt(MACMAN_ALARM_HISTORY_MAX_RECORD_MAJOR_INDEX, 0, 1, intReturn, m_nSubSystem)
                     CheckErrorCode(retError, strLogInfo)
                 Catch ex As System.Exception
                     bException = True
@@ -224,24 +224,24 @@ Namespace DataAPI.MacMan
                         ' Converts the 1-based index to the API's 0-based index, e.g. from 3 to 5
                         ' reads API records 2, 3 and 4. strReturn is reused and overwritten by
                         ' each read.
-                        retError = m_objApi.GetByString(5063, i - 1, 0, 0, strReturn, m_nSubSystem)
+                        retError = m_objApi.GetByString(MACMAN_ALARM_HISTORY_DATE_MAJOR_INDEX, i - 1, 0, 0, strReturn, m_nSubSystem)
                         CheckErrorCode(retError, strLogInfo)
                         mAlarmItem.[Date] = strReturn
-                        retError = m_objApi.GetByString(5064, i - 1, 0, 0, strReturn, m_nSubSystem)
+                        retError = m_objApi.GetByString(MACMAN_ALARM_HISTORY_TIME_MAJOR_INDEX, i - 1, 0, 0, strReturn, m_nSubSystem)
                         CheckErrorCode(retError, strLogInfo)
                         mAlarmItem.Time = strReturn
-                        retError = m_objApi.GetByString(5011, i - 1, 0, 0, strReturn, m_nSubSystem)
+                        retError = m_objApi.GetByString(MACMAN_ALARM_HISTORY_NUMBER_MAJOR_INDEX, i - 1, 0, 0, strReturn, m_nSubSystem)
                         CheckErrorCode(retError, strLogInfo)
                         mAlarmItem.Number = strReturn
                         ' Object is the only field read as an integer; the others are read as
                         ' strings.
-                        retError = m_objApi.GetInt(3077, i - 1, 0, intUseOpeNumber, m_nSubSystem)
+                        retError = m_objApi.GetInt(MACMAN_ALARM_HISTORY_OBJECT_MAJOR_INDEX, i - 1, 0, intUseOpeNumber, m_nSubSystem)
                         CheckErrorCode(retError, strLogInfo)
                         mAlarmItem.Object = intUseOpeNumber
-                        retError = m_objApi.GetByString(5012, i - 1, 0, 0, strReturn, m_nSubSystem)
+                        retError = m_objApi.GetByString(MACMAN_ALARM_HISTORY_CODE_MAJOR_INDEX, i - 1, 0, 0, strReturn, m_nSubSystem)
                         CheckErrorCode(retError, strLogInfo)
                         mAlarmItem.Code = strReturn
-                        retError = m_objApi.GetByString(5013, i - 1, 0, 0, strReturn, m_nSubSystem)
+                        retError = m_objApi.GetByString(MACMAN_ALARM_HISTORY_MESSAGE_MAJOR_INDEX, i - 1, 0, 0, strReturn, m_nSubSystem)
                         CheckErrorCode(retError, strLogInfo)
                         mAlarmItem.Message = strReturn
                         ' If a read fails partway through, the record being built is not added.
@@ -254,9 +254,9 @@ Namespace DataAPI.MacMan
                     bException = True
                     AllExceptionHandler(strMethodName, strInput, ex)
                 Finally
-                    ' Per-record detail is written only at logging level 3 or higher. Below that,
-                    ' GetAlarms writes no log entry.
-                    If GetLoggingLevel() >= 3 Then
+                    ' Per-record detail is written only at logging level logGet or higher. Below
+                    ' that, GetAlarms writes no log entry.
+                    If GetLoggingLevel() >= LoggingLevelEnum.logGet Then
                         If mAlarmListReturn IsNot Nothing AndAlso mAlarmListReturn.Count > 0 Then
                             Dim sbReturn As New StringBuilder
                             Dim intCounter As Integer = 0
@@ -323,22 +323,22 @@ Namespace DataAPI.MacMan
 
                     ' Same 1-based to 0-based conversion and the same read order as GetAlarms.
                     ' This method applies no index range check of its own.
-                    retError = m_objApi.GetByString(5063, intAlarmIndex - 1, 0, 0, strReturn, m_nSubSystem)
+                    retError = m_objApi.GetByString(MACMAN_ALARM_HISTORY_DATE_MAJOR_INDEX, intAlarmIndex - 1, 0, 0, strReturn, m_nSubSystem)
                     CheckErrorCode(retError, strLogInfo)
                     mAlarmReturn.[Date] = strReturn
-                    retError = m_objApi.GetByString(5064, intAlarmIndex - 1, 0, 0, strReturn, m_nSubSystem)
+                    retError = m_objApi.GetByString(MACMAN_ALARM_HISTORY_TIME_MAJOR_INDEX, intAlarmIndex - 1, 0, 0, strReturn, m_nSubSystem)
                     CheckErrorCode(retError, strLogInfo)
                     mAlarmReturn.Time = strReturn
-                    retError = m_objApi.GetByString(5011, intAlarmIndex - 1, 0, 0, strReturn, m_nSubSystem)
+                    retError = m_objApi.GetByString(MACMAN_ALARM_HISTORY_NUMBER_MAJOR_INDEX, intAlarmIndex - 1, 0, 0, strReturn, m_nSubSystem)
                     CheckErrorCode(retError, strLogInfo)
                     mAlarmReturn.Number = strReturn
-                    retError = m_objApi.GetInt(3077, intAlarmIndex - 1, 0, intUseOpeNumber, m_nSubSystem)
+                    retError = m_objApi.GetInt(MACMAN_ALARM_HISTORY_OBJECT_MAJOR_INDEX, intAlarmIndex - 1, 0, intUseOpeNumber, m_nSubSystem)
                     CheckErrorCode(retError, strLogInfo)
                     mAlarmReturn.Object = intUseOpeNumber
-                    retError = m_objApi.GetByString(5012, intAlarmIndex - 1, 0, 0, strReturn, m_nSubSystem)
+                    retError = m_objApi.GetByString(MACMAN_ALARM_HISTORY_CODE_MAJOR_INDEX, intAlarmIndex - 1, 0, 0, strReturn, m_nSubSystem)
                     CheckErrorCode(retError, strLogInfo)
                     mAlarmReturn.Code = strReturn
-                    retError = m_objApi.GetByString(5013, intAlarmIndex - 1, 0, 0, strReturn, m_nSubSystem)
+                    retError = m_objApi.GetByString(MACMAN_ALARM_HISTORY_MESSAGE_MAJOR_INDEX, intAlarmIndex - 1, 0, 0, strReturn, m_nSubSystem)
                     CheckErrorCode(retError, strLogInfo)
                     mAlarmReturn.Message = strReturn
 
