@@ -167,13 +167,13 @@ Public Class CMachiningReport
                     Case ReportPeriodEnum.enPeriodThisReadOnly
                         ' GetMaxCount and GetCount read the same three addresses, 2097 to 2099.
                         ' Only the third argument differs: 0 here and 1 in GetCount.
-                        shtErrorCode = m_objApi.GetSInt(CShort(2097), CType(0, Short), CType(0, Short), shtReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetSInt(CShort(MACMAN_MACHINING_REPORT_TODAY_MAX_MACHINING_REPORT_DATA_MAJOR_INDEX), CType(0, Short), CType(0, Short), shtReturn, m_nSubSystem)
 
                     Case ReportPeriodEnum.enPeriodTenPartsReadOnly
-                        shtErrorCode = m_objApi.GetSInt(CShort(2098), CType(0, Short), CType(0, Short), shtReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetSInt(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_MAX_MACHINING_REPORT_DATA_MAJOR_INDEX), CType(0, Short), CType(0, Short), shtReturn, m_nSubSystem)
 
                     Case ReportPeriodEnum.enPeriodThisAndPreviousReadOnly
-                        shtErrorCode = m_objApi.GetSInt(CShort(2099), CType(0, Short), CType(0, Short), shtReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetSInt(CShort(MACMAN_MACHINING_REPORT_PERIOD_MAX_MACHINING_REPORT_DATA_MAJOR_INDEX), CType(0, Short), CType(0, Short), shtReturn, m_nSubSystem)
 
                     Case Else
                         strMessage3 = String.Format("Invalid report period: {0}", intReportPeriod)
@@ -233,13 +233,13 @@ Public Class CMachiningReport
 
                 Select Case intReportPeriod
                     Case ReportPeriodEnum.enPeriodThisReadOnly
-                        shtErrorCode = m_objApi.GetSInt(CShort(2097), CType(0, Short), CType(1, Short), shtReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetSInt(CShort(MACMAN_MACHINING_REPORT_TODAY_MAX_MACHINING_REPORT_DATA_MAJOR_INDEX), CType(0, Short), CType(1, Short), shtReturn, m_nSubSystem)
 
                     Case ReportPeriodEnum.enPeriodTenPartsReadOnly
-                        shtErrorCode = m_objApi.GetSInt(CShort(2098), CType(0, Short), CType(1, Short), shtReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetSInt(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_MAX_MACHINING_REPORT_DATA_MAJOR_INDEX), CType(0, Short), CType(1, Short), shtReturn, m_nSubSystem)
 
                     Case ReportPeriodEnum.enPeriodThisAndPreviousReadOnly
-                        shtErrorCode = m_objApi.GetSInt(CShort(2099), CType(0, Short), CType(1, Short), shtReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetSInt(CShort(MACMAN_MACHINING_REPORT_PERIOD_MAX_MACHINING_REPORT_DATA_MAJOR_INDEX), CType(0, Short), CType(1, Short), shtReturn, m_nSubSystem)
 
                     Case Else
                         strMessage3 = String.Format("Invalid report period: {0}", intReportPeriod)
@@ -310,7 +310,7 @@ Public Class CMachiningReport
 
                         ' CType to Short throws OverflowException when intIndex - 1 is outside
                         ' -32768 to 32767. That lands in the Catch block before any read.
-                        shtErrorCode = m_objApi.GetSInt(CShort(2042), CType(intIndex - 1, Short), CType(0, Short), shtReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetSInt(CShort(MACMAN_MACHINING_REPORT_TODAY_NUMBER_OF_WORK_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), shtReturn, m_nSubSystem)
                         ' shtErrorCode is reused by every read, so each code has to be checked
                         ' before the next call overwrites it.
                         CheckErrorCode(shtErrorCode, strMessage2)
@@ -318,36 +318,36 @@ Public Class CMachiningReport
 
                         ' The 32-bit time values are widened to Long for RunningTime and
                         ' CuttingTime.
-                        shtErrorCode = m_objApi.GetInt(CShort(3042), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_TODAY_RUNNING_TIME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
                         enReturn.RunningTime = ConvertInt32ToInt64(intReturn)
 
                         ' Address 3043 feeds OperatingTime and 3044 feeds CuttingTime. The read
                         ' order differs from the property order in CMachining.
-                        shtErrorCode = m_objApi.GetInt(CShort(3043), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_TODAY_OPERATING_TIME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
                         enReturn.OperatingTime = ConvertInt32ToInt64(intReturn)
 
-                        shtErrorCode = m_objApi.GetInt(CShort(3044), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_TODAY_CUTTING_TIME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
                         enReturn.CuttingTime = ConvertInt32ToInt64(intReturn)
 
                         ' strReturn is one buffer shared by all string reads. Each value is stored
                         ' in the record before the next read replaces it.
-                        shtErrorCode = m_objApi.GetByString(CShort(5001), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_TODAY_MAIN_PROGRAM_FILE_NAME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
 						enReturn.MainProgramFileName = strReturn
 						
-                        shtErrorCode = m_objApi.GetByString(CShort(5002), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_TODAY_MAIN_PROGRAM_NAME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
 						enReturn.MainProgramName = strReturn
 
 
-						shtErrorCode = m_objApi.GetByString(CShort(5057), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+						shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_TODAY_START_DATE_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
 						CheckErrorCode(shtErrorCode, strMessage2)
 						enReturn.StartDate = strReturn
 
-						shtErrorCode = m_objApi.GetByString(CShort(5058), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+						shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_TODAY_START_TIME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
 						CheckErrorCode(shtErrorCode, strMessage2)
 						enReturn.StartTime = strReturn
 
@@ -355,35 +355,35 @@ Public Class CMachiningReport
 					' 3056, 5003, 5004, 5059 and 5060.
 					Case ReportPeriodEnum.enPeriodTenPartsReadOnly
 
-                        shtErrorCode = m_objApi.GetSInt(CShort(2048), CType(intIndex - 1, Short), CType(0, Short), shtReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetSInt(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_NUMBER_OF_WORK_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), shtReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
                         enReturn.NumberOfWork = ConvertInt16ToInt32(shtReturn)
 
-                        shtErrorCode = m_objApi.GetInt(CShort(3054), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_RUNNING_TIME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
                         enReturn.RunningTime = ConvertInt32ToInt64(intReturn)
 
-                        shtErrorCode = m_objApi.GetInt(CShort(3055), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_OPERATING_TIME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
                         enReturn.OperatingTime = ConvertInt32ToInt64(intReturn)
 
-                        shtErrorCode = m_objApi.GetInt(CShort(3056), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_CUTTING_TIME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
                         enReturn.CuttingTime = ConvertInt32ToInt64(intReturn)
 
-						shtErrorCode = m_objApi.GetByString(CShort(5003), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+						shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_MAIN_PROGRAM_FILE_NAME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
                         enReturn.MainProgramFileName = strReturn
 
-						shtErrorCode = m_objApi.GetByString(CShort(5004), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+						shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_MAIN_PROGRAM_NAME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
                         enReturn.MainProgramName = strReturn
 
-						shtErrorCode = m_objApi.GetByString(CShort(5059), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+						shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_START_DATE_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
 						CheckErrorCode(shtErrorCode, strMessage2)
 						enReturn.StartDate = strReturn
 
-						shtErrorCode = m_objApi.GetByString(CShort(5060), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+						shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_START_TIME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
 						CheckErrorCode(shtErrorCode, strMessage2)
 						enReturn.StartTime = strReturn
 
@@ -391,35 +391,35 @@ Public Class CMachiningReport
 					' 5006, 5061 and 5062.
 					Case ReportPeriodEnum.enPeriodThisAndPreviousReadOnly
 
-                        shtErrorCode = m_objApi.GetSInt(CShort(2054), CType(intIndex - 1, Short), CType(0, Short), shtReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetSInt(CShort(MACMAN_MACHINING_REPORT_PERIOD_NUMBER_OF_WORK_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), shtReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
                         enReturn.NumberOfWork = ConvertInt16ToInt32(shtReturn)
 
-                        shtErrorCode = m_objApi.GetInt(CShort(3066), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_PERIOD_RUNNING_TIME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
                         enReturn.RunningTime = ConvertInt32ToInt64(intReturn)
 
-                        shtErrorCode = m_objApi.GetInt(CShort(3067), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_PERIOD_OPERATING_TIME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
                         enReturn.OperatingTime = ConvertInt32ToInt64(intReturn)
 
-                        shtErrorCode = m_objApi.GetInt(CShort(3068), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_PERIOD_CUTTING_TIME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
                         enReturn.CuttingTime = ConvertInt32ToInt64(intReturn)
 
-                        shtErrorCode = m_objApi.GetByString(CShort(5005), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_PERIOD_MAIN_PROGRAM_FILE_NAME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
                         enReturn.MainProgramFileName = strReturn
 
-                        shtErrorCode = m_objApi.GetByString(CShort(5006), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+                        shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_PERIOD_MAIN_PROGRAM_NAME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
                         CheckErrorCode(shtErrorCode, strMessage2)
                         enReturn.MainProgramName = strReturn
 
-						shtErrorCode = m_objApi.GetByString(CShort(5061), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+						shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_PERIOD_START_DATE_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
 						CheckErrorCode(shtErrorCode, strMessage2)
 						enReturn.StartDate = strReturn
 
-						shtErrorCode = m_objApi.GetByString(CShort(5062), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+						shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_PERIOD_START_TIME_MAJOR_INDEX), CType(intIndex - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
 						CheckErrorCode(shtErrorCode, strMessage2)
 						enReturn.StartTime = strReturn
 
@@ -524,103 +524,103 @@ Public Class CMachiningReport
 
                             ' i - 1 turns the 1-based index into the controller's 0-based entry;
                             ' for i = 3, entry 2 is read.
-                            shtErrorCode = m_objApi.GetSInt(CShort(2042), CType(i - 1, Short), CType(0, Short), shtReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetSInt(CShort(MACMAN_MACHINING_REPORT_TODAY_NUMBER_OF_WORK_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), shtReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.NumberOfWork = ConvertInt16ToInt32(shtReturn)
 
-                            shtErrorCode = m_objApi.GetInt(CShort(3042), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_TODAY_RUNNING_TIME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.RunningTime = ConvertInt32ToInt64(intReturn)
 
-                            shtErrorCode = m_objApi.GetInt(CShort(3043), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_TODAY_OPERATING_TIME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.OperatingTime = ConvertInt32ToInt64(intReturn)
 
-                            shtErrorCode = m_objApi.GetInt(CShort(3044), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_TODAY_CUTTING_TIME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.CuttingTime = ConvertInt32ToInt64(intReturn)
 
-                            shtErrorCode = m_objApi.GetByString(CShort(5001), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_TODAY_MAIN_PROGRAM_FILE_NAME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.MainProgramFileName = strReturn
 
-                            shtErrorCode = m_objApi.GetByString(CShort(5002), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_TODAY_MAIN_PROGRAM_NAME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.MainProgramName = strReturn
 
-							shtErrorCode = m_objApi.GetByString(CShort(5057), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+							shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_TODAY_START_DATE_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
 							CheckErrorCode(shtErrorCode, strMessage2)
 							enReturn.StartDate = strReturn
 
-							shtErrorCode = m_objApi.GetByString(CShort(5058), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+							shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_TODAY_START_TIME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
 							CheckErrorCode(shtErrorCode, strMessage2)
 							enReturn.StartTime = strReturn
 
 						Case ReportPeriodEnum.enPeriodTenPartsReadOnly
 
-                            shtErrorCode = m_objApi.GetSInt(CShort(2048), CType(i - 1, Short), CType(0, Short), shtReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetSInt(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_NUMBER_OF_WORK_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), shtReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.NumberOfWork = ConvertInt16ToInt32(shtReturn)
 
-                            shtErrorCode = m_objApi.GetInt(CShort(3054), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_RUNNING_TIME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.RunningTime = ConvertInt32ToInt64(intReturn)
 
-                            shtErrorCode = m_objApi.GetInt(CShort(3055), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_OPERATING_TIME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.OperatingTime = ConvertInt32ToInt64(intReturn)
 
-                            shtErrorCode = m_objApi.GetInt(CShort(3056), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_CUTTING_TIME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.CuttingTime = ConvertInt32ToInt64(intReturn)
 
-                            shtErrorCode = m_objApi.GetByString(CShort(5003), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_MAIN_PROGRAM_FILE_NAME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.MainProgramFileName = strReturn
 
-                            shtErrorCode = m_objApi.GetByString(CShort(5004), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_MAIN_PROGRAM_NAME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.MainProgramName = strReturn
 
-							shtErrorCode = m_objApi.GetByString(CShort(5059), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+							shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_START_DATE_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
 							CheckErrorCode(shtErrorCode, strMessage2)
 							enReturn.StartDate = strReturn
 
-							shtErrorCode = m_objApi.GetByString(CShort(5060), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+							shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_PREVIOUS_START_TIME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
 							CheckErrorCode(shtErrorCode, strMessage2)
 							enReturn.StartTime = strReturn
 
 						Case ReportPeriodEnum.enPeriodThisAndPreviousReadOnly
 
-                            shtErrorCode = m_objApi.GetSInt(CShort(2054), CType(i - 1, Short), CType(0, Short), shtReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetSInt(CShort(MACMAN_MACHINING_REPORT_PERIOD_NUMBER_OF_WORK_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), shtReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.NumberOfWork = ConvertInt16ToInt32(shtReturn)
 
-                            shtErrorCode = m_objApi.GetInt(CShort(3066), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_PERIOD_RUNNING_TIME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.RunningTime = ConvertInt32ToInt64(intReturn)
 
-                            shtErrorCode = m_objApi.GetInt(CShort(3067), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_PERIOD_OPERATING_TIME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.OperatingTime = ConvertInt32ToInt64(intReturn)
 
-                            shtErrorCode = m_objApi.GetInt(CShort(3068), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetInt(CShort(MACMAN_MACHINING_REPORT_PERIOD_CUTTING_TIME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), intReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.CuttingTime = ConvertInt32ToInt64(intReturn)
 
-                            shtErrorCode = m_objApi.GetByString(CShort(5005), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_PERIOD_MAIN_PROGRAM_FILE_NAME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.MainProgramFileName = strReturn
 
-                            shtErrorCode = m_objApi.GetByString(CShort(5006), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+                            shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_PERIOD_MAIN_PROGRAM_NAME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
                             CheckErrorCode(shtErrorCode, strMessage2)
                             enReturn.MainProgramName = strReturn
 
-							shtErrorCode = m_objApi.GetByString(CShort(5061), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+							shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_PERIOD_START_DATE_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
 							CheckErrorCode(shtErrorCode, strMessage2)
 							enReturn.StartDate = strReturn
 
-							shtErrorCode = m_objApi.GetByString(CShort(5062), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
+							shtErrorCode = m_objApi.GetByString(CShort(MACMAN_MACHINING_REPORT_PERIOD_START_TIME_MAJOR_INDEX), CType(i - 1, Short), CType(0, Short), CType(0, Short), strReturn, m_nSubSystem)
 							CheckErrorCode(shtErrorCode, strMessage2)
 							enReturn.StartTime = strReturn
 
