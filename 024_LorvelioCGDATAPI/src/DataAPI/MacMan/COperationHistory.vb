@@ -74,7 +74,7 @@ Public Class COperationHistory
                 strErrorMessage = strFunctionName & strFunctionParams
 
                 ' Get maxcount
-                cRet = m_objApi.GetSInt(2095, 0, 0, intOut, m_nSubSystem)
+                cRet = m_objApi.GetSInt(MACMAN_OPERATION_HISTORY_MAX_RECORD_MAJOR_INDEX, 0, 0, intOut, m_nSubSystem)
                 ' Unlike GetCount, this read does not call Update(16) first.
                 CheckErrorCode(cRet, strErrorMessage)
 
@@ -135,7 +135,7 @@ Public Class COperationHistory
                 CheckErrorCode(cRet, strErrorMessage)
 
                 ' Get current count
-                cRet = m_objApi.GetSInt(2095, 1, 0, intOut, m_nSubSystem)
+                cRet = m_objApi.GetSInt(MACMAN_OPERATION_HISTORY_MAX_RECORD_MAJOR_INDEX, 1, 0, intOut, m_nSubSystem)
                 ' Reads the same item as GetMaxCount, with 1 instead of 0 as the second argument.
                 CheckErrorCode(cRet, strErrorMessage)
 
@@ -205,17 +205,17 @@ Public Class COperationHistory
                 CheckErrorCode(cRet, strErrorMessage)
 
                 ' Get operation date
-                cRet = m_objApi.GetByString(5065, CShort(intIndex - 1), 0, 0, strOut, m_nSubSystem)
+                cRet = m_objApi.GetByString(MACMAN_OPERATION_HISTORY_DATE_MAJOR_INDEX, CShort(intIndex - 1), 0, 0, strOut, m_nSubSystem)
                 CheckErrorCode(cRet, strErrorMessage)
                 objRet.Date = strOut
 
                 ' Get operation time
-                cRet = m_objApi.GetByString(5066, CShort(intIndex - 1), 0, 0, strOut, m_nSubSystem)
+                cRet = m_objApi.GetByString(MACMAN_OPERATION_HISTORY_TIME_MAJOR_INDEX, CShort(intIndex - 1), 0, 0, strOut, m_nSubSystem)
                 CheckErrorCode(cRet, strErrorMessage)
                 objRet.Time = strOut
 
                 ' Get operation message
-                cRet = m_objApi.GetByString(5067, CShort(intIndex - 1), 0, 0, strOut, m_nSubSystem)
+                cRet = m_objApi.GetByString(MACMAN_OPERATION_HISTORY_DATA_MAJOR_INDEX, CShort(intIndex - 1), 0, 0, strOut, m_nSubSystem)
                 CheckErrorCode(cRet, strErrorMessage)
                 objRet.Data = strOut
 
@@ -317,17 +317,17 @@ Public Class COperationHistory
                     objRet = New COperation
 
                     ' Get operation date
-                    cRet = m_objApi.GetByString(5065, CShort(idx - 1), 0, 0, strOut, m_nSubSystem)
+                    cRet = m_objApi.GetByString(MACMAN_OPERATION_HISTORY_DATE_MAJOR_INDEX, CShort(idx - 1), 0, 0, strOut, m_nSubSystem)
                     CheckErrorCode(cRet, strErrorMessage)
                     objRet.Date = strOut
 
                     ' Get operation time
-                    cRet = m_objApi.GetByString(5066, CShort(idx - 1), 0, 0, strOut, m_nSubSystem)
+                    cRet = m_objApi.GetByString(MACMAN_OPERATION_HISTORY_TIME_MAJOR_INDEX, CShort(idx - 1), 0, 0, strOut, m_nSubSystem)
                     CheckErrorCode(cRet, strErrorMessage)
                     objRet.Time = strOut
 
                     ' Get operation message
-                    cRet = m_objApi.GetByString(5067, CShort(idx - 1), 0, 0, strOut, m_nSubSystem)
+                    cRet = m_objApi.GetByString(MACMAN_OPERATION_HISTORY_DATA_MAJOR_INDEX, CShort(idx - 1), 0, 0, strOut, m_nSubSystem)
                     CheckErrorCode(cRet, strErrorMessage)
                     objRet.Data = strOut
 
