@@ -168,7 +168,7 @@ Namespace DataAPI
                     CheckErrorCode(nRet, strError)
 
                     'Convert and round value to 3 decimals
-                    dblValue = Math.Round(CDbl(GetDoubleDataValue(strReturn, 0)), 3)
+                    dblValue = Math.Round(GetDoubleDataValue(strReturn, 0), 3)
 
                 Catch ex As Exception
                     'Flag for exception thrown
@@ -233,7 +233,7 @@ Namespace DataAPI
                     CheckErrorCode(nRet, strError)
 
                     'Convert value
-                    dblValue = CDbl(GetDoubleDataValue(strReturn, 0))
+                    dblValue = GetDoubleDataValue(strReturn, 0)
 
                 Catch ex As Exception
                     'Flag for exception thrown
@@ -298,7 +298,7 @@ Namespace DataAPI
                     CheckErrorCode(nRet, strError)
 
                     'Convert and round value to 3 decimals
-                    dblValue = Math.Round(CDbl(GetDoubleDataValue(strReturn, 0)), 3)
+                    dblValue = Math.Round(GetDoubleDataValue(strReturn, 0), 3)
 
                 Catch ex As Exception
                     'Flag for exception thrown
@@ -497,7 +497,7 @@ Namespace DataAPI
                     CheckErrorCode(nRet, strError)
 
                     'Convert return value
-                    dblValue = CDbl(GetDoubleDataValue(strReturn, 0))
+                    dblValue = GetDoubleDataValue(strReturn, 0)
 
                 Catch ex As Exception
                     'Flag for exception thrown
@@ -566,7 +566,7 @@ Namespace DataAPI
                     CheckErrorCode(nRet, strError)
 
                     'Convert return value
-                    dblValue = CDbl(GetDoubleDataValue(strReturn, 0))
+                    dblValue = GetDoubleDataValue(strReturn, 0)
 
                 Catch ex As Exception
                     'Flag for exception thrown
@@ -706,7 +706,7 @@ Namespace DataAPI
                     CheckErrorCode(nRet, strError)
 
                     'Convert return value
-                    dblValue = CDbl(GetDoubleDataValue(strReturn, 0))
+                    dblValue = GetDoubleDataValue(strReturn, 0)
 
                 Catch ex As Exception
                     'Flag for exception thrown

@@ -1072,7 +1072,7 @@ Namespace DataAPI
                 End If
 
                 ' Get from NC
-                dblValue = CDbl(dblValue / 3.28083989)
+                dblValue = dblValue / 3.28083989
             End If
             Return dblValue
         End Function
@@ -1100,7 +1100,7 @@ Namespace DataAPI
                     Return dblValue
                 End If
                 ' Set from GUI
-                dblValue = CDbl(dblValue / 3.28083989)
+                dblValue = dblValue / 3.28083989
             End If
             Return dblValue
         End Function
@@ -1121,7 +1121,7 @@ Namespace DataAPI
                     Return dblValue
                 End If
                 ' Get from GUI
-                dblValue = CDbl(dblValue / 3.28083989)
+                dblValue = dblValue / 3.28083989
             Else
                 ' In English system
                 If IsNCMetricSystem() = False Then

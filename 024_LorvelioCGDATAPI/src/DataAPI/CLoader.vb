@@ -136,9 +136,6 @@ Friend Class CLoader
 
             End Try
 
-            ' Return value
-            GetPointData = CDbl(GetPointData)
-
         End SyncLock
 
     End Function

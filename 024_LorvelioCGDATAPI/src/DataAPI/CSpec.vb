@@ -39,9 +39,7 @@ Namespace DataAPI
         ''' Returns the Control Type.
         ''' </Description> _
         Public Overloads Function GetControlType() As ControlTypeEnum
-            ' The base value is converted without any range check. A number that has no matching
-            ' ControlTypeEnum member is returned as that raw number.
-            Return CType(MyBase.GetControlType(), ControlTypeEnum)
+            Return MyBase.GetControlType()
         End Function
 
         ''' -----------------------------------------------------------------------------
