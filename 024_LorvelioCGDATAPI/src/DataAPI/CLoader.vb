@@ -91,7 +91,7 @@ Friend Class CLoader
         Dim strTemp As String
         Dim nError As Short
         Dim intValue As Integer
-        Dim intIOType As Integer
+        Dim intAxisIndex As Integer
         Dim blnErr As Boolean
         Dim strFunctionName As String
 
@@ -103,13 +103,13 @@ Friend Class CLoader
             strTemp = ""
             strFunctionName = "GetPointData"
             intValue = 0
-            intIOType = enAxisIndex
+            intAxisIndex = enAxisIndex
 
             Try
                 strMsg &= "("
                 strMsg &= String.Format("intIndex {0}", intIndex.ToString)
                 strMsg &= ", "
-                strMsg &= String.Format("enAxisIndex {0}", intIOType.ToString)
+                strMsg &= String.Format("enAxisIndex {0}", intAxisIndex.ToString)
                 strMsg &= ") - "
                 strMsg &= String.Format("Subsystem {0}", m_nSubSystem)
 
@@ -117,7 +117,7 @@ Friend Class CLoader
 
                 ' The axis is passed as the third argument. The table holds positions as integers
                 ' in thousandths.
-                nError = m_objApi.GetInt(LOADER_REFERENCE_POINT_DATA_MAJOR_INDEX, CShort(intIndex), intIOType, intValue, m_nSubSystem)
+                nError = m_objApi.GetInt(LOADER_REFERENCE_POINT_DATA_MAJOR_INDEX, CShort(intIndex), intAxisIndex, intValue, m_nSubSystem)
                 CheckErrorCode(nError, strHdr)
 
                 ' The / operator does floating-point division on Integers, so a stored 12345
@@ -262,7 +262,7 @@ Friend Class CLoader
         Dim strTemp As String
         Dim nError As Short
         Dim intValue As Integer
-        Dim intIOType As Integer
+        Dim intAxisIndex As Integer
         Dim blnErr As Boolean
         Dim strFunctionName As String
 
@@ -273,14 +273,14 @@ Friend Class CLoader
             strTemp = ""
             strTemp = ""
             strFunctionName = "SetPointData"
-            intIOType = enAxisIndex
+            intAxisIndex = enAxisIndex
 
 
             Try
                 strMsg &= "("
                 strMsg &= String.Format("intIndex {0}", intIndex.ToString)
                 strMsg &= ", "
-                strMsg &= String.Format("enAxisIndex {0}", intIOType.ToString)
+                strMsg &= String.Format("enAxisIndex {0}", intAxisIndex.ToString)
                 strMsg &= ", "
                 strMsg &= String.Format("dblValue {0}", dblValue.ToString)
                 strMsg &= ") - "
@@ -292,7 +292,7 @@ Friend Class CLoader
                 ' thousandths, so 12.34 is sent as 12340. CInt rounds halves to even and raises
                 ' OverflowException above the Integer range, which is about 2147483.647 units.
                 intValue = CInt(RoundToLarger(dblValue, 2) * 1000)
-                nError = m_objApi.SetInt(LOADER_REFERENCE_POINT_DATA_MAJOR_INDEX, CShort(intIndex), intIOType, intValue, m_nSubSystem)
+                nError = m_objApi.SetInt(LOADER_REFERENCE_POINT_DATA_MAJOR_INDEX, CShort(intIndex), intAxisIndex, intValue, m_nSubSystem)
 
                 'Version 1.0.0.1, changed from API throwing error to API returning error code
                 CheckErrorCode(nError, strHdr)
@@ -326,7 +326,7 @@ Friend Class CLoader
         Dim strTemp As String
         Dim nError As Short
         Dim intValue As Integer
-        Dim intIOType As Integer
+        Dim intAxisIndex As Integer
         Dim blnErr As Boolean
         Dim strFunctionName As String
 
@@ -337,13 +337,13 @@ Friend Class CLoader
             strTemp = ""
             strTemp = ""
             strFunctionName = "AddPointData"
-            intIOType = enAxisIndex
+            intAxisIndex = enAxisIndex
 
             Try
                 strMsg &= "("
                 strMsg &= String.Format("intIndex {0}", intIndex.ToString)
                 strMsg &= ", "
-                strMsg &= String.Format("enAxisIndex {0}", intIOType.ToString)
+                strMsg &= String.Format("enAxisIndex {0}", intAxisIndex.ToString)
                 strMsg &= ", "
                 strMsg &= String.Format("dblValue {0}", dblValue.ToString)
                 strMsg &= ") - "
@@ -354,7 +354,7 @@ Friend Class CLoader
                 ' The increment is converted exactly as in SetPointData, so it is added in the
                 ' same thousandths units the table stores.
                 intValue = CInt(RoundToLarger(dblValue, 2) * 1000)
-                nError = m_objApi.AddInt(LOADER_REFERENCE_POINT_DATA_MAJOR_INDEX, CShort(intIndex), intIOType, intValue, m_nSubSystem)
+                nError = m_objApi.AddInt(LOADER_REFERENCE_POINT_DATA_MAJOR_INDEX, CShort(intIndex), intAxisIndex, intValue, m_nSubSystem)
 
                 'Version 1.0.0.1, changed from API throwing error to API returning error code
                 CheckErrorCode(nError, strHdr)

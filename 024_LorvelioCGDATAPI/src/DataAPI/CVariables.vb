@@ -67,9 +67,7 @@ Public Class CVariables
             Dim nError As Short = 0
             Dim sFunctionName As String = "GetCommonVariableValue"
             Dim bError As Boolean = False
-            ' Despite the name, this holds the Double value passed to GetFloat, logged and
-            ' returned.
-            Dim sData As Double = 0.0
+            Dim dblValue As Double = 0.0
 
             Try
                 sEntryParams &= "("
@@ -80,18 +78,18 @@ Public Class CVariables
 
                 sFxName = String.Format("{0}{1}", sFunctionName, sEntryParams)
 
-                nError = m_objApi.GetFloat(COMMON_VARIABLE_VALUE_MAJOR_INDEX, CShort(intIndex - 1), 0, sData, m_nSubSystem)
+                nError = m_objApi.GetFloat(COMMON_VARIABLE_VALUE_MAJOR_INDEX, CShort(intIndex - 1), 0, dblValue, m_nSubSystem)
                 CheckErrorCode(nError, sFxName)
 
             Catch ex As Exception
                 bError = True
                 AllExceptionHandler(sFunctionName, sEntryParams, ex)
             Finally
-                sTemp &= String.Format("Return = {0}", sData)
+                sTemp &= String.Format("Return = {0}", dblValue)
                 LogMessage(sFunctionName, sEntryParams, sTemp, Enumerations.LoggingLevelEnum.logGet, bError)
             End Try
 
-            Return sData
+            Return dblValue
 
         End SyncLock
     End Function

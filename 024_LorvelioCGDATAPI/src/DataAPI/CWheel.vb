@@ -496,7 +496,7 @@ Namespace DataAPI
                 Dim strTemp As String = ""
                 Dim dRet As Double = 0
                 Dim nValue As Integer = enValue
-                Dim nLoadType As Short
+                Dim nErrCode As Short
 
                 Try
                     strMeth += "("
@@ -509,19 +509,19 @@ Namespace DataAPI
                         Case WheelLoadEnum.SpindleLoadMonitor
                             ' Every load type is read as a string with the same style argument,
                             ' 24. Only the data number changes between the cases.
-                            nLoadType = m_objApi.GetByString(WHEEL_EFFECT_LOAD_MAJOR_INDEX, 0, 0, 24, strTemp, m_nSubSystem)
+                            nErrCode = m_objApi.GetByString(WHEEL_EFFECT_LOAD_MAJOR_INDEX, 0, 0, 24, strTemp, m_nSubSystem)
 
                         Case WheelLoadEnum.OscillationGrindingRate
-                            nLoadType = m_objApi.GetByString(WHEEL_GAP_LOAD_MAJOR_INDEX, 0, 0, 24, strTemp, m_nSubSystem)
+                            nErrCode = m_objApi.GetByString(WHEEL_GAP_LOAD_MAJOR_INDEX, 0, 0, 24, strTemp, m_nSubSystem)
 
                         Case WheelLoadEnum.LoadToSpeedRate
-                            nLoadType = m_objApi.GetByString(WHEEL_LOAD_MEASUREMENT_MAJOR_INDEX, 0, 0, 24, strTemp, m_nSubSystem)
+                            nErrCode = m_objApi.GetByString(WHEEL_LOAD_MEASUREMENT_MAJOR_INDEX, 0, 0, 24, strTemp, m_nSubSystem)
 
                         Case WheelLoadEnum.TouchSpindleLoadMonitor
-                            nLoadType = m_objApi.GetByString(WHEEL_OL_LOAD_MAJOR_INDEX, 0, 0, 24, strTemp, m_nSubSystem)
+                            nErrCode = m_objApi.GetByString(WHEEL_OL_LOAD_MAJOR_INDEX, 0, 0, 24, strTemp, m_nSubSystem)
 
                         Case WheelLoadEnum.TouchOutputValueOfOscillationLoad
-                            nLoadType = m_objApi.GetByString(WHEEL_PPC_LOAD_MAJOR_INDEX, 0, 0, 24, strTemp, m_nSubSystem)
+                            nErrCode = m_objApi.GetByString(WHEEL_PPC_LOAD_MAJOR_INDEX, 0, 0, 24, strTemp, m_nSubSystem)
 
                         ' An enum value outside the five handled cases is rejected before any NC
                         ' access.
@@ -531,9 +531,8 @@ Namespace DataAPI
                             ThrowNE(strMessage, strErrMessage)
                     End Select
 
-                    ' nLoadType holds the API error code, not a load type. It is checked once for
-                    ' whichever branch ran.
-                    CheckErrorCode(nLoadType, strMessage)
+                    ' The API error code is checked once for whichever branch ran.
+                    CheckErrorCode(nErrCode, strMessage)
                     ' The result is parsed from the returned string, in the same way as the angle
                     ' fields in GetWheelDataValue.
                     dRet = GetDoubleDataValue_2(strTemp)

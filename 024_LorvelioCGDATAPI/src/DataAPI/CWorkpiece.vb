@@ -610,7 +610,7 @@ Namespace DataAPI
 				strMsg2 = ""
 				strReturn = ""
 				strSubRoutine = m_strErrorRoutine
-				Dim nnValue As Integer = CInt(enValue)
+				Dim nValue As Integer = CInt(enValue)
 
 				Try
 
@@ -619,7 +619,7 @@ Namespace DataAPI
 					' DataUnitEnum. String.Format prints Nothing as empty text, so such a call is
 					' logged as "(enValue ) - ". Unlike the other members, no subsystem is added
 					' to the message.
-					strMsg = strMsg & String.Format("enValue {0}", System.Enum.GetName(GetType(DataUnitEnum), nnValue))
+					strMsg = strMsg & String.Format("enValue {0}", System.Enum.GetName(GetType(DataUnitEnum), nValue))
 					strMsg = strMsg & ") - "
 					strMsg2 = String.Format("{0}{1}", m_strErrorRoutine, strMsg)
 					'Set the control input.

@@ -471,7 +471,7 @@ Public Class CMachiningReport
             Dim shtErrorCode As Short
             Dim intCount As Integer = 0
 			Dim intTotalCount As Integer
-			Dim i, intIndex As Integer
+			Dim i, intRequestedCount As Integer
 
             Try
                 strMessage += "("
@@ -488,13 +488,13 @@ Public Class CMachiningReport
                 ' GetCount runs its own Update and writes its own log entry before any range check
                 ' here.
                 intTotalCount = GetCount(enReportPeriod)
-                ' intIndex here is the number of records asked for: from 3 to 7 gives 5.
-                intIndex = intToIndex - intFromIndex + 1
+                ' The number of records asked for: from 3 to 7 gives 5.
+                intRequestedCount = intToIndex - intFromIndex + 1
 
                 ' The limit is on how many records are asked for, not on the last index. With a
                 ' count of 4, from 3 to 7 (5 records) is rejected. When to is below from, the
                 ' length is zero or less, so this check passes and the next one rejects it.
-                If intIndex > intTotalCount Then
+                If intRequestedCount > intTotalCount Then
                     ThrowNE(strMessage2, String.Format("Max records can be obtained is {0} ", intTotalCount))
                 End If
 
