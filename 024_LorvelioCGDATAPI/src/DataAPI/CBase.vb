@@ -644,12 +644,8 @@ Namespace DataAPI
         ' Return
         '       Integer valued micron
         Protected Function MMToMicron(ByVal dblValue As Double) As Integer
-            ' Declare variable
-            Dim intReturnValue As Integer = 0
-
             ' Convert double value to integer
-            intReturnValue = CInt(dblValue * CDbl(m_intMetricConversionUnit))
-            Return intReturnValue
+            Return CInt(dblValue * CDbl(m_intMetricConversionUnit))
         End Function
 
         ' Convert 16-bit value (negative) to 32-bit value
@@ -694,11 +690,9 @@ Namespace DataAPI
         '   strMessage - Failed to ... such as Failed to set tool life
         '   strError - contains the error message.
         Protected Sub ThrowAE(ByVal strMessage As String, ByVal strError As String)
-            Dim strReturnMessage As String = ""
             ' The text reads "Failed to <strMessage> - <strError>". IsValidRange passes the range
             ' text as strMessage and the caller name as strError.
-            strReturnMessage = String.Format("Failed to {0} - {1}", strMessage, strError)
-            Throw New ApplicationException(strReturnMessage.ToString)
+            Throw New ApplicationException(String.Format("Failed to {0} - {1}", strMessage, strError))
         End Sub
 
         ' Throw not supported exception.
@@ -706,15 +700,11 @@ Namespace DataAPI
         '   strMessage - Failed to ... such as Failed to set tool life
         '   strError - contains the error message.
         Protected Sub ThrowNE(ByVal strMessage As String, ByVal strError As String)
-            Dim strReturnMessage As String = ""
-            strReturnMessage = String.Format("Failed to {0} - {1}", strMessage, strError)
-            Throw New NotSupportedException(strReturnMessage.ToString)
+            Throw New NotSupportedException(String.Format("Failed to {0} - {1}", strMessage, strError))
         End Sub
 
         Protected Sub ThrowSpecE(ByVal strMessage As String, ByVal strError As String)
-            Dim strReturnMessage As String = ""
-            strReturnMessage = String.Format("Failed to {0} - {1}", strMessage, strError)
-            Throw New CAPISpecException(strReturnMessage.ToString)
+            Throw New CAPISpecException(String.Format("Failed to {0} - {1}", strMessage, strError))
         End Sub
 
         ' Take all exception and convert to proper exception base on API specifications.
