@@ -112,11 +112,6 @@ Public MustInherit Class CBase
     Private m_intSWMinor As Integer
     Private m_intSWBuild As Integer
     Private m_intSWRevision As Integer
-
-    Private m_dblNCMajorVersion As Double
-    Private m_dblNCMinorVersion As Double
-    Private m_dblSWMajorVersion As Double
-    Private m_dblSWMinorVersion As Double
 #End Region
 
     ''' <summary>
@@ -1453,7 +1448,6 @@ Public MustInherit Class CBase
         Dim strError As String = ""
         Dim strCategory As String = ""
 
-        Dim strReturnVersion As String = ""
 
         strParams += "("
         strParams += ") - "
@@ -1480,12 +1474,6 @@ Public MustInherit Class CBase
             m_intNCBuild = objFileVersionInfo.FileBuildPart
             m_intNCRevision = objFileVersionInfo.FilePrivatePart
 
-            strReturnVersion = String.Format("{0}.{1}", objFileVersionInfo.FileMajorPart.ToString, objFileVersionInfo.FileMinorPart.ToString)
-            m_dblNCMajorVersion = CType(strReturnVersion, Double)
-
-            strReturnVersion = String.Format("{0}.{1}", objFileVersionInfo.FileBuildPart.ToString, objFileVersionInfo.FilePrivatePart.ToString)
-            m_dblNCMinorVersion = CType(strReturnVersion, Double)
-
             ' Get SoftSwitch.exe
             '-----------------
             If File.Exists(m_strOCJSoftswitchILib) Then
@@ -1499,11 +1487,6 @@ Public MustInherit Class CBase
             m_intSWMinor = objFileVersionInfo.FileMinorPart
             m_intSWBuild = objFileVersionInfo.FileBuildPart
             m_intSWRevision = objFileVersionInfo.FilePrivatePart
-
-            strReturnVersion = String.Format("{0}.{1}", objFileVersionInfo.FileMajorPart.ToString, objFileVersionInfo.FileMinorPart.ToString)
-            m_dblSWMajorVersion = CType(strReturnVersion, Double)
-            strReturnVersion = String.Format("{0}.{1}", objFileVersionInfo.FileBuildPart.ToString, objFileVersionInfo.FilePrivatePart.ToString)
-            m_dblSWMinorVersion = CType(strReturnVersion, Double)
 
 
             ' Add Require Function
