@@ -30,10 +30,6 @@ Namespace CommandAPI
             Dim strExternalMessage As String = ""
             Dim blnError As Boolean = False
             Try
-                ' The lock is created once with the class. Every instance reuses it, so their
-                ' calls share the same serialization.
-                If m_objLock Is Nothing Then m_objLock = New Object()
-
                 strLogMset = strLogMset & "("
                 strLogMset = strLogMset & ")"
                 strLogMset = strLogMset & " - "

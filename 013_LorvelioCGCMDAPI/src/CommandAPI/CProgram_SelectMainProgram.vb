@@ -5,8 +5,8 @@ Namespace CommandAPI
 
 #Region "Methods"
         ''' <summary>
-        ''' This overload passes a logging name to the base. It only makes sure the shared lock
-        ''' exists and writes no log entry, unlike the parameterless constructor.
+        ''' This overload passes a logging name to the base and writes no log entry, unlike the
+        ''' parameterless constructor.
         ''' </summary>
         Public Sub New(ByVal strLoggingName As String)
             MyBase.New(CPROGRAM_CLASS_ID, "CProgram", strLoggingName)
@@ -16,7 +16,6 @@ Namespace CommandAPI
             Dim strErrorMessage As String = ""
             Dim strExternalMessage As String = ""
             Dim blnError As Boolean = False
-            If m_objLock Is Nothing Then m_objLock = New Object()
         End Sub
 
 

@@ -39,13 +39,6 @@ Public Class CATC
         Dim bolErrOccoured As Boolean = False
 
         Try
-            ' The lock is created once when the class is initialized and every instance reuses it. A new
-            ' object here while another thread holds the old one would let two threads run these
-            ' commands at once.
-            If m_objLock Is Nothing Then
-                m_objLock = New Object
-            End If
-
             ' Empty parentheses keep the "(...) - " prefix that every method writes to the log.
             strStackInfo &= "("
             strStackInfo &= ") - "
@@ -86,10 +79,6 @@ Public Class CATC
         Dim bolErrOccoured As Boolean = False
 
         Try
-            If m_objLock Is Nothing Then
-                m_objLock = New Object
-            End If
-
             strStackInfo &= "("
             strStackInfo &= String.Format("strLoggingName {0}", strLoggingName)
             strStackInfo &= ") - "

@@ -42,10 +42,6 @@ Namespace CommandAPI
             Dim blnHasErrors As Boolean = False
 
             Try
-                ' The shared lock is created once with the class. RegisterToolPot
-                ' depends on this because it locks on m_objLock.
-                If m_objLock Is Nothing Then m_objLock = New Object()
-
                 'create a log for this object
                 strMethodName += "("
                 strMethodName += ")"
@@ -81,8 +77,6 @@ Namespace CommandAPI
             Dim blnHasErrors As Boolean = False
 
             Try
-                If m_objLock Is Nothing Then m_objLock = New Object()
-
                 'create a log for this object
                 strMethodName += "("
                 strMethodName += $"strLoggingName {strLoggingName}"

@@ -27,20 +27,10 @@ Namespace CommandAPI
         Public Sub New()
             MyBase.New(CMACHINE_CLASS_ID, _
                         "CMachine")
-
-            ' Both constructors make sure the lock object exists before any command method takes
-            ' it with SyncLock.
-            If m_objLock Is Nothing Then
-                m_objLock = New Object
-            End If
         End Sub
 
         Public Sub New(ByVal strLoggingName As String)
             MyBase.New(CMACHINE_CLASS_ID, "CMachine", strLoggingName)
-
-            If m_objLock Is Nothing Then
-                m_objLock = New Object
-            End If
         End Sub
 #End Region
 

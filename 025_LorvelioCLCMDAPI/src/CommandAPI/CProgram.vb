@@ -17,18 +17,10 @@ Public Class CProgram
 
     Public Sub New()
         MyBase.New(CPROGRAM_CLASS_ID, "CProgram")
-        'setup lock object here: no locking should be done in constructor
-        If m_objLock Is Nothing Then
-            m_objLock = New Object
-        End If
     End Sub
 
     Public Sub New(ByVal strLoggingName As String)
         MyBase.New(CPROGRAM_CLASS_ID, "CProgram", strLoggingName)
-        'setup lock object here: no locking should be done in constructor
-        If m_objLock Is Nothing Then
-            m_objLock = New Object
-        End If
     End Sub
 
     Public Sub SelectMainProgram(ByVal strMainProgramFileName As String, _

@@ -15,31 +15,19 @@ Namespace CommandAPI
 
 
         ''' <summary>
-        ''' The shared lock is created once with the class, so both constructors find it already set.
-        ''' Later instances reuse that object, so commands from every CSimulation instance go to the
-        ''' controller one at a time. CSpec keeps its own separate lock, so a CSpec call is not
-        ''' serialized against these.
+        ''' The shared lock is created once with the class, so commands from every CSimulation
+        ''' instance go to the controller one at a time. CSpec keeps its own separate lock, so a
+        ''' CSpec call is not serialized against these.
         ''' </summary>
         Public Sub New()
             MyBase.New(CSIMULATION_CLASS_ID, "CSimulation")
-
-            If m_objLock Is Nothing Then
-                m_objLock = New Object()
-            End If
-
         End Sub
 
         ''' <summary>
-        ''' This constructor sets up the lock in the same way. strLoggingName is only passed on to
-        ''' CBase.
+        ''' strLoggingName is only passed on to CBase.
         ''' </summary>
         Public Sub New(ByVal strLoggingName As String)
             MyBase.New(CSIMULATION_CLASS_ID, "CSimulation", strLoggingName)
-
-            If m_objLock Is Nothing Then
-                m_objLock = New Object()
-            End If
-
         End Sub
 
 #Region " Functions for executing commands "

@@ -21,11 +21,6 @@ Namespace CommandAPI
             ' CSpec's lock is separate from CSimulation's, so CSpec calls are serialized only
             ' against other CSpec instances.
             MyBase.New(CSPEC_CLASS_ID, "CSpec")
-
-            If m_objLock Is Nothing Then
-                m_objLock = New Object()
-            End If
-
         End Sub
 
         ''' <summary>このメソッドは、制御種類を取得する。</summary>
@@ -44,11 +39,6 @@ Namespace CommandAPI
         ''' <param name="strLoggingName"></param><remarks></remarks>
         Public Sub New(ByVal strLoggingName As String)
             MyBase.New(CSPEC_CLASS_ID, "CSpec", strLoggingName)
-
-            If m_objLock Is Nothing Then
-                m_objLock = New Object()
-            End If
-
         End Sub
 
 #Region " Functions for executing commands "

@@ -20,9 +20,6 @@ Namespace CommandAPI
         ''' <remarks></remarks>
         Sub New()
             MyBase.New(CTOOLS_CLASS_ID, "CTools")
-            If (m_objLock Is Nothing) Then
-                m_objLock = New Object
-            End If
         End Sub
 
         ''' <summary>Initializes the tool class object with the given parameter.</summary>
@@ -30,9 +27,6 @@ Namespace CommandAPI
         ''' <remarks></remarks>
         Sub New(ByVal strLoggingName As String)
             MyBase.New(CTOOLS_CLASS_ID, "CTools", strLoggingName)
-            If (m_objLock Is Nothing) Then
-                m_objLock = New Object
-            End If
         End Sub
 
 #End Region

@@ -25,17 +25,9 @@ Friend Class CTools2
     ''' </summary>
     Public Sub New()
         MyBase.New(modMain.CTOOLS2_CLASS_ID, m_strClassName)
-        ' The lock is created once with the class, and every instance reuses the same object.
-        If m_objLock Is Nothing Then
-            m_objLock = New Object
-        End If
     End Sub
     Public Sub New(ByVal strLoggingName As String)
         MyBase.New(modMain.CTOOLS2_CLASS_ID, m_strClassName, strLoggingName)
-        ' Same lock setup as the parameterless constructor, so both paths share one lock.
-        If m_objLock Is Nothing Then
-            m_objLock = New Object
-        End If
     End Sub
 #End Region
 

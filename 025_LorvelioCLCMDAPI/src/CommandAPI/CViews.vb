@@ -21,9 +21,6 @@ Public Class CViews
     Public Sub New()
         ' The class id "017" becomes the middle part of this class's error codes.
         MyBase.New(CVIEWS_CLASS_ID, "CViews")
-        If m_objLock Is Nothing Then
-            m_objLock = New Object
-        End If
     End Sub
 
     ''' <summary>
@@ -32,9 +29,6 @@ Public Class CViews
     ''' <param name="strLoggingName">Name of the string logging.</param>
     Public Sub New(ByVal strLoggingName As String)
         MyBase.New(CVIEWS_CLASS_ID, "CViews", strLoggingName)
-        If m_objLock Is Nothing Then
-            m_objLock = New Object
-        End If
     End Sub
 
 #Region "Method"

@@ -89,12 +89,6 @@ Public Class CATC
 
         Try
 
-            ' The shared lock is created once with the class, so this check does not find it unset.
-            If m_objLock Is Nothing Then
-                m_objLock = New Object
-            End If
-
-
             strFunctionParameters &= "("
             strFunctionParameters &= String.Format("strLoggingName {0}", strLoggingName)
             strFunctionParameters &= ") - "

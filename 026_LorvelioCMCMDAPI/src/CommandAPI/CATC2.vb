@@ -45,13 +45,6 @@ Namespace CommandAPI
             Dim strStep As String = ""
             Dim strInstance As String = ""
             Try
-                'Initialise the code area dedicated to the whole module
-                If m_objLock Is Nothing Then
-                    ' The shared lock is created once with the class, so this check does not
-                    ' find it unset.
-                    m_objLock = New Object
-                End If
-
                 'Construct method parameters
                 strMessage += "("
                 strMessage += ")"
@@ -91,11 +84,6 @@ Namespace CommandAPI
             Dim strInstance As String = ""
 
             Try
-                'Initialise the code area dedicated to the whole module
-                If m_objLock Is Nothing Then
-                    m_objLock = New Object
-                End If
-
                 'Construct method parameters
                 strMessage += "("
                 strMessage += String.Format("strLoggingName {0}", strLoggingName)

@@ -49,9 +49,6 @@ Namespace CommandAPI
                 'Synclock each function for Thread Safety & prevent MultiThreading violations
                 'This Object has one gobal SyncLock for every routine/function
                 'This object is also selflocking, which means that no matter what any other Global objects use while calling, the SyncLock will handle it.
-                If (m_objLock Is Nothing) Then
-                    m_objLock = New Object
-                End If
 #Region "Function Body "
                 strArguments = strArguments & "("
                 strArguments = strArguments & ") - "
@@ -99,9 +96,6 @@ Namespace CommandAPI
                 'Synclock each function for Thread Safety & prevent MultiThreading violations
                 'This Object has one gobal SyncLock for every routine/function
                 'This object is also selflocking, which means that no matter what any other Global objects use while calling, the SyncLock will handle it.
-                If (m_objLock Is Nothing) Then
-                    m_objLock = New Object
-                End If
 #Region "Function Body "
                 strArguments = strArguments & "("
                 strArguments = strArguments & String.Format("strLoggingName {0}", strLoggingName)
@@ -628,9 +622,6 @@ Namespace CommandAPI
                 'Synclock each function for Thread Safety & prevent MultiThreading violations
                 'This Object has one gobal SyncLock for every routine/function
                 'This object is also selflocking, which means that no matter what any other Global objects use while calling, the SyncLock will handle it.
-                If m_objLock Is Nothing Then
-                    m_objLock = New Object
-                End If
 
                 strArguments = strArguments & "("
                 strArguments = strArguments & ")" & " - "
@@ -683,9 +674,6 @@ Namespace CommandAPI
                 'Synclock each function for Thread Safety & prevent MultiThreading violations
                 'This Object has one gobal SyncLock for every routine/function
                 'This object is also selflocking, which means that no matter what any other Global objects use while calling, the SyncLock will handle it.
-                If m_objLock Is Nothing Then
-                    m_objLock = New Object
-                End If
 
                 strArguments = strArguments & "("
                 strArguments = strArguments & String.Format("strLoggingName {0}", strLoggingName)

@@ -25,14 +25,6 @@ Partial Public Class CProgram
         Dim blnExceptionCaught As Boolean = False
 
         Try
-            ' Every method locks on m_objLock, and SyncLock on Nothing throws, so the lock must
-            ' exist before any method runs. It is created once when the class is first used and
-            ' all instances reuse it.
-            If m_objLock Is Nothing Then
-                'Initialization...
-                m_objLock = New Object
-            End If
-
             strLogMessage &= "("
             strLogMessage &= ")"
             strLogMessage &= " - "
@@ -61,13 +53,7 @@ Partial Public Class CProgram
         Dim blnExceptionCaught As Boolean = False
 
         Try
-            ' Same rule as the parameterless constructor. The logging name also goes to the base
-            ' class and is echoed in the log.
-            If m_objLock Is Nothing Then
-                'Initialization...
-                m_objLock = New Object
-            End If
-
+            ' The logging name also goes to the base class and is echoed in the log.
             strLogMessage &= "("
             strLogMessage &= String.Format("strLoggingName {0}", strLoggingName)
             strLogMessage &= ")"

@@ -26,12 +26,6 @@ Partial Public Class CSpec
         Dim blnExceptionCaught As Boolean = False
 
         Try
-            ' Created once with the class, so it exists before GetInterfaceVersion locks on it.
-            If m_objLock Is Nothing Then
-                'Initialization...
-                m_objLock = New Object
-            End If
-
             strLogMessage &= "("
             strLogMessage &= ")"
             strLogMessage &= " - "
@@ -58,10 +52,6 @@ Partial Public Class CSpec
         Dim blnExceptionCaught As Boolean = False
 
         Try
-            If m_objLock Is Nothing Then
-                'Initialization...
-                m_objLock = New Object
-            End If
 
             strLogMessage &= "("
             strLogMessage &= String.Format("strLoggingName {0}", strLoggingName)

@@ -19,12 +19,6 @@ Partial Public Class CViews
     Public Sub New()
         MyBase.New(modMain.CVIEWS_CLASS_ID, "CViews")
 
-        ' The shared lock is created once with the class, so this check does not find it unset.
-        If m_objLock Is Nothing Then
-            'Initialization...
-            m_objLock = New Object
-        End If
-
         Dim strFunctionName As String = "New"
         Dim strLogMessage As String = ""
         Dim strErrorMessage As String = ""
@@ -57,10 +51,6 @@ Partial Public Class CViews
         Dim blnExceptionCaught As Boolean = False
 
         Try
-            If m_objLock Is Nothing Then
-                'Initialization...
-                m_objLock = New Object
-            End If
 
             strLogMessage &= "("
             strLogMessage &= String.Format("strLoggingName {0}", strLoggingName)
