@@ -222,8 +222,9 @@ Partial Public Class MainWindow
                 ' only the displayed signals are polled.
                 Dim IOCol = From item As LorvelioIOPointInfo In SignalCollection
 
-                ' ToList takes a fixed list before the per-point reads begin.
-                For Each ioPoint As LorvelioIOPointInfo In IOCol.ToList()
+                ' ToList takes a fixed list before the per-point reads begin. It runs on the UI
+                ' thread, which refreshes the view whenever a search or filter changes.
+                For Each ioPoint As LorvelioIOPointInfo In Dispatcher.Invoke(Function() IOCol.ToList())
                     ' Checked for each point so that closing the window does not wait for a whole
                     ' pass.
                     If Not _Scanning Then
