@@ -261,8 +261,11 @@ Partial Public Class MainWindow
             _SimMachineType = enumMachineType.Mill
         End If
 
-        ' The signal view is rebuilt from the newly chosen simulation file.
+        ' The signal view is rebuilt from the newly chosen simulation file. The current filter is
+        ' carried over, so the new list and the scan keep to the same search.
+        Dim SignalFilter = SignalCollection.Filter
         SignalCollection = CollectionViewSource.GetDefaultView(_IOReader.GetLorvelioIOList())
+        SignalCollection.Filter = SignalFilter
         lbIO.ItemsSource = SignalCollection
         ' Sim makes LoadIOSets pick the set file from _SimMachineType, which was set just above.
         LoadIOSets(enumMachineType.Sim)
