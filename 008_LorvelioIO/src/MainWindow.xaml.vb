@@ -407,8 +407,9 @@ Partial Public Class MainWindow
             _WatchItemList = New ObservableCollection(Of LorvelioIOPointInfo)
             lbWatchList.ItemsSource = _WatchItemList
         Catch ex As Exception
-            ' The error is wrapped and thrown again, so callers must catch it.
-            Throw New Exception("Error loading IO Sets: " & ex.Message, ex)
+            ' The error is shown and logged here, as in SaveIOSets, so an unreadable set file
+            ' leaves the window open.
+            LogError("Error loading IO Sets: " & ex.Message, ex)
         End Try
     End Sub
 
