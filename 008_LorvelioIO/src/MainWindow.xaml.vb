@@ -397,6 +397,9 @@ Partial Public Class MainWindow
                     End If
             End Select
 
+            ' The sets of the previous mode are dropped first, so none of them stay listed when
+            ' this set file is missing or unreadable.
+            IOSetCollection.Clear()
             If System.IO.File.Exists(_IoSetFilePath) Then
                 IOSetCollection = New ObservableCollection(Of IOSet)(ListSerializer.GetListOfObjects(Of IOSet)(My.Computer.FileSystem.ReadAllText(_IoSetFilePath)))
                 lbIOSets.ItemsSource = Nothing
