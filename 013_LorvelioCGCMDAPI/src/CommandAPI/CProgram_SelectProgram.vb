@@ -8,7 +8,8 @@ Namespace CommandAPI
         ''' <summary>
         ''' This is a private variant with a subfolder argument. It logs under the name
         ''' "SelectMainProgram", so its entries can't be told apart from the public method's by
-        ''' name.
+        ''' name. The grinder command takes no subfolder, so strSubFolderPath is only logged, and
+        ''' the system substitute program stays empty.
         ''' </summary>
         Private Sub SelectProgram(ByVal strMainProgram As String, _
                                   Optional ByVal strSubProgram As String = "", _
@@ -41,7 +42,7 @@ Namespace CommandAPI
                     strLogMset = strLogMset & ")"
                     strLogMset = strLogMset & " - "
                     strMethodName = String.Format("{0}{1}", strMainMessage, strLogMset)
-                    intReturn = m_objCommand.SelectMainProgram(strMainProgram, strSubProgram, strProgramName, strSubFolderPath)
+                    intReturn = m_objCommand.SelectMainProgram(strMainProgram, strSubProgram, strProgramName:=strProgramName)
 
                     ' A negative return is replaced by the four-digit code at the start of the
                     ' last error message, when that code parses to a positive number.
