@@ -2,7 +2,11 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Linq;
+using System.Net;
+using System.Net.Sockets;
+using System.Text;
 using System.Threading;
+using System.Threading.Tasks;
 using System.Windows.Forms;
 using MTConnectComponent.GUIComponents;
 using Predator.CNCService.Plugins;
@@ -206,6 +210,48 @@ namespace MTConnectComponent.Tests
                 }
                 Assert.Equal(new[] { "VMC", "Lathe" }, list.Items.Cast<ListViewItem>().Select(i => i.Text));
             }
+        }
+
+        [Fact]
+        public void BrowserKeepsTheDevicesOfTheLastAddressWhenAnEarlierCheckAnswersLate()
+        {
+            // A slow agent holds its answer (a probe with VMC renamed Old) until the check of the address typed after it is shown.
+            var slowAgent = new TcpListener(IPAddress.Loopback, 0);
+            slowAgent.Start();
+            var release = new ManualResetEventSlim();
+            Task answered = slowAgent.AcceptTcpClientAsync().ContinueWith(accepted =>
+            {
+                using (TcpClient client = accepted.Result)
+                using (var request = new StreamReader(client.GetStream()))
+                {
+                    while (request.ReadLine().Length > 0) { }
+                    release.Wait();
+                    string probe = File.ReadAllText(Path.Combine(Agent.Here, "agent", "1.4", "probe.xml")).Replace("\"VMC\"", "\"Old\"");
+                    byte[] response = Encoding.UTF8.GetBytes("HTTP/1.0 200 OK\r\nContent-Length: " + Encoding.UTF8.GetByteCount(probe) + "\r\n\r\n" + probe);
+                    client.GetStream().Write(response, 0, response.Length);
+                }
+            });
+            Action<Func<bool>, int> pump = (until, seconds) =>
+            {
+                var deadline = DateTime.Now.AddSeconds(seconds);
+                while (!until() && DateTime.Now < deadline)
+                {
+                    Application.DoEvents();
+                    Thread.Sleep(20);
+                }
+            };
+            using (var browser = new MTConnectBrowser { Address = "localhost:" + ((IPEndPoint)slowAgent.LocalEndpoint).Port })
+            {
+                browser.Show();
+                var list = (ListView)browser.Controls.Find("MachineListView", true).Single();
+                browser.Controls.Find("MachinePingAddressBox", true).Single().Text = "localhost:" + m_Agent.Port;
+                pump(() => list.Items.Count == 2, 5);
+                release.Set();
+                Assert.True(answered.Wait(5000));
+                pump(() => list.Items[0].Text != "VMC", 2);
+                Assert.Equal(new[] { "VMC", "Lathe" }, list.Items.Cast<ListViewItem>().Select(i => i.Text));
+            }
+            slowAgent.Stop();
         }
 
         [Fact]

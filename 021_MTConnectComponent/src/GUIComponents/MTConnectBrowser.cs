@@ -10,6 +10,8 @@ namespace MTConnectComponent.GUIComponents
     {
         public string Address { get; set; }
         private List<MTConnectMachineDescription> m_Machines = new List<MTConnectMachineDescription>();
+        // Counts the checks started; only the latest one may change m_Machines, Address or the view.
+        private volatile int m_CheckNumber;
 
         /// <summary>
         /// Constructor
@@ -74,6 +76,7 @@ namespace MTConnectComponent.GUIComponents
 
         private void CheckForMachines()
         {
+            var checkNumber = ++m_CheckNumber;
             // Launch a Task that checks for machines.
             var RequestMachineListTask = System.Threading.Tasks.Task.Factory.StartNew(
                 new Action(
@@ -92,6 +95,8 @@ namespace MTConnectComponent.GUIComponents
                         {
                             WebClient = new Predator.Net.WebClient(5000);
                             var probeXml = WebClient.DownloadString(addressToCheck);
+                            if (checkNumber != m_CheckNumber)
+                                return; // A newer check has started; its result stands.
                             m_Machines = MachineDescriptorParser.Parse(addressToCheck, probeXml); //< Sets up the list of machines.
                             if (m_Machines.Count > 0)
                                 return; // The address is valid.
@@ -101,7 +106,8 @@ namespace MTConnectComponent.GUIComponents
                             // A failed download or parse of the full address ends the search here.
                             // Trimming only runs when the full address answered but listed no
                             // machines.
-                            CrossThreadClearMachineView();
+                            if (checkNumber == m_CheckNumber)
+                                CrossThreadClearMachineView();
                             return; // This address is not valid.
                         }
                         finally
@@ -122,6 +128,8 @@ namespace MTConnectComponent.GUIComponents
                             {
                                 WebClient = new Predator.Net.WebClient(5000);
                                 var probeXml = WebClient.DownloadString(addressToCheck); //< Throws an exception when the address is invalid.
+                                if (checkNumber != m_CheckNumber)
+                                    return;
                                 m_Machines = MachineDescriptorParser.Parse(addressToCheck, probeXml); //< Sets up the list of machines.
                                 if (m_Machines.Count > 0)
                                 {
@@ -135,7 +143,8 @@ namespace MTConnectComponent.GUIComponents
                             {
                                 // A failure on a trimmed address is not final; the loop goes on to
                                 // the next shorter one.
-                                CrossThreadClearMachineView();
+                                if (checkNumber == m_CheckNumber)
+                                    CrossThreadClearMachineView();
                             }
                             finally
                             {
@@ -163,7 +172,8 @@ namespace MTConnectComponent.GUIComponents
                     {
                         // Only exceptions outside the try blocks reach here, such as one thrown by
                         // SanitizeAddress.
-                        CrossThreadClearMachineView();
+                        if (checkNumber == m_CheckNumber)
+                            CrossThreadClearMachineView();
                     }
                 ),
                 System.Threading.Tasks.TaskContinuationOptions.OnlyOnFaulted);
