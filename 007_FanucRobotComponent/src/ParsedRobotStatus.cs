@@ -495,6 +495,10 @@ namespace FanucRobotComponent
         {
             Boolean failed = false;
 
+            // Every flag is cleared first, so it is set only while this section reports it TRUE.
+            ExternalEStop = SOPEstop = TPEstop = HandBroken = OverTravel = LowAirAlarm = FenceOpen = false;
+            BeltBroken = TPEnable = TPDeadman = SVOFFDetect = ServoDisconnect = NonTeacherEnb = false;
+
             if (String.IsNullOrWhiteSpace(m_SafetySignalsSection))
                 return;
 
@@ -508,8 +512,6 @@ namespace FanucRobotComponent
 
                 if (String.IsNullOrWhiteSpace(line))
                     continue;
-                // A flag is only ever set to true here, never cleared. Once a signal has been
-                // seen, it stays set for the life of this instance.
                 Boolean boolResult = false;
                 try
                 {   
