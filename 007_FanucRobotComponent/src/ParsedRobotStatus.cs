@@ -217,10 +217,14 @@ namespace FanucRobotComponent
 
         /// <summary>
         /// Takes the first task that is not aborted, whose fourth line ends in "PC" and whose name
-        /// does not start with "bg". Earlier values stay if nothing matches.
+        /// does not start with "bg". If nothing matches, there is no active program.
         /// </summary>
         private void ParseProgramStatus()
         {
+            HasActiveProgram = false;
+            CurrentProgram = String.Empty;
+            ProgramLineNumber = 0;
+
             List<List<String>> programSections = GetProgramSections(m_ProgramStatusInformationSection);
 
             foreach (List<String> section in programSections)
