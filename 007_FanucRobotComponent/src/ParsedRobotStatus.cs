@@ -177,9 +177,8 @@ namespace FanucRobotComponent
             }
             set
             {
-                // Clearing the flag forces a reparse on the next read. Entries already in
-                // DigitalIOStatus stay, so a reparse that repeats an offset throws on Add and
-                // counts as a failure.
+                // Clearing the flag forces a reparse on the next read, which replaces the entries
+                // in DigitalIOStatus.
                 m_IOStatusInformationSection = value;
                 IOStatusParsed = false;
             }
@@ -425,6 +424,8 @@ namespace FanucRobotComponent
         private void ParseIOStatusInformationSection()
         {
             Boolean failed = false;
+
+            DigitalIOStatus.Clear();
 
             if ( String.IsNullOrWhiteSpace( m_IOStatusInformationSection ) )
                 return;

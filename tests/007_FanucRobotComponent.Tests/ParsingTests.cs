@@ -52,6 +52,22 @@ namespace FanucRobotComponent.Tests
         }
 
         [Fact]
+        public void ANewSectionReplacesTheSignalsIOAndProgramOfTheLastOne()
+        {
+            var status = new ParsedRobotStatus(StatusPreferences.All);
+            status.SafetySignalsSection = "SAFETY SIGNALS::\nTP ESTOP TRUE\n";
+            status.IOStatusInformationSection = "IO STATUS::\nSO[1] ON\n";
+            status.ProgramStatusInformationSection = "TASK STATES:\n1 MAIN RUNNING\n a\n b\n Line: 12 Program: MAIN Type: PC\n";
+            Assert.Equal(MachineState.EmergencyStop, status.State);
+            status.SafetySignalsSection = "SAFETY SIGNALS::\nTP ESTOP FALSE\n";
+            Assert.Equal(MachineState.Running, status.State);
+            status.IOStatusInformationSection = "IO STATUS::\nSO[1] OFF\n";
+            Assert.Equal(MachineState.Idle, status.State);
+            status.ProgramStatusInformationSection = "TASK STATES:\n1 MAIN ABORTED\n a\n b\n Line: 12 Program: MAIN Type: PC\n";
+            Assert.False(status.HasActiveProgram);
+        }
+
+        [Fact]
         public void RegistersAreNumberedFromOneInPageOrderAndAPageWithoutThemFails()
         {
             var registers = FanucRobotDevice.ParseRegister("<pre>REGISTERS\n [1] = 5 'a'\n\n [2] = -2.5 ''\nEND</pre>");
