@@ -38,14 +38,17 @@ namespace LorvelioComponent_21
         }
         
         /// <summary>
-        /// Runs one poll cycle. The connector is rebuilt on every poll, and the session is closed
-        /// at the end of each successful pass.
+        /// Runs one poll cycle. The connector is rebuilt on every poll that finds it disconnected,
+        /// and the session is closed at the end of each successful pass.
         /// </summary>
         protected override void ProtocolPoll()
         {
             // Rebuilding here carries the previous CheckForAlarm value over to the new connector
-            // object.
-            LoadLorvelioConnector(m_Configuration.MachineKind);                                            //check lorvelio conn
+            // object; a connector that is still connected is kept, so its session is not left open.
+            if (m_LorvelioConnector == null || !m_LorvelioConnector.IsConnected)
+            {
+                LoadLorvelioConnector(m_Configuration.MachineKind);                                        //check lorvelio conn
+            }
             if (m_LorvelioConnector == null)
             {
                 // The connector failure is logged only once; after that the poll returns quietly

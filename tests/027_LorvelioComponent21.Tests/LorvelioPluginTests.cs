@@ -163,6 +163,27 @@ namespace LorvelioComponent_21.Tests
             Assert.Equal(new[] { "Door open", "Coolant off", "Door closed" }, messages);
         }
 
+        [Fact]
+        public void PollAfterAThrowKeepsTheOpenSessionAndClosesItOnTheNextPass()
+        {
+            // Connected as Connect leaves it; the first poll throws, the second passes.
+            bool connected = true;
+            int connects = 0, disconnects = 0;
+            var machine = new FakeMachine();
+            machine.Answers["get_IsConnected"] = a => connected;
+            machine.Answers["Connect"] = a => { connects++; return connected = true; };
+            machine.Answers["Disconnect"] = a => { disconnects++; connected = false; return true; };
+            machine.Answers["GetMachineState"] = a => new InvalidOperationException("read failed");
+            LorvelioTerminal terminal = Loaded(Sample("Lathe"), machine);
+
+            Call<object>(terminal, "ProtocolPoll");
+            machine.Answers["GetMachineState"] = a => MachineState.Idle;
+            Call<object>(terminal, "ProtocolPoll");
+
+            Assert.Equal(0, connects);
+            Assert.Equal(1, disconnects);
+        }
+
         /// <summary>A terminal with its settings loaded whose API wrapper is <paramref name="machine"/>.</summary>
         private static LorvelioTerminal Loaded(DeviceConfig settings, FakeMachine machine)
         {
