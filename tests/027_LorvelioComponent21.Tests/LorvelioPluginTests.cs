@@ -89,6 +89,23 @@ namespace LorvelioComponent_21.Tests
         }
 
         [Fact]
+        public void StrippedConfigurationKeepsTheProgramOverrides()
+        {
+            DeviceConfig settings = Sample("Mill");
+            var config = new Configuration.LorvelioMachineConfig(ref settings);
+            config.ProgramOverrides.Entries[3].Enabled = true;
+            config.ProgramOverrides.Entries[3].Name = "O9000";
+            config.ProgramOverrides.Entries[3].Status = "Idle";
+
+            DeviceConfig stripped = config.StripConfiguration();
+            var saved = new Configuration.LorvelioMachineConfig(ref stripped);
+
+            Assert.True(saved.ProgramOverrides.Entries[3].Enabled);
+            Assert.Equal("O9000", saved.ProgramOverrides.Entries[3].Name);
+            Assert.Equal("Idle", saved.ProgramOverrides.Entries[3].Status);
+        }
+
+        [Fact]
         public void FactoryDescribesThePlugin()
         {
             Assert.Equal(ProtocolStyle.MillingComm, PluginAssert.Describes(m_Factory, "Lorvelio Open API").Style);

@@ -211,6 +211,14 @@ namespace LorvelioComponent_21.Configuration
                 stripped[overrideEntry] = origConfig.GetString(overrideEntry, string.Empty);
             }
 
+            foreach (Predator.CNCService.Plugins.Standard_Configurations.EntryConfigs.ProgramOverrideEntryConfig programOverrideEntry in ProgramOverrides.Entries)
+            {
+                foreach (string programOverrideKey in new[] { "ProgramOverrideEnable", "ProgramOverrideName", "ProgramOverrideStatus", "ProgramOverrideStart", "ProgramOverrideEnd" })
+                {
+                    stripped[programOverrideKey + programOverrideEntry.Index] = origConfig.GetString(programOverrideKey + programOverrideEntry.Index, string.Empty);
+                }
+            }
+
             return stripped;
         }
     }
