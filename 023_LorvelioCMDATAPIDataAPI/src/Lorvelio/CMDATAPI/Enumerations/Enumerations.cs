@@ -472,7 +472,7 @@ namespace Lorvelio.CMDATAPI.Enumerations
         LargeDiameterTool, LargeDiameterHeavyTool, LargeDiameterPlanarTool, LargeDiameterPlanarHeavyTool, LargeDiameterAttachTool,
         LargeDiameterAttachHeavyTool, LargeDiameterUAxisTool, LargeDiameterUAxisHeavyTool, LargeDiameterManualAttachTool, LargeDiameterToolWithLid,
         DummyTool, ACS_TL, CenterDrill, SpotDrill, Drill, Boring = 26, BackBoring = 27, ChamferCutter = 28, Reamer = 25, FlatEndMill = 30, BallEndMill = 31, EndMillR = 32,
-        Fraise = 33, SideCutter = 34, Tap = 29, HelicalTap = 30
+        Fraise = 33, SideCutter = 34, Tap = 29, HelicalTap = 35
     }
 
     public enum ToolLifeModeEnum
