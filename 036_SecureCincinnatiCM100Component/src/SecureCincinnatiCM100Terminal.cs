@@ -78,7 +78,7 @@ namespace SecureCincinnatiCM100Component
                 }
 
                 // Runs only as many times as m_ConfigSend allows, which is once here. It is
-                // re-armed only on configuration failure or a missing probe-OK.
+                // re-armed on a settings load, a configuration failure or a missing probe-OK.
                 m_ConfigSend.Apply(() =>
                 {
                     OnLogTrace("Sending Configuration");
@@ -285,6 +285,7 @@ namespace SecureCincinnatiCM100Component
                 return false;
 
             m_Settings = new SecureCincinnatiCM100Configuration(machineConfig);
+            m_ConfigSend.Reset(1);
             // A fresh state machine is created on every load, so the state reported before a
             // reload is discarded.
             m_Status = new StatusStateMachine();

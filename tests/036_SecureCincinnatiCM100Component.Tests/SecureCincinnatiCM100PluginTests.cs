@@ -59,6 +59,20 @@ namespace SecureCincinnatiCM100Component.Tests
         }
 
         [Fact]
+        public void SettingsLoadedAgainSendTheNewDatabaseName()
+        {
+            using (var agent = new AgentProcess("STATUS=1900", "ALARM="))
+            {
+                m_Run.Start(m_Factory, Settings(agent.Port));
+                WaitFor("cycle");
+                DeviceConfig settings = Settings(agent.Port);
+                new SecureCincinnatiCM100Configuration(settings).DatabasePath = "CM100B";
+                Assert.True(m_Run.Terminal.LoadSettings(settings));
+                Assert.True(SpinWait.SpinUntil(() => agent.Count("CONFIGURE DBNM=CM100B") == 1, 8000));
+            }
+        }
+
+        [Fact]
         public void NoAgentReportsNoResponse()
         {
             m_Run.Start(m_Factory, Settings(Ports.Free()));
