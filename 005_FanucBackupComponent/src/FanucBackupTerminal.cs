@@ -433,6 +433,7 @@ namespace FanucBackupComponent
             catch (Exception ex)
             {
                 OnLogError(Resources.HandleBindErrorMessage, ex.Message);
+                return HandleResult.NullHandle;
             }
             // Codes not named in the switch are classified by the handle value. A zero handle maps
             // to NullHandle, and a non-zero handle maps to HandleCommunicationFailure.
@@ -485,6 +486,7 @@ namespace FanucBackupComponent
             catch (Exception ex)
             {
                 OnLogError(Resources.HandleBindErrorMessage, ex.Message);
+                return HandleResult.NullHandle;
             }
             switch (output)
             {

@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Diagnostics;
 using System.IO;
 using System.Linq;
 using System.Threading;
@@ -171,6 +172,26 @@ namespace FanucBackupComponent.Tests
             Assert.Equal("no response", m_Run.Messages.First());
             Assert.False(terminal.isResponding());
             Assert.Contains("500 1", File.ReadAllLines(m_CncFile));
+        }
+
+        [Fact]
+        public void MissingFocasLibraryGivesTheNoResponseState()
+        {
+            // The host runs a copy of the plug-in without the FOCAS library, in a process of its own.
+            string plugin = System.IO.Path.Combine(m_Dir, "plugin"), settings = System.IO.Path.Combine(m_Dir, "settings.xml");
+            Directory.CreateDirectory(plugin);
+            foreach (string file in Directory.GetFiles(Folder, "*.dll").Concat(new[] { System.IO.Path.Combine(Folder, "PluginHost.exe") }))
+            {
+                File.Copy(file, System.IO.Path.Combine(plugin, System.IO.Path.GetFileName(file)));
+            }
+            Settings("CSV").Save(settings);
+            var start = new ProcessStartInfo("mono", "PluginHost.exe FanucBackupComponent.dll \"" + settings + "\" --seconds 1") { UseShellExecute = false, RedirectStandardOutput = true, WorkingDirectory = plugin };
+            using (Process host = Process.Start(start))
+            {
+                string output = host.StandardOutput.ReadToEnd();
+                host.WaitForExit();
+                Assert.Contains("MSG no response", output);
+            }
         }
 
         [Fact]
