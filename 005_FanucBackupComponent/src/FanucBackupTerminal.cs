@@ -288,15 +288,19 @@ namespace FanucBackupComponent
                 return;
             }
 
-            // Output failures are swallowed, and execution continues to reset the trigger. A
-            // failed write therefore loses that backup instead of retrying it.
+            // Output failures are logged, and execution continues to reset the trigger. A failed
+            // write therefore loses that backup instead of retrying it.
             try
             {
                 m_OutputStyle.AddVariableRange(vars);
                 m_OutputStyle.SetMacroReplace(macroNames);
                 m_OutputStyle.SendOutput();
             }
-            catch { }
+            catch (Exception ex)
+            {
+                this.OnLogError("An error occurred while attempting to send the backup output: {0}", ex.Message);
+                this.OnLogTrace("An error occurred while attempting to send the backup output: {0}, {1}", ex.Message, ex.StackTrace);
+            }
 
             // The trigger is reset only after output has been attempted. Resetting it earlier
             // would clear the request even when reading the variables failed.

@@ -262,6 +262,13 @@ namespace FanucBackupComponent.Tests
             Assert.Contains(m_Run.Errors, e => e.StartsWith("SQL Error code") && e.Contains("Login failed for user 'sa'"));
         }
 
+        [Fact]
+        public void SqlServerBackupWithoutAPasswordLogsTheFailureAndResetsTheTrigger()
+        {
+            Assert.Empty(SqlServerBackup(""));
+            Assert.Contains(m_Run.Errors, e => e.StartsWith("An error occurred while attempting to send the backup output"));
+        }
+
         [Theory]
         [InlineData("0001.00000000", "0001.00000000", true)]
         [InlineData("0001.00000000", "1", false)]
