@@ -391,18 +391,16 @@ namespace FanucBackupComponent
                 return string.Empty;
             }
 
-            // A result of 1 is handled before the HandleResult switch and returns null, unlike
-            // every other path, which returns a string. ProcessBackup calls value.ToString() on
-            // this, so a null here throws and is caught by its outer handler, which abandons the
-            // whole backup.
+            // A result of 1 is handled before the HandleResult switch and returns null, as the
+            // failure codes below do. ProcessBackup calls value.ToString() on this, so a null here
+            // throws and is caught by its outer handler, which abandons the whole backup.
             if (result == 1)
             {
                 OnLogError("Macro Variable Option is not available on this machine. Disabling all macro requests.");
                 return null;
             }
-            // Socket and other failure codes only log; the string formatted from the ODBM is still
-            // returned. A failed read therefore yields whatever the zero-initialised structure
-            // formats to, not an empty string.
+            // Socket and other failure codes log and return null, so the zero-initialised
+            // structure of a failed read is never passed on as a reading.
             switch ((HandleResult)result)
             {
                     //these are valid handle results
@@ -410,10 +408,10 @@ namespace FanucBackupComponent
                     break;
                 case HandleResult.SocketCommunicationError:
                     OnLogError("Attempting to retrieve global variable ({0}) value, error result code ({1}). Socket communication error.", variable, result);
-                    break;
+                    return null;
                 default:
                     OnLogError(Predator.CNCService.Plugins.Resources.GlobalVariableRequestErrorMessage, variable, result);
-                    break;
+                    return null;
             }
             return variableValue;
         }

@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Diagnostics;
 using System.IO;
 using System.Linq;
+using System.Reflection;
 using System.Threading;
 using System.Windows.Forms;
 using FanucBackupComponent.Configuration;
@@ -267,6 +268,21 @@ namespace FanucBackupComponent.Tests
         {
             Assert.Empty(SqlServerBackup(""));
             Assert.Contains(m_Run.Errors, e => e.StartsWith("An error occurred while attempting to send the backup output"));
+        }
+
+        [Fact]
+        public void BackupWhoseReadsFailWritesNothing()
+        {
+            DeviceConfig settings = Settings("CSV");
+            string file = System.IO.Path.Combine(m_Dir, "backup.csv");
+            new CSVBackupConfig(ref settings).SaveLocation = file;
+            ITerminal terminal = m_Factory.GetTerminal();
+            Assert.True(terminal.LoadSettings(settings));
+
+            // Without a connection every macro read answers an error code.
+            typeof(FanucBackupTerminal).GetMethod("ProcessBackup", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(terminal, null);
+
+            Assert.False(File.Exists(file));
         }
 
         [Theory]
