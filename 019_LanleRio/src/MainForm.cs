@@ -560,7 +560,7 @@ namespace LanleRio
             {
                 foreach (DataPoint parEl in chart.Series[0].Points)
                 {
-                    outputFile.WriteLine(string.Format("{0},{1}", parEl.XValue, parEl.YValues[0]));
+                    outputFile.WriteLine(string.Format(CultureInfo.InvariantCulture, "{0},{1}", parEl.XValue, parEl.YValues[0]));
                 }
             }
         }
@@ -573,7 +573,7 @@ namespace LanleRio
             {
                 foreach (DataPoint parEl in series)
                 {
-                    outputFile.WriteLine(string.Format("{0},{1}", parEl.XValue, parEl.YValues[0]));
+                    outputFile.WriteLine(string.Format(CultureInfo.InvariantCulture, "{0},{1}", parEl.XValue, parEl.YValues[0]));
                 }
             }
         }
@@ -601,7 +601,7 @@ namespace LanleRio
                     var line = reader.ReadLine();
                     var values = line.Split(',');
                     // X values are truncated to whole numbers.
-                    chart.Series[0].Points.Add(new DataPoint((int)Convert.ToDouble(values[0]), Convert.ToDouble(values[1])));
+                    chart.Series[0].Points.Add(new DataPoint((int)Convert.ToDouble(values[0], CultureInfo.InvariantCulture), Convert.ToDouble(values[1], CultureInfo.InvariantCulture)));
                 }
             }
 
@@ -637,7 +637,7 @@ namespace LanleRio
                         var line = reader.ReadLine();
                         var values = line.Split(',');
                         // Each line becomes a 1x2 array holding X and Y.
-                        dataCollection.Add(new double[,] { { Convert.ToDouble(values[0]), Convert.ToDouble(values[1]) } });
+                        dataCollection.Add(new double[,] { { Convert.ToDouble(values[0], CultureInfo.InvariantCulture), Convert.ToDouble(values[1], CultureInfo.InvariantCulture) } });
                     }
                     catch { }
                 }

@@ -506,6 +506,37 @@ namespace LanleRio.Tests
         }
 
         [Fact]
+        public void CurveCsvFilesKeepTheDecimalPointUnderACommaCulture()
+        {
+            Open();
+            CultureInfo culture = Thread.CurrentThread.CurrentCulture;
+            string previous = Directory.GetCurrentDirectory();
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("de-DE");
+            Directory.SetCurrentDirectory(work);
+            try
+            {
+                Chart chart = Get<Chart>("forceRpmChartControl");
+                chart.Series[0].Points.Clear();
+                chart.Series[0].Points.Add(new DataPoint(1500.5, 2345.25));
+                Call("DumpChartPointSeriesOnFile", chart);
+                Call("DumpPointSeriesOnFile", chart.Series[0].Points.ToList());
+                Assert.All(Directory.GetFiles(work, "*.CSV"), file => Assert.Equal(new[] { "1500.5,2345.25" }, File.ReadAllLines(file)));
+
+                string data = Path.GetFileNameWithoutExtension(Directory.GetFiles(work, "Data-*.CSV").Single());
+                Call("CreateDemoChartFromCSVFile", chart, data);
+                Assert.Equal(new[] { 1500, 2345.25 }, new[] { chart.Series[0].Points.Single().XValue, chart.Series[0].Points.Single().YValues[0] });
+                var loaded = new List<double[,]>();
+                Call("LoadSimulatedDataFromCSV", loaded, data + ".CSV");
+                Assert.Equal(new[] { 1500.5, 2345.25 }, loaded.Single().Cast<double>());
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = culture;
+                Directory.SetCurrentDirectory(previous);
+            }
+        }
+
+        [Fact]
         public void ManualTestStartsAgainAfterCancel()
         {
             Connect("1500 1000\n");
