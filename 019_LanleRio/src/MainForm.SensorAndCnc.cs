@@ -804,8 +804,9 @@ namespace LanleRio
         /// <summary>
         /// Waits for about one second for a value greater than 0.
         /// </summary>
+        /// <param name="wait">False reads once, without waiting.</param>
         /// <returns>RPM value; -9999 if error, can be zero.</returns>
-        private int GetRPMfromMachine()
+        private int GetRPMfromMachine(bool wait = true)
         {
             int retVal = 0;
 
@@ -813,11 +814,11 @@ namespace LanleRio
             {
                 // The loop makes 11 reads with up to 11 sleeps of 100 ms, so a stopped spindle
                 // blocks for about 1.1 s and then returns 0. Negative readings are retried like
-                // zero.
+                // zero. Without wait the first reading is returned.
                 for (int i = 0; i <= 10; i++)
                 {
                     retVal = this.lorvelioLatheCSpindle.GetActualSpindlerate();
-                    if (retVal > 0)
+                    if (retVal > 0 || !wait)
                     {
                         break;
                     }
@@ -1002,14 +1003,14 @@ namespace LanleRio
             this.realtimeGripForceTextBox.Text = this.realtimeGripForce.ToString();
 
             // In lathe mode the machine's spindle rate overwrites the RPM taken from the sensor's
-            // A-mode line. The subsystem is set first so the read targets the selected side. Each
-            // tick can block for about 1.1 s while the spindle is stopped.
+            // A-mode line. The subsystem is set first so the read targets the selected side. The
+            // rate is read once, so a stopped spindle does not hold the tick.
             if (this.appMode == AppMode.OSPmode)
             {
                 // The return value is ignored, so a failed subsystem switch still goes on to read
                 // RPM.
                 this.SetCNCSubSystem();
-                this.realtimeRPM = this.GetRPMfromMachine();
+                this.realtimeRPM = this.GetRPMfromMachine(false);
                 this.realtimeRPMtextBox.Text = this.realtimeRPM.ToString();
             }
 
