@@ -22,8 +22,8 @@ namespace SecureGerberComponent
         private SecureGerberComponent.SecureGerberDevice.Device m_Device;
         private DeviceStateMachine m_StateMachine = new DeviceStateMachine();
         /// <summary>
-        /// Lets configure run once; reset to allow one more attempt after a configure failure or a
-        /// failed probe.
+        /// Lets configure run once; reset to allow one more attempt after a settings load, a
+        /// configure failure or a failed probe.
         /// </summary>
         private DoOnlyCount m_ConfigurePolicy = new DoOnlyCount(1);
 
@@ -255,6 +255,7 @@ namespace SecureGerberComponent
             PollTimeoutInMilliSeconds = m_Settings.PollTimers.GetPollPreferenceInMilliseconds();
 
             m_Device = CreateDevice(m_Settings);
+            m_ConfigurePolicy.Reset(1);
 
             return true;
         }

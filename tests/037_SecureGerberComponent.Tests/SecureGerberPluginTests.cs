@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using System.Threading;
 using System.Windows.Forms;
 using Predator.CNCService.Plugins;
 using Predator.GUI;
@@ -74,6 +75,20 @@ namespace SecureGerberComponent.Tests
                 WaitFor("cycle", "program 4711", "cycle end;paused", "resumed;e-stop", "e-stop end;", "program end");
                 Assert.True(m_Run.Terminal.isResponding());
                 lock (agent.Output) Assert.Contains(agent.Output, l => l.StartsWith("CONFIGURE DRVR=SQL Server SRVR=127.0.0.1 DBNM=LIGHTNING") && l.Contains("INSTANCE=GERBER"));
+            }
+        }
+
+        [Fact]
+        public void SettingsLoadedAgainConfigureTheNewInstance()
+        {
+            using (var agent = new AgentProcess(Flags("true", "false", "false", "")))
+            {
+                m_Run.Start(m_Factory, Settings(agent.Port));
+                WaitFor("cycle");
+                DeviceConfig settings = Settings(agent.Port);
+                new SecureGerberConfiguration(settings).Instance = "CUTTER2";
+                Assert.True(m_Run.Terminal.LoadSettings(settings));
+                Assert.True(SpinWait.SpinUntil(() => { lock (agent.Output) return agent.Output.Any(l => l.StartsWith("CONFIGURE ") && l.Contains("INSTANCE=CUTTER2")); }, 20000));
             }
         }
 
