@@ -65,8 +65,8 @@ namespace SecureHIDComponent
 				message = m_Status.ChangeStateTo(MachineState.Stable);
 				OnMessageReceived(message);
 
-				// Runs at most once per count. The Configure status resets it, so the settings are
-				// sent again on the next poll that connects.
+				// Runs at most once per count. A settings load or the Configure status resets it, so
+				// the settings are sent again on the next poll that connects.
 				m_ConfigSend.Apply(() => { OnLogTrace("Sending Configuration"); SendConfiguration(); });
 
 				var busyWait = false;
@@ -217,6 +217,7 @@ namespace SecureHIDComponent
 			if (!ValidateConfiguration(machineConfig)) { return false; }
 
 			m_Configuration = new HIDConfig(ref machineConfig);
+			m_ConfigSend.Reset(1);
 
 			m_Status = new StatusStateMachine();
 

@@ -65,6 +65,20 @@ namespace SecureHIDComponent.Tests
         }
 
         [Fact]
+        public void SettingsLoadedAgainSendTheNewWindowTitle()
+        {
+            using (var agent = new AgentProcess("LINE=JOB 4711 OP 20"))
+            {
+                m_Run.Start(m_Factory, Settings(agent.Port));
+                WaitFor("Job 4711 op 20");
+                DeviceConfig settings = Settings(agent.Port);
+                new HIDConfig(ref settings).HIDWindowTitle = "Scanner Input";
+                Assert.True(m_Run.Terminal.LoadSettings(settings));
+                Assert.True(SpinWait.SpinUntil(() => agent.Count("CONFIGURE WNDT=Scanner Input") == 1, 8000));
+            }
+        }
+
+        [Fact]
         public void NoAgentReportsNoResponse()
         {
             m_Run.Start(m_Factory, Settings(Ports.Free()));
