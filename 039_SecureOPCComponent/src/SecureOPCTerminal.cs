@@ -237,6 +237,7 @@ namespace SecureOPCComponent
                 ref this.m_Configuration.ConnectionStatusConfiguration,
                 ref this.m_Configuration.TagConfiguration,
                 ref this.m_Configuration.ThresholdTagConfiguration);
+            this.m_ConfigPolicy.Reset(1);
             this.EnterpriseFeatureLogging();
             return true;
         }

@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using System.Threading;
 using System.Windows.Forms;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.Standard_GUI;
@@ -60,6 +61,20 @@ namespace SecureOPCComponent.Tests
                 Assert.True(m_Run.Terminal.isResponding());
                 Assert.Equal(1, agent.Count("CONFIGURE OPCS=Test.OPCServer.1 Tag 0=Machine.State Tag 1=Machine.PartCount Threshold Tag 0=Spindle.Speed -> CONFIGURE_OK"));
                 Assert.Empty(m_Run.Errors);
+            }
+        }
+
+        [Fact]
+        public void SettingsLoadedAgainSendTheNewServerName()
+        {
+            using (var agent = new AgentProcess("Machine.State=Running"))
+            {
+                m_Run.Start(m_Factory, Settings(agent.Port, null, "Machine.State"), true);
+                WaitFor("Machine.State Running");
+                DeviceConfig settings = Settings(agent.Port, null, "Machine.State");
+                new SecureOPCConfig(ref settings).OPCServerName = "Other.OPCServer.2";
+                Assert.True(m_Run.Terminal.LoadSettings(settings));
+                Assert.True(SpinWait.SpinUntil(() => agent.Count("CONFIGURE OPCS=Other.OPCServer.2") == 1, 20000));
             }
         }
 
