@@ -60,7 +60,7 @@ namespace SecureSiemensComponent
                     OnLogTrace(e.Message);
                     return; // no point in proceeding if we can't connect
                 }
-                // Tag loading and device configuration run once per successful setup; the catch
+                // Tag loading and device configuration run once per settings load; the catch
                 // re-arms the policy with Reset(1) so a failed setup is retried on the next poll
                 // rather than leaving the device half configured.
                 this.m_ConfigurePolicy.Apply(() =>
@@ -870,6 +870,7 @@ namespace SecureSiemensComponent
             PollTimeoutInMilliSeconds = m_Configuration.PollTimers.GetPollPreferenceInMilliseconds();
 
             m_Device = CreateDevice(m_Configuration);
+            m_ConfigurePolicy.Reset(1);
 
             EnterpriseFeatureLogging();
 

@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using System.Threading;
 using System.Windows.Forms;
 using Predator.CNCService.Plugins;
 using Predator.CNCService.Plugins.State_Machines;
@@ -107,6 +108,20 @@ namespace SecureSiemensComponent.Tests
                 WaitFor(cutting.Concat(new[] { "warm-up WARMUP.MPF", "cycle end;override", "program WARMUP.MPF", "position 200", "warm-up end;" })
                     .Concat(cutting.Except(new[] { "parts 42", "tool0 7", "tool10 7" })).ToArray());
                 Assert.True(m_Run.Terminal.isResponding());
+            }
+        }
+
+        [Fact]
+        public void SettingsLoadedAgainConfigureTheNewTag()
+        {
+            using (var agent = new AgentProcess(Machine()))
+            {
+                Start(agent.Port, false);
+                m_Run.WaitFor("tool0 7", 40000);
+                DeviceConfig settings = Settings(agent.Port);
+                new SecureSiemensConfiguration(settings).Tags[0].Tag = "/Channel/State/actParts";
+                Assert.True(m_Run.Terminal.LoadSettings(settings));
+                Assert.True(SpinWait.SpinUntil(() => { lock (agent.Output) return agent.Output.Any(l => l.StartsWith("CONFIGURE ") && l.Contains(" Tag0=/Channel/State/actParts")); }, 40000));
             }
         }
 
