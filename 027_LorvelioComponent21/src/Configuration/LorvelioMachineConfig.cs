@@ -211,12 +211,10 @@ namespace LorvelioComponent_21.Configuration
                 stripped[overrideEntry] = origConfig.GetString(overrideEntry, string.Empty);
             }
 
-            foreach (Predator.CNCService.Plugins.Standard_Configurations.EntryConfigs.ProgramOverrideEntryConfig programOverrideEntry in ProgramOverrides.Entries)
+            // Asks for 10 entries to match the count the constructor gave ProgramOverrideConfig.
+            foreach (string programOverrideEntry in Predator.CNCService.Plugins.Standard_Configurations.ProgramOverrideConfig.EntriesToSave(10))
             {
-                foreach (string programOverrideKey in new[] { "ProgramOverrideEnable", "ProgramOverrideName", "ProgramOverrideStatus", "ProgramOverrideStart", "ProgramOverrideEnd" })
-                {
-                    stripped[programOverrideKey + programOverrideEntry.Index] = origConfig.GetString(programOverrideKey + programOverrideEntry.Index, string.Empty);
-                }
+                stripped[programOverrideEntry] = origConfig.GetString(programOverrideEntry, string.Empty);
             }
 
             return stripped;

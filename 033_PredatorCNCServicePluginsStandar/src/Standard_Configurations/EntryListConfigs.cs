@@ -40,6 +40,11 @@ namespace Predator.CNCService.Plugins.Standard_Configurations
                 Entries.Add(new ProgramOverrideEntryConfig(config, i));
             }
         }
+
+        public static List<string> EntriesToSave(uint entryCount)
+        {
+            return Enumerable.Range(0, (int)entryCount).SelectMany(i => ProgramOverrideEntryConfig.KeyNames.Select(k => k + i)).ToList();
+        }
     }
 
     /// <summary>Macro variables to read, numbered from 0, with the texts sent when a value starts and ends.</summary>
@@ -97,6 +102,8 @@ namespace Predator.CNCService.Plugins.Standard_Configurations.EntryConfigs
 
     public class ProgramOverrideEntryConfig : KeyedConfig
     {
+        internal static readonly string[] KeyNames = { "ProgramOverrideEnable", "ProgramOverrideName", "ProgramOverrideStatus", "ProgramOverrideStart", "ProgramOverrideEnd" };
+
         public ProgramOverrideEntryConfig(DeviceConfig config, uint index)
             : base(config)
         {
