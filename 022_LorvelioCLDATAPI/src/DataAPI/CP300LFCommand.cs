@@ -369,9 +369,10 @@ namespace Lorvelio.CLDATAPI.DataAPI
                     return (Int16) P300LToolSubSystemEnum.Common_TOOLSUBSYS_C;
                 case ToolSubSystemEnum.enGeometry_Inch:
                 case ToolSubSystemEnum.enGeometry_Metric:
+                    return (Int16) P300LToolSubSystemEnum.Common_TOOLSUBSYS_N;
                 case ToolSubSystemEnum.enWear_Inch:
                 case ToolSubSystemEnum.enWear_Metric:
-                    return (Int16) P300LToolSubSystemEnum.Common_TOOLSUBSYS_N; // it is a same...
+                    return (Int16) P300LToolSubSystemEnum.Common_TOOLSUBSYS_L;
 
                 default:
                     throw new NotSupportedException(
