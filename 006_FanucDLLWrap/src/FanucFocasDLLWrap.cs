@@ -105,7 +105,7 @@ namespace FanucDLLWrap
         //int cnc_rdmacro(unsigned short FlibHndl, short number, short length, ODBM *macro)
                 
         [DllImport("FWLIB32.dll", CharSet = CharSet.Ansi)]
-        public static extern short cnc_wrmacro(ushort flibHndl, short number, short length, long mcr_val, short dec_val);
+        public static extern short cnc_wrmacro(ushort flibHndl, short number, short length, int mcr_val, short dec_val);
         //int cnc_wrmacro(unsigned short FlibHndl, short number, short length, long mcr_val, short dec_val)
 
         [DllImport("FWLIB32.dll", CharSet = CharSet.Ansi)]

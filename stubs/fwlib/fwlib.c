@@ -119,7 +119,7 @@ static void write_var(FILE *f, short number, long mcr_val, short dec_val)
     else fprintf(f, "%d %s%ld.%0*ld\n", number, mcr_val < 0 ? "-" : "", size / scale, dec_val, size % scale);
 }
 
-short cnc_wrmacro(unsigned short h, short number, short length, long mcr_val, short dec_val)
+short cnc_wrmacro(unsigned short h, short number, short length, int mcr_val, short dec_val)
 {
     if (!valid(h)) return -8;
     char *text = load(), *rest = text, *line;
