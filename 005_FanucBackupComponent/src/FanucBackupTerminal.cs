@@ -717,10 +717,10 @@ namespace FanucBackupComponent
                             break;
                         case (short)PathChangeStatus.CommError:
                             OnLogTrace("API Error, error code -16. Failure to set Path, retrying on next reconnect");
-                            // The handle is only zeroed, not freed. The DoDisconnect that follows
-                            // in ProtocolPoll then frees handle 0, and the trigger check proceeds
+                            // The handle is freed and zeroed here, so the DoDisconnect that follows
+                            // in ProtocolPoll finds handle 0, and the trigger check proceeds
                             // without a handle.
-                            m_FanucHandle = 0; //forced disconnect
+                            DoDisconnect(); //forced disconnect
                             break;
                     }
                 }
