@@ -228,8 +228,8 @@ namespace FanucRobotComponent
 
             foreach (List<String> section in programSections)
             {
-                // Sections with fewer than four lines throw here, and the exception is not caught.
-                if (!section[0].Contains("ABORTED") && section[3].EndsWith("PC"))
+                // A section without a fourth line is not an active program.
+                if (!section[0].Contains("ABORTED") && section.Count > 3 && section[3].EndsWith("PC"))
                 {
                     // A line like "Line: 12 Program: MAIN Type: PC" becomes "12" and "MAIN".
                     String[] splitLine = section[3].Replace("Line:", String.Empty).Split(new String[] { "Program:" }, 2, StringSplitOptions.RemoveEmptyEntries);
@@ -241,7 +241,7 @@ namespace FanucRobotComponent
                     {
                         CurrentProgram = programName;
                         HasActiveProgram = true;
-                        ProgramLineNumber = Int32.Parse(lineNumber);
+                        ProgramLineNumber = Int32.TryParse(lineNumber, out Int32 parsedLine) ? parsedLine : 0;
                         break;
                     }
                 }

@@ -49,6 +49,11 @@ namespace FanucRobotComponent.Tests
             Assert.Equal("MAIN", status.CurrentProgram);
             Assert.Equal(33, status.ProgramLineNumber);
             Assert.False(FanucRobotDevice.ParseStatus("<pre>TASK STATES:\n1 A PAUSED\n a\n b\n Line: 1 Program: A Type: TP\n</pre>", StatusPreferences.All).HasActiveProgram);
+            status = FanucRobotDevice.ParseStatus("<pre>TASK STATES:\n1 A PAUSED\n a\n3 MAIN RUNNING\n a\n b\n Line: --- Program: MAIN Type: PC\n</pre>"
+                                          + "<pre>IO STATUS::\nSO[1] ON\n</pre>", StatusPreferences.All);
+            Assert.Equal(MachineState.Running, status.State);
+            Assert.Equal("MAIN", status.CurrentProgram);
+            Assert.Equal(0, status.ProgramLineNumber);
         }
 
         [Fact]
