@@ -372,8 +372,9 @@ namespace LanleRio
             forceRpmChartControl.Series[0].Points.Clear();
             allowCallouts = true;
 
-            // Create a list for the combined points
+            // Create a list for the combined points, and at the same index the number of samples each point holds
             List<DataPoint> combinedPoints = new List<DataPoint>();
+            List<int> sampleCounts = new List<int>();
 
             // Iterate through points in forceTimeChart
             for (int i = 0; i < forceTimeChart.Series[0].Points.Count; i++)
@@ -389,13 +390,16 @@ namespace LanleRio
 
                 if (existingPoint != null)
                 {
-                    // If a matching point is found, take the average of Y values
-                    combinedPoints[combinedPoints.IndexOf(existingPoint)].YValues[0] = (forceValue + existingPoint.YValues[0]) / 2;
+                    // If a matching point is found, its Y becomes the mean of all its samples
+                    int index = combinedPoints.IndexOf(existingPoint);
+                    sampleCounts[index]++;
+                    combinedPoints[index].YValues[0] = existingPoint.YValues[0] + (forceValue - existingPoint.YValues[0]) / sampleCounts[index];
                 }
                 else
                 {
                     // If no matching point is found, add a new point to combinedPoints
                     combinedPoints.Add(new DataPoint(rpm, forceValue));
+                    sampleCounts.Add(1);
                 }
             }
             List<DataPoint> orderedPoints = combinedPoints.OrderBy(p => p.XValue).ToList();

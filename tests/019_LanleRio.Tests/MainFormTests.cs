@@ -506,6 +506,25 @@ namespace LanleRio.Tests
         }
 
         [Fact]
+        public void ManualTestCurveHoldsTheMeanOfTheForcesAtEachSpeed()
+        {
+            // The samples a finished test leaves: three forces at 1000 RPM and one at 2000 RPM.
+            Open();
+            Chart forceTime = Get<Chart>("forceTimeChartControl"), rpmTime = Get<Chart>("rpmTimeChartControl");
+            forceTime.Series[0].Points.Clear();
+            rpmTime.Series[0].Points.Clear();
+            foreach (double[] sample in new[] { new double[] { 10, 1000 }, new double[] { 20, 1000 }, new double[] { 30, 1000 }, new double[] { 50, 2000 } })
+            {
+                forceTime.Series[0].Points.Add(new DataPoint(0, sample[0]));
+                rpmTime.Series[0].Points.Add(new DataPoint(0, sample[1]));
+            }
+
+            Set("ManualTestAction", MainForm.ManualTestStatus.idle);
+            Press("manualTestButton");
+            Assert.Equal(new[] { "1000:20", "2000:50" }, Get<Chart>("forceRpmChartControl").Series[0].Points.Select(p => p.XValue + ":" + p.YValues[0]));
+        }
+
+        [Fact]
         public void CurveCsvFilesKeepTheDecimalPointUnderACommaCulture()
         {
             Open();
